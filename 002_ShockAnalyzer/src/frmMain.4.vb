@@ -34,7 +34,7 @@ Partial Friend Class frmMain
 	Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         ChDir(CurDir())
         appdir = CurDir()
-		ultimo_ensayo = Timer + 1
+		ultimo_ensayo = DateAndTime.Timer + 1
 		cargando = True
 		
 		RegistraExtension()
@@ -419,10 +419,10 @@ Partial Friend Class frmMain
 		' Timer counts seconds since midnight. Presses within 0.4 s of the last accepted one are
 		' dropped; because Load sets ultimo_ensayo to Timer + 1, presses in the first 1.4 s after
 		' loading are dropped too (loaded at 100.0 s, ignored until 101.4 s).
-		If Timer < ultimo_ensayo + 0.4 Then
+		If DateAndTime.Timer < ultimo_ensayo + 0.4 Then
 			Exit Sub
 		End If
-		ultimo_ensayo = Timer
+		ultimo_ensayo = DateAndTime.Timer
 		
 		If Not (conectado) And Not w Then
 			w = True
@@ -456,7 +456,7 @@ Partial Friend Class frmMain
                     InicioProceso(False)
                     vueltas = 0
                     SiguienteNombre()
-                    ultimo_ensayo = Timer
+                    ultimo_ensayo = DateAndTime.Timer
                     estado.Panels(2).Text = msg(96)
                     If serie Then
                         Try

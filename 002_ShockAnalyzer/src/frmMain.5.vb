@@ -671,7 +671,7 @@ end_drawing:
             If data Then
 
                 Get_Averaged_Data(length)
-                comprobar_limites()
+                comprobar_limites(primero)
 
                 If dibujar And vueltas_pos(length) > 0 And (current_speed - 1 = test_view_speed Or test_view_speed = 0) Then
                     dibuja_linea(gr, data)

@@ -220,6 +220,10 @@ Partial Class frmMain
     Dim moviendo As Boolean = False ' TRUE si estamos moviendo la gráfica con el ratón
 
     Dim curr_comp_rpm As Single
+    Dim avg_ant As Double            ' Periodo de la muestra anterior, para detectar el hueco de la rueda
+    Dim pos_vel_ant As Double        ' Posicion de la muestra anterior, para la velocidad
+    Dim speed_ant, speed_ant2 As Double
+    Dim Ox0, Oy0, Oy0_T, Ov0 As Integer ' Punto anterior de la curva (x, fuerza, temperatura, velocidad o posicion)
     Dim grd_rowindex As Integer
 
     ' Colores para los lapices para pintar con El metafile

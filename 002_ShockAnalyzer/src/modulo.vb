@@ -27,6 +27,12 @@ Module modulo
         ENG
         ADM
     End Enum
+    ' Columnas de canal(,), como las llena ProcesarDato
+    Public Enum MEASURE
+        TIME_INC
+        FORCE
+        TEMP
+    End Enum
     Public Enum UT
         FORCE
         POS
@@ -46,6 +52,7 @@ Module modulo
     ''' passes the opened file. Return codes are ignored.
     ''' </summary>
     Public Sub RegistraExtension()
+        On Error Resume Next ' advapi32.dll is only on Windows
         RegSetValue(HKEY_CLASSES_ROOT, ".shk", 0, "shk", 0)
         RegSetValue(HKEY_CLASSES_ROOT, "shk", 0, "Ensayo de amortiguadores", 0)
         RegSetValue(HKEY_CLASSES_ROOT, "shk\DefaultIcon", 0, CurDir() & "\prilavik.ico", 0)
