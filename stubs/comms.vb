@@ -1,7 +1,7 @@
 ' Stand-in for the outside serial-port class "comms" that the program drives the dyno with.
-' It keeps only the members the program calls. Port n is the file COM<n> in the working folder
-' (a pseudo-terminal link made by socat, see README): it is opened as a file, and a reader
-' thread queues what arrives, since Mono's SerialPort cannot open a pseudo-terminal here.
+' It keeps only the members the program calls. Port n is the file COM<n> in the folder the program
+' started in (a pseudo-terminal link made by socat, see README): it is opened as a file, and a
+' reader thread queues what arrives, since Mono's SerialPort cannot open a pseudo-terminal here.
 Imports System.IO
 Imports System.Threading
 Imports System.Collections.Generic
@@ -18,6 +18,7 @@ Public Class comms
         StopBit_2 = 2
     End Enum
 
+    Private ReadOnly folder As String = Directory.GetCurrentDirectory()
     Private stream As FileStream
     Private reader As Thread
     Private ReadOnly queue As New Queue(Of Byte)
@@ -42,7 +43,7 @@ Public Class comms
 
     Public Sub Open(port As Integer, baud As Integer, dataBits As Integer, parity As DataParity, stopBits As DataStopBit, bufferSize As Integer)
         Close()
-        Dim path As String = System.IO.Path.Combine(Directory.GetCurrentDirectory(), "COM" & port)
+        Dim path As String = System.IO.Path.Combine(folder, "COM" & port)
         If Not File.Exists(path) Then Throw New IOException("COM" & port & ": port not found")
         Me.bufferSize = Math.Max(bufferSize, 32000)
         stream = New FileStream(path, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)

@@ -1,0 +1,87 @@
+Imports System.Reflection
+
+''' <summary>Start-up of part 002 and the small dialogs its main window opens.</summary>
+Public Class StartTests
+
+    Private Shared Function Lan(i As Integer) As String
+        Dim line As String = File.ReadAllLines(Path.Combine(Repo, "data", "english.lan"))(i - 1)
+        Return line.Substring(line.IndexOf(";"c) + 1)
+    End Function
+
+    <Fact>
+    Public Sub StartsWithCaptionsAndExitSavesSettings()
+        Dim f As frmMain = StartMain()
+        Assert.True(f.Visible)
+        Assert.Equal(Lan(22), f.mnArchivo.Text)
+        Assert.Equal(Lan(30), f.mnSalir.Text)
+        Assert.True(f.grd.Columns.Count > 5)
+        SaveSetting("ShockAnalyzer", "main", "commport", "5")
+        f.mnSalir.PerformClick()
+        Application.DoEvents()
+        Assert.True(f.IsDisposed)
+        ' GuardarINI wrote the port the program had open back over the one set meanwhile
+        Assert.Equal(9, CInt(Val(GetSetting("ShockAnalyzer", "main", "commport"))))
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsVersion()
+        Dim f As frmMain = StartMain()
+        Dim shown As String = ""
+        WhenShown(Of frmAcerca)(Sub(a)
+                                    shown = a.lblNombre.Text & " " & a.lblVersion.Text
+                                    a.Close()
+                                End Sub)
+        f.mnAcerca.PerformClick()
+        Assert.Contains("ShockAnalyzer", shown)
+        Assert.Contains(modulo.version_software, shown)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CommentsCellOpensEditorAndKeepsLinesWithBars()
+        Dim f As frmMain = StartMain()
+        Dim r As Integer = f.grd.Rows.Add()
+        Dim c As Integer = f.grd.Columns("coment").Index
+        f.grd.Rows(r).Cells(c).Value = "first|second"
+        Dim seen As String = ""
+        WhenShown(Of frmComments)(Sub(d)
+                                      seen = d.txtComments.Text
+                                      d.txtComments.Text = "one" & vbLf & "two"
+                                      d.cmdAceptar.PerformClick()
+                                  End Sub)
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.grd, New Object() {New DataGridViewCellEventArgs(c, r)})
+        Assert.Equal("first" & vbLf & "second", seen)
+        Assert.Equal("one|two", f.grd.Rows(r).Cells(c).Value)
+        f.grd.Rows.Clear()
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LoginChangesUserLevelOnlyWithItsPassword()
+        SaveSetting("ShockAnalyzer", "admin", "password_enabled", "1")
+        SaveSetting("ShockAnalyzer", "admin", "password2", "secret")
+        Try
+            Dim f As frmMain = StartMain()
+            Assert.Equal(0, CInt(modulo.user))
+            Assert.False(f.mnConfiguracion.Enabled)
+            Assert.Equal(Lan(176), f.estado.Panels(1).Text)
+
+            Dim wrong As New frmLogin
+            Assert.False(wrong.Entrar(2, "guess"))
+            Assert.Equal(0, CInt(modulo.user))
+
+            WhenShown(Of frmLogin)(Sub(d)
+                                       d.cmbUser.SelectedIndex = 2
+                                       d.txtPassword.Text = "secret"
+                                       d.cmdAceptar.PerformClick()
+                                   End Sub)
+            f.cmdUsers.PerformClick()
+            Assert.Equal(2, CInt(modulo.user))
+            Assert.True(f.mnConfiguracion.Enabled)
+            Assert.Equal(Lan(178), f.estado.Panels(1).Text)
+            f.Close()
+        Finally
+            SaveSetting("ShockAnalyzer", "admin", "password_enabled", "0")
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,20 @@
+#!/usr/bin/env bash
+# Builds both programs and their tests, and runs the tests under Mono in Xvfb.
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+# The tests' settings (Mono's registry) go to a home of their own
+export HOME=$(mktemp -d)
+passed=0; failed=0
+for part in 002_ShockAnalyzer; do
+  dotnet build -nologo -v q "$part/tests/ShockAnalyzer.Tests.vbproj"
+  out=$(mktemp)
+  ( cd "$part/tests/bin/Debug/net48" && xvfb-run -a -s "-screen 0 1280x1024x24" \
+      mono xunit.console.exe ShockAnalyzer.Tests.dll -noappdomain ) | tee "$out" || true
+  total=$(sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$out" | tail -1)
+  [ -n "$total" ] || { echo "$part: the test run did not finish"; total="0 1 0 0"; }
+  read -r t e f s <<<"$total"
+  passed=$((passed + t - e - f - s)); failed=$((failed + e + f))
+done
+echo "$passed passed, $failed failed"
+[ "$failed" -eq 0 ]
