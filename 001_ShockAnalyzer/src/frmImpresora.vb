@@ -21,7 +21,7 @@ Friend Class frmImpresora
 
 	Private Sub frmImpresora_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		reloadme = False
-        ChangeLanguage(Me)
+        CambiarIdioma(Me)
 		LoadWindow(Me)
 		ToolTip1.SetToolTip(cmdImprimir, msg(29))
         ToolTip1.SetToolTip(cmdLandscape, msg(36))
@@ -74,7 +74,7 @@ Friend Class frmImpresora
 		'Guardo el modo
 		oldmodo = modo
 		oldaverage = Average
-		OldStretch = stretch
+		OldStretch = ajustar
 
 		If report_type = 0 Then
 			Report_Type_Screenshot()
@@ -91,7 +91,7 @@ Friend Class frmImpresora
 		'Restauro el modo
 		modo = oldmodo
 		Average = oldaverage
-		stretch = OldStretch
+		ajustar = OldStretch
 
 
 		page = page + 1
@@ -127,7 +127,7 @@ Friend Class frmImpresora
 
 		' The chart takes half the width when tabla is set, otherwise 90%, and 70% of the height
 		' in both cases.
-		destImage = New Bitmap(PrinterWidth * IIf(tabla, 0.5, 0.9), PrinterHeight * 0.7)
+		destImage = New Bitmap(CInt(PrinterWidth * IIf(tabla, 0.5, 0.9)), CInt(PrinterHeight * 0.7))
 		View.DrawAll(destImage, -1)
         gr.DrawImage(destImage, LeftCol1, currentY)
 
@@ -226,7 +226,7 @@ Friend Class frmImpresora
 		'Guardo el modo
 		oldmodo = modo
 		oldaverage = Average
-		OldStretch = stretch
+		OldStretch = ajustar
 		Average = True
 		todas_las_zonas = True
 
@@ -502,11 +502,11 @@ Friend Class frmImpresora
 
 		' Spring offset goes in the last column. Its label from msg(212) and the slope, at 6
 		' decimals, stack beneath it in the next two rows.
-		gr.DrawString(myFormat(Val(spring_offset), dec_force), fontHdr, Brushes.Black, LeftCol2, currentY, FormatoDerecha)
+		gr.DrawString(redondeo(Val(spring_offset), dec_force), fontHdr, Brushes.Black, LeftCol2, currentY, FormatoDerecha)
 		gr.DrawRectangle(laPluma, LeftCol2 - LeftCol + 10, currentY, LeftCol - 10, posY)
 		gr.DrawString(msg(212), fontHdr, Brushes.Black, LeftCol2, currentY + posY, FormatoDerecha)
 		gr.DrawRectangle(laPluma, LeftCol2 - LeftCol + 10, currentY + posY * 2, LeftCol - 10, posY)
-		gr.DrawString(myFormat(Val(spring_slope), 6), fontHdr, Brushes.Black, LeftCol2, currentY + posY * 2, FormatoDerecha)
+		gr.DrawString(redondeo(Val(spring_slope), 6), fontHdr, Brushes.Black, LeftCol2, currentY + posY * 2, FormatoDerecha)
 		Dim j As Integer
 		' Grid row i corresponds to item i + 1 of cTests.
 		at = cTests.Item(i + 1)
@@ -516,7 +516,7 @@ Friend Class frmImpresora
 			
 			speed = Val(modulo.parse(vmax, ";"))
 			If report_interpolation Then speed = ToUserUnits(at.target_speeds_v(j), UT.VEL)
-			gr.DrawString(myFormat(speed, dec_speed), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 4, currentY, FormatoDerecha)
+			gr.DrawString(redondeo(speed, dec_speed), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 4, currentY, FormatoDerecha)
 			' Each box spans the 70 units left of the column's right-aligned text edge, 10 short
 			' of the 80-unit column pitch.
 			gr.DrawRectangle(laPluma, LeftCol2 - LeftCol * 5 + 10, currentY, LeftCol - 10, posY)
@@ -524,14 +524,14 @@ Friend Class frmImpresora
 			Dim force As Single
 			force = Val(modulo.parse(Ften, ";"))
 			If report_interpolation Then force = ToUserUnits(at.target_forces_ten_v(j), UT.FORCE)
-			gr.DrawString(myFormat(force, dec_force), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 3, currentY, FormatoDerecha)
+			gr.DrawString(redondeo(force, dec_force), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 3, currentY, FormatoDerecha)
 			gr.DrawRectangle(laPluma, LeftCol2 - LeftCol * 4 + 10, currentY, LeftCol - 10, posY)
 
 
 			Dim force2 As Single
 			force2 = Val(modulo.parse(Fcom, ";"))
 			If report_interpolation Then force2 = ToUserUnits(at.target_forces_com_v(j), UT.FORCE)
-			gr.DrawString(myFormat(force2, dec_force), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 2, currentY, FormatoDerecha)
+			gr.DrawString(redondeo(force2, dec_force), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 2, currentY, FormatoDerecha)
 			gr.DrawRectangle(laPluma, LeftCol2 - LeftCol * 3 + 10, currentY, LeftCol - 10, posY)
 
 			gr.DrawString(modulo.parse(str, ";"), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 1, currentY, FormatoDerecha)
@@ -606,7 +606,7 @@ Friend Class frmImpresora
 		' Zoom is clamped to 10%–1000%. Steps are 1.5 in and 0.6 out, so one of each nets 0.9×.
 		If ppv.Zoom < 0.1 Then ppv.Zoom = 0.1
 		If ppv.Zoom > 10 Then ppv.Zoom = 10
-		lblZoom.Text = myFormat(ppv.Zoom * 100, 1) & "%"
+		lblZoom.Text = redondeo(ppv.Zoom * 100, 1) & "%"
 
 	End Sub
 

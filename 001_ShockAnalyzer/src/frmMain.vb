@@ -76,19 +76,19 @@ Friend Class frmMain
 
 
         ' Timer counts seconds since midnight, so this is one second from now.
-        ultimo_ensayo = Timer + 1
+        ultimo_ensayo = DateAndTime.Timer + 1
 
         ' cargando stays True until grid and menus are set up, so the grid, checkbox and combo
         ' handlers return early meanwhile.
         Me.cargando = True
-        RegisterExtension()
+        RegistraExtension()
 
         Call CargarINIspeed_data()
         Call LoadConfig()
-        Call LoadLanguage()
+        Call CargarIdioma()
 
-        ChangeLanguage(Me)
-        Call SetUnitConstants()
+        CambiarIdioma(Me)
+        Call ConstantesEscalas()
 
         Call ChangeDir(save_path)
 
@@ -203,7 +203,7 @@ Friend Class frmMain
     Private Sub frmMain_Closing(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Cancel As Short = eventArgs.Cancel
 
-        Call StopMachine()
+        Call PararLaMaquina()
 
         Call RemoveAll()
         Call COMM_Close_Connection()
@@ -220,7 +220,7 @@ Friend Class frmMain
 
     End Sub
     Private Sub frmMain_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
-        Call StopMachine()
+        Call PararLaMaquina()
 
         Call StopDataTransfer()
 
@@ -337,10 +337,10 @@ Friend Class frmMain
 
         ' Grid headers carry unit strings, so language, units and columns are rebuilt after the
         ' dialog. UpdateGrid then rewrites each row in the new units.
-        Call LoadLanguage()
-        ChangeLanguage(Me)
+        Call CargarIdioma()
+        CambiarIdioma(Me)
         Call ButtonsLanguage()
-        Call SetUnitConstants()
+        Call ConstantesEscalas()
 
         Call LoadGrid()
         ReDrawAll()
@@ -574,6 +574,12 @@ L0:
         End If
 
     End Sub
+    ''' <summary>
+    ''' The name part 002's forms (frmConfiguracion, frmAuto) call to open a port.
+    ''' </summary>
+    Public Function AbrirPuerto(ByRef p As Short, Optional ByVal nomsg As Boolean = False) As Boolean
+        Return OpenPort(p, nomsg)
+    End Function
     Private Sub graph_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles graph.DoubleClick
         ReDrawAll()
     End Sub
@@ -1081,7 +1087,7 @@ L0:
     End Sub
 
     Private Sub chkWidth_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkWidth.CheckedChanged
-        stretch = chkWidth.Checked : If cargando Then Exit Sub
+        ajustar = chkWidth.Checked : If cargando Then Exit Sub
 
 
         Call ReDrawAll()
@@ -1216,7 +1222,7 @@ L0:
             COMM_SetPwm(min_PWM)
             MoveToPos(3)
         Else
-            StopMachine()
+            PararLaMaquina()
         End If
 
     End Sub
@@ -1230,7 +1236,7 @@ L0:
             COMM_SetPwm(min_PWM)
             MoveToPos(2)
         Else
-            StopMachine()
+            PararLaMaquina()
         End If
 
     End Sub
@@ -1251,7 +1257,7 @@ L0:
 
         Call CheckConnection()
 
-        Me.lblpos.Text = myFormat(ch_value(4), 1)
+        Me.lblpos.Text = redondeo(ch_value(4), 1)
 
     End Sub
 
@@ -1329,7 +1335,7 @@ L0:
                 frmData.DefInstance.btnZero.Enabled = False
                 frmData.DefInstance.cmdAddProfile.Enabled = False
                 frmData.DefInstance.cmdRemoveProfile.Enabled = False
-                frmData.DefInstance.cmdSpeedTest.Enabled = False
+                frmData.DefInstance.cmdRun.Enabled = False
                 frmData.DefInstance.txtSpeed.Enabled = False
                 frmData.DefInstance.cmdSpringTest.Enabled = False
                 frmData.DefInstance.txtSpringSlope.Enabled = False
@@ -1345,7 +1351,7 @@ L0:
                 frmData.DefInstance.btnZero.Enabled = False
                 frmData.DefInstance.cmdAddProfile.Enabled = True
                 frmData.DefInstance.cmdRemoveProfile.Enabled = True
-                frmData.DefInstance.cmdSpeedTest.Enabled = True
+                frmData.DefInstance.cmdRun.Enabled = True
                 frmData.DefInstance.txtSpeed.Enabled = True
                 frmData.DefInstance.cmdSpringTest.Enabled = True
                 frmData.DefInstance.txtSpringSlope.Enabled = True
@@ -1360,7 +1366,7 @@ L0:
                 frmData.DefInstance.btnZero.Enabled = True
                 frmData.DefInstance.cmdAddProfile.Enabled = True
                 frmData.DefInstance.cmdRemoveProfile.Enabled = True
-                frmData.DefInstance.cmdSpeedTest.Enabled = True
+                frmData.DefInstance.cmdRun.Enabled = True
                 frmData.DefInstance.txtSpeed.Enabled = True
                 frmData.DefInstance.cmdSpringTest.Enabled = True
                 frmData.DefInstance.txtSpringSlope.Enabled = True

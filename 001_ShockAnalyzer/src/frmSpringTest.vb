@@ -9,7 +9,7 @@ Public Class frmSpringTest
 #Region " eventos de ventana "
 
     Private Sub frmSpringTest_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        modulo.ChangeLanguage(Me)
+        modulo.CambiarIdioma(Me)
         tmrSpringTest.Interval = 100
         Me.loop_spring_test = 0
         Doc.at = state_machine.test_spring
@@ -26,7 +26,7 @@ Public Class frmSpringTest
 		graph.show_X_axis = True
 
         commsDLL.COMM_SetPwm(modulo.min_PWM)
-        t = Timer + 0.5
+        t = DateAndTime.Timer + 0.5
 
         If Not state_machine.primera_calibracion Then
             state_machine.StartCalibration()
@@ -43,7 +43,7 @@ Public Class frmSpringTest
     End Sub
 
     Private Sub frmSpringTest_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
-        modulo.StopMachine()
+        modulo.PararLaMaquina()
         tmrSpringTest.Enabled = False
         state_machine.status_record = state_machine.ST_REC.ST_DATA_IDLE
         ' The status is set to idle before the test document is released.
@@ -65,7 +65,7 @@ Public Class frmSpringTest
         txtcontador.Text = CStr(state_machine.test_spring.counter)
         txtcontador.Refresh()
         ' During the first half second after load, laps are cleared so they don't count.
-        If (t > Timer) Then
+        If (t > DateAndTime.Timer) Then
             state_machine.NewLap = False
             Return
         End If
@@ -88,8 +88,8 @@ Public Class frmSpringTest
 		End If
 
 		Dim current_force, current_scope As Single
-		current_force = state_machine.ch_value(4)
-        current_scope = state_machine.ch_value(5)
+		current_force = modulo.ch_value(4)
+        current_scope = modulo.ch_value(5)
         graph.CheckMaxs(current_force, current_scope)
 
         ' Samples count only after the first lap has ended.
@@ -138,7 +138,7 @@ Public Class frmSpringTest
     Private Sub EndSpringTest()
         ''Prepara la ventana para nuevo patín de prova
         tmrSpringTest.Enabled = False
-        StopMachine()
+        PararLaMaquina()
         state_machine.status_record = state_machine.ST_REC.ST_DATA_IDLE
         graph.DrawGraph(springImage, True)
         DrawSpringLine()

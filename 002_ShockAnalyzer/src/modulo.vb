@@ -105,7 +105,7 @@ Module modulo
     Public vueltas, current_speed, test_view_speed, vueltas_multi, loop_current_speed, num_speeds As Integer
     Dim i As Short
     Public idioma As String
-    Public msg(200) As String 'mensajes
+    Public msg(241) As String 'mensajes
     Public apaisado As Short
     Public print_temperature As Short
     Public tabla As Short
@@ -142,7 +142,7 @@ Module modulo
     Public speed_data(MAX_SPEEDS) As Single
     Public rpm_value, speed_value As Single
     Public Const ch_count As Short = 3
-    Public ch_value(ch_count) As Single
+    Public ch_value(5) As Single
     Public ch_max(ch_count) As Single
     Public ch_raw(ch_count) As Long
     Public ch_scale(ch_count) As Single
@@ -370,7 +370,7 @@ Label:  If archivo <> "" Then
         Dim leido As String, u As Short
         Dim i As Short
 
-        ' Any error, such as a missing file or more than 200 lines, ends loading silently and
+        ' Any error, such as a missing file or more than 241 lines, ends loading silently and
         ' keeps what was read.
         On Error GoTo errores
 
