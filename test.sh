@@ -6,7 +6,7 @@ export MONO_IOMAP=all
 # The tests' settings (Mono's registry) go to a home of their own
 export HOME=$(mktemp -d)
 passed=0; failed=0
-for part in 002_ShockAnalyzer; do
+for part in 002_ShockAnalyzer 001_ShockAnalyzer; do
   dotnet build -nologo -v q "$part/tests/ShockAnalyzer.Tests.vbproj"
   out=$(mktemp)
   ( cd "$part/tests/bin/Debug/net48" && xvfb-run -a -s "-screen 0 1280x1024x24" \
