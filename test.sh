@@ -3,6 +3,10 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# The PDF printer queue (cups-pdf): print preview and printing need an installed printer
+pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
+for i in 1 2 3 4 5; do [ "$(lpstat -r 2>/dev/null)" = "scheduler is running" ] && break; sleep 1; done
+lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null; lpadmin -d PDF
 # The tests' settings (Mono's registry) go to a home of their own
 export HOME=$(mktemp -d)
 passed=0; failed=0

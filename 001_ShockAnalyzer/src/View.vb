@@ -35,6 +35,8 @@ Module View
     Private sub_of() As Integer
     Private shown() As Boolean
     Private laps As New System.Collections.Generic.List(Of Integer)
+    ''' <summary>The test's spring line at its two ends (x, force), as drawn.</summary>
+    Private spring_a, spring_b As PointF
 
     Public Sub Reset_Zoom()
         offsety = 0
@@ -121,6 +123,12 @@ Module View
             vt(i) = t.channels(i, 6) - t.channels(0, 6)
             vtemp(i) = ToUserUnits(t.channels(i, 2), UT.TEMP)
         Next
+        ' The spring line (force = offset + slope * position about the centre) across the stroke;
+        ' with compensation on it is taken off the force, so its line lies on zero.
+        Dim sgn As Integer = IIf(invert_cell <> 0, -1, 1), half As Single = (pmax - pmin) / 2
+        f = IIf(comp_spring <> 0, 0, 1)
+        spring_a = New PointF(ToUserUnits(-half, UT.POS), sgn * f * ToUserUnits(t.spring_offset - t.spring_slope * half, UT.FORCE))
+        spring_b = New PointF(ToUserUnits(half, UT.POS), sgn * f * ToUserUnits(t.spring_offset + t.spring_slope * half, UT.FORCE))
         Dim armed As Boolean
         For i = 1 To n - 1
             If t.channels(i, 4) < mid - (pmax - pmin) / 4 Then armed = True
@@ -143,7 +151,8 @@ Module View
             Loop
             sub_of(i) = s
             shown(i) = do_not_hide_ends OrElse laps.Count < 2 OrElse (lap >= 0 And i < laps(laps.Count - 1))
-            If subtest_filter >= 0 And s <> subtest_filter Then shown(i) = False
+            ' Peak force vs speed always takes every step (the filter is disabled in that view).
+            If subtest_filter >= 0 And s <> subtest_filter And modo <> 5 Then shown(i) = False
         Next
     End Sub
 
@@ -320,6 +329,9 @@ Module View
             sx(s) = scaleX
             If ajustar And (modo = 1 Or modo = 2) And vm(s) > 0 Then sx(s) = ax / vm(s) * 0.9
         Next
+        If modo = 0 And frmMain.DefInstance.chkSpring.Checked Then
+            gr.DrawLine(Pluma(row, 0, 1), ox + spring_a.X * scaleX, oy - spring_a.Y * scale_cell, ox + spring_b.X * scaleX, oy - spring_b.Y * scale_cell)
+        End If
         If modo = 5 Then
             DibujaPFV(gr, row, cursor)
         ElseIf hacer_media() Then
@@ -476,7 +488,7 @@ Module View
         y0 = im.Height - 8
         sy = (im.Height - 16) / MAX_TEMP
         salto = calcularSalto(MAX_TEMP)
-        Do While salto * sy < 15
+        Do While salto * sy < im.Height / 6
             salto *= 2
         Loop
         For v = 0 To MAX_TEMP Step salto

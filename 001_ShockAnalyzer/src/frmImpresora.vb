@@ -109,7 +109,7 @@ Friend Class frmImpresora
 		' page and the page prints without the logo.
 		If logo Then
 			On Error Resume Next
-			Image2 = System.Drawing.Image.FromFile(appdir & "\logo.gif")
+			Image2 = System.Drawing.Image.FromFile(System.IO.Path.Combine(appdir, "logo.gif"))
 			If Err.Number Then
 				MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 			Else
@@ -186,7 +186,7 @@ Friend Class frmImpresora
 
 		If logo Then
 			On Error Resume Next
-			Image2 = System.Drawing.Image.FromFile(appdir & "\logo.gif")
+			Image2 = System.Drawing.Image.FromFile(System.IO.Path.Combine(appdir, "logo.gif"))
 			If Err.Number Then
 				MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 			Else

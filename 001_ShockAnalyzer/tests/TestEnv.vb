@@ -24,8 +24,10 @@ Friend Module TestEnv
         Directory.SetCurrentDirectory(DataFolder)
         SaveSetting("ShockAnalyzer21", "main", "path", Path.Combine(DataFolder, "saved"))
         SaveSetting("ShockAnalyzer21", "main", "commport", "9")
+        ' The program runs My.Forms.frmMain, which is also frmMain.DefInstance.
+        ShockAnalyzer.My.MyProject.Forms.frmMain = Nothing
         frmMain.DefInstance = Nothing
-        Dim f As frmMain = frmMain.DefInstance
+        Dim f As frmMain = ShockAnalyzer.My.MyProject.Forms.frmMain
         f.Show()
         Application.DoEvents()
         Return f

@@ -1,0 +1,50 @@
+Public Class PrintTests
+    ' Mono starts modulo (and its port, in the current folder) when it compiles a test that uses it.
+    Public Sub New()
+        Directory.SetCurrentDirectory(DataFolder)
+    End Sub
+
+    ''' <summary>Pixels of colour c on the page.</summary>
+    Private Shared Function Count(ByVal page As Printing.PreviewPageInfo, ByVal c As Color) As Integer
+        Dim bm As New Bitmap(page.Image), n As Integer
+        For x As Integer = 0 To bm.Width - 1
+            For y As Integer = 0 To bm.Height - 1
+                If bm.GetPixel(x, y).ToArgb() = c.ToArgb() Then n += 1
+            Next
+        Next
+        Return n
+    End Function
+
+    <Fact>
+    Public Sub PreviewHasOnePagePerVisibleTest()
+        Dim f As frmMain = ShowTests(MakeTest("A", 0.5, 3, 2), MakeTest("B", 0.3, 3, 2), MakeTest("C", 0.2, 3, 2))
+        f.grd.Item("view", 1).Value = False
+        report_type = 1
+        ' The preview, as mnPreview opens it; activation gives the preview its document
+        Dim fg As New frmImpresora
+        fg.Show()
+        fg.GetType().GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fg, New Object() {EventArgs.Empty})
+        Assert.Same(fg.doc, fg.ppv.Document)
+        Dim zoom As Double = fg.ppv.Zoom
+        fg.cmdZoomMas.PerformClick()
+        Assert.Equal(zoom * 1.5, fg.ppv.Zoom, 3)
+        ' The pages the preview shows: A, then C, curves in the darker print colours
+        Dim pc As New Printing.PreviewPrintController()
+        fg.doc.PrintController = pc
+        fg.doc.Print()
+        Dim pages() As Printing.PreviewPageInfo = pc.GetPreviewPageInfo()
+        Assert.Equal(2, pages.Length)
+        Dim a As Color = ColorTranslator.FromOle(Int(colores(0, 0) / 2) And 8355711)
+        Dim c As Color = ColorTranslator.FromOle(Int(colores(2, 0) / 2) And 8355711)
+        Assert.True(Count(pages(0), a) > 0 And Count(pages(0), c) = 0)
+        Assert.True(Count(pages(1), c) > 0 And Count(pages(1), a) = 0)
+        Assert.False(imprimiendo)
+        ' Landscape: the orientation flips and the form closes to be reopened
+        Dim landscape As Short = apaisado
+        fg.cmdLandscape.PerformClick()
+        Assert.True(fg.reloadme)
+        Assert.Equal(1 - landscape, CInt(apaisado))
+        Assert.False(fg.Visible)
+        apaisado = landscape
+    End Sub
+End Class
