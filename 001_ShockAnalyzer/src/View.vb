@@ -92,7 +92,7 @@ Module View
 
     ''' <summary>
     ''' Reads test t (grid row row) into the per-sample arrays: user units, the delay (test_delay,
-    ''' s), spring compensation, the load cell sign, the laps (position rising through its centre)
+    ''' s), the load cell sign, the laps (position rising through its centre)
     ''' and the speed steps (the row's multi cell: laps per step, ";" apart). The part before the
     ''' first lap and after the last is hidden unless do_not_hide_ends; subtest_filter hides the
     ''' other steps.
@@ -117,14 +117,12 @@ Module View
             k = Math.Max(i - d, 0)
             vp(i) = ToUserUnits(t.channels(k, 4) - mid, UT.POS)
             vv(i) = ToUserUnits(t.channels(k, 3), UT.VEL)
-            f = t.channels(i, 5)
-            If comp_spring <> 0 Then f = f - (t.spring_offset + t.spring_slope * (t.channels(k, 4) - mid))
-            vf(i) = ToUserUnits(f, UT.FORCE) * IIf(invert_cell <> 0, -1, 1)
+            vf(i) = ToUserUnits(t.channels(i, 5), UT.FORCE) * IIf(invert_cell <> 0, -1, 1)
             vt(i) = t.channels(i, 6) - t.channels(0, 6)
             vtemp(i) = ToUserUnits(t.channels(i, 2), UT.TEMP)
         Next
         ' The spring line (force = offset + slope * position about the centre) across the stroke;
-        ' with compensation on it is taken off the force, so its line lies on zero.
+        ' with compensation on, the curves' force (channel 5) has it taken off, so it lies on zero.
         Dim sgn As Integer = IIf(invert_cell <> 0, -1, 1), half As Single = (pmax - pmin) / 2
         f = IIf(comp_spring <> 0, 0, 1)
         spring_a = New PointF(ToUserUnits(-half, UT.POS), sgn * f * ToUserUnits(t.spring_offset - t.spring_slope * half, UT.FORCE))

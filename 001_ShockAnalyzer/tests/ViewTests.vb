@@ -14,7 +14,7 @@ Friend Module ViewData
         Next
         n = CInt(total / DT) + 1
         ReDim t.channels(n, 8)
-        phase = 0
+        phase = -Math.PI * hz(0) * DT   ' laps start between two samples
         For i = 0 To n - 1
             time = i * DT
             Dim acc As Double = 0, h As Single = hz(hz.Length - 1)
@@ -168,6 +168,27 @@ Public Class ViewTests
         Application.DoEvents()
         Assert.Equal(f.graph.Width, f.graph.Image.Width)
         Reset_Zoom()
+    End Sub
+
+    <Fact>
+    Public Sub AverageDrawsTheMeanLap()
+        ' Laps at 2 Hz: the second 20 kg up, the third 20 kg down
+        Dim t As TestDoc = MakeTest("A", 0.5, 3, 2)
+        For i As Integer = 250 To 749
+            t.channels(i, 5) += IIf(i < 500, 20, -20)
+        Next
+        Dim f As frmMain = ShowTests(t)
+        f.optX_FP.PerformClick()
+        For Each avg As Boolean In New Boolean() {False, True}
+            f.chkAverage.Checked = avg
+            ' The cursor halfway up the stroke: 0.5 * 100 pi * cos(asin(x / 25)), and 20 more without averaging
+            Raise(f.graph, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, f.graph.Image.Width \ 2 + 12.5 * scaleX, 10, 0))
+            Dim lines() As String = f.txtLabel.Text.Split(New String() {vbCrLf}, StringSplitOptions.None)
+            Dim peak As Double = 50 * Math.PI * Math.Cos(Math.Asin(Val(lines(0).Substring(2)) / 25)) + IIf(avg, 0, 20)
+            Assert.InRange(Val(lines(1).Substring(2)), peak - 0.5, peak + 0.5)
+            Assert.InRange(Val(lines(2).Substring(2)), -peak - 0.5, -peak + 0.5)
+        Next
+        f.chkAverage.Checked = False
     End Sub
 
     <Fact>
