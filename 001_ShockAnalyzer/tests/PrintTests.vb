@@ -47,4 +47,26 @@ Public Class PrintTests
         Assert.False(fg.Visible)
         apaisado = landscape
     End Sub
+    ''' <summary>Jobs the PDF printer queue has had.</summary>
+    Private Shared Function Jobs() As Integer
+        Dim p As New Process()
+        p.StartInfo.FileName = "lpstat" : p.StartInfo.Arguments = "-W all -o PDF"
+        p.StartInfo.UseShellExecute = False : p.StartInfo.RedirectStandardOutput = True
+        p.Start()
+        Dim s As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit(5000)
+        Return s.Split(New Char() {vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
+    End Function
+
+    <Fact>
+    Public Sub PrintGoesToThePdfQueue()
+        Dim f As frmMain = ShowTests(MakeTest("A", 0.5, 3, 2))
+        Dim before As Integer = Jobs()
+        f.mnImprimir.PerformClick()
+        Dim limit As Date = Now.AddSeconds(10)
+        Do While Jobs() = before AndAlso Now < limit
+            Threading.Thread.Sleep(200)
+        Loop
+        Assert.Equal(before + 1, Jobs())
+    End Sub
 End Class
