@@ -338,13 +338,17 @@ Module View
             Next
         Else
             Dim p0, p As PointF
+            Dim pens(n_subs - 1, 1) As Pen
+            For s = 0 To n_subs - 1
+                pens(s, 0) = Pluma(row, s, 0) : pens(s, 1) = Pluma(row, s, 1)
+            Next
             For i = 0 To n - 1
                 If shown(i) Then
                     p = New PointF(ox + ValorX(i) * sx(sub_of(i)), oy - vf(i) * scale_cell)
                     If i > 0 AndAlso shown(i - 1) Then
-                        gr.DrawLine(Pluma(row, sub_of(i), 0), p0, p)
+                        gr.DrawLine(pens(sub_of(i), 0), p0, p)
                         If modo = 3 Or modo = 4 Then
-                            gr.DrawLine(Pluma(row, sub_of(i), 1), p0.X, oy - IIf(modo = 3, vp(i - 1), vv(i - 1)) * escala_pos, p.X, oy - IIf(modo = 3, vp(i), vv(i)) * escala_pos)
+                            gr.DrawLine(pens(sub_of(i), 1), p0.X, oy - IIf(modo = 3, vp(i - 1), vv(i - 1)) * escala_pos, p.X, oy - IIf(modo = 3, vp(i), vv(i)) * escala_pos)
                         End If
                     End If
                     If cursor Then cur_pts.Add(New PointF(ValorX(i), vf(i)))
