@@ -92,13 +92,12 @@ Module View
 
     ''' <summary>
     ''' Reads test t (grid row row) into the per-sample arrays: user units, the delay (test_delay,
-    ''' s), the load cell sign, the laps (position rising through its centre)
-    ''' and the speed steps (the row's multi cell: laps per step, ";" apart). The part before the
-    ''' first lap and after the last is hidden unless do_not_hide_ends; subtest_filter hides the
-    ''' other steps.
+    ''' s), the load cell sign, the laps and the speed steps (the row's multi cell: laps per step,
+    ''' ";" apart). The part before the first lap and after the last is hidden unless
+    ''' do_not_hide_ends; subtest_filter hides the other steps.
     ''' </summary>
     Private Sub Proceso(ByVal t As TestDoc, ByVal row As Integer)
-        Dim i, k, d As Integer, pmax, pmin, mid, dt, f As Single
+        Dim i, k, d As Integer, pmax, pmin, mid, dt As Single
         n = 0
         If t IsNot Nothing AndAlso t.channels IsNot Nothing Then n = Math.Min(t.counter, UBound(t.channels, 1) + 1)
         ReDim vp(n), vv(n), vf(n), vt(n), vtemp(n), sub_of(n), shown(n)
@@ -124,13 +123,19 @@ Module View
         ' The spring line (force = offset + slope * position about the centre) across the stroke;
         ' with compensation on, the curves' force (channel 5) has it taken off, so it lies on zero.
         Dim sgn As Integer = IIf(invert_cell <> 0, -1, 1), half As Single = (pmax - pmin) / 2
-        f = IIf(comp_spring <> 0, 0, 1)
+        Dim f As Single = IIf(comp_spring <> 0, 0, 1)
         spring_a = New PointF(ToUserUnits(-half, UT.POS), sgn * f * ToUserUnits(t.spring_offset - t.spring_slope * half, UT.FORCE))
         spring_b = New PointF(ToUserUnits(half, UT.POS), sgn * f * ToUserUnits(t.spring_offset + t.spring_slope * half, UT.FORCE))
-        Dim armed As Boolean
-        For i = 1 To n - 1
-            If t.channels(i, 4) < mid - (pmax - pmin) / 4 Then armed = True
-            If armed And t.channels(i - 1, 4) < mid And t.channels(i, 4) >= mid Then laps.Add(i) : armed = False
+        ' A lap starts at the bottom of the stroke: the lowest sample each time the position goes a
+        ' quarter stroke below its centre and comes back above it.
+        Dim armed As Boolean, lowest As Integer
+        For i = 0 To n - 1
+            If t.channels(i, 4) < mid - (pmax - pmin) / 4 Then
+                If Not armed OrElse t.channels(i, 4) < t.channels(lowest, 4) Then lowest = i
+                armed = True
+            ElseIf armed And t.channels(i, 4) >= mid Then
+                laps.Add(lowest) : armed = False
+            End If
         Next
         Dim multi As String = frmMain.DefInstance.grd.Item("multi", row).Value & ""
         Dim per_step As New System.Collections.Generic.List(Of Integer)

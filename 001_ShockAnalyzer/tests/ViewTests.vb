@@ -14,7 +14,7 @@ Friend Module ViewData
         Next
         n = CInt(total / DT) + 1
         ReDim t.channels(n, 8)
-        phase = -Math.PI * hz(0) * DT   ' laps start between two samples
+        phase = -Math.PI * hz(0) * DT   ' the stroke's ends fall on samples
         For i = 0 To n - 1
             time = i * DT
             Dim acc As Double = 0, h As Single = hz(hz.Length - 1)
@@ -172,10 +172,11 @@ Public Class ViewTests
 
     <Fact>
     Public Sub AverageDrawsTheMeanLap()
-        ' Laps at 2 Hz: the second 20 kg up, the third 20 kg down
+        ' Laps at 2 Hz from the bottom of the stroke (samples 187, 437, 687): the first drawn one
+        ' 20 kg up, the second 20 kg down
         Dim t As TestDoc = MakeTest("A", 0.5, 3, 2)
-        For i As Integer = 250 To 749
-            t.channels(i, 5) += IIf(i < 500, 20, -20)
+        For i As Integer = 187 To 686
+            t.channels(i, 5) += IIf(i < 437, 20, -20)
         Next
         Dim f As frmMain = ShowTests(t)
         f.optX_FP.PerformClick()
