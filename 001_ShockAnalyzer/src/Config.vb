@@ -303,6 +303,26 @@ Module Config
         f.mnRecent.Enabled = (i > 0)
     End Sub
 
+    ''' <summary>
+    ''' Puts path first in the stored recent files list that LoadRecentFiles shows, without
+    ''' repeats and at most 8 of them; an empty entry ends the list.
+    ''' </summary>
+    Public Sub AddRecentFile(ByVal path As String)
+        Dim lista As New Collection
+        Dim i As Integer, s As String
+        lista.Add(path)
+        Do
+            s = GetSetting("ShockAnalyzer21", "recent", "file" & i, "")
+            If s = "" Then Exit Do
+            If s <> path And lista.Count < 8 Then lista.Add(s)
+            i = i + 1
+        Loop
+        For i = 1 To lista.Count
+            SaveSetting("ShockAnalyzer21", "recent", "file" & (i - 1), lista.Item(i))
+        Next
+        SaveSetting("ShockAnalyzer21", "recent", "file" & lista.Count, "")
+    End Sub
+
     ''' <summary>Leaves the file name in file and its folder (with the separator) in path.</summary>
     Public Sub split_path_file(ByRef file As String, ByRef path As String)
         Dim i As Integer = Math.Max(InStrRev(file, "\"), InStrRev(file, "/"))
@@ -328,7 +348,7 @@ Module Config
             If cdlg.ShowDialog() <> DialogResult.OK Then Return False
             default_folder = cdlg.SelectedPath
         End If
-        If Right(default_folder, 1) <> "\" And Right(default_folder, 1) <> "/" Then default_folder = default_folder & "\"
+        If Right(default_folder, 1) <> "\" And Right(default_folder, 1) <> "/" Then default_folder = default_folder & System.IO.Path.DirectorySeparatorChar
         Try
             System.IO.Directory.CreateDirectory(default_folder)
         Catch ex As Exception

@@ -31,3 +31,56 @@ Friend Module TestEnv
         Return f
     End Function
 End Module
+
+''' <summary>Mono's modal dialogs, driven from a timer while they show.</summary>
+Friend Module Dialogs
+    ''' <summary>
+    ''' Runs action on the first visible form whose type is named typeName (Mono's "MessageBoxForm"
+    ''' and "DialogForm" of the file dialogs, or a form of the program) once it shows, from a modal
+    ''' loop too, then stops; returns a flag that is set when it ran.
+    ''' </summary>
+    Public Function WhenShown(typeName As String, action As Action(Of Form)) As Func(Of Boolean)
+        Dim done As Boolean
+        Dim tmr As New System.Windows.Forms.Timer()
+        tmr.Interval = 50
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms
+                                     If f.GetType().Name = typeName AndAlso f.Visible Then
+                                         tmr.Stop()
+                                         done = True
+                                         action(f)
+                                         Exit For
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Return Function() done
+    End Function
+
+    ''' <summary>Presses the message box's button with this text and hands back its message.</summary>
+    Public Function Answer(button As String) As Func(Of String)
+        Dim text As String = Nothing
+        WhenShown("MessageBoxForm", Sub(f)
+                                        text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+                                        Find(Of Button)(f, Function(b) b.Text.Replace("&", "") = button).PerformClick()
+                                    End Sub)
+        Return Function() text
+    End Function
+
+    ''' <summary>Types path as the file name in the file dialog that shows next and accepts it.</summary>
+    Public Sub ChooseFile(path As String)
+        WhenShown("DialogForm", Sub(f)
+                                    Find(Of ComboBox)(f, Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                                    Find(Of Button)(f, Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
+                                End Sub)
+    End Sub
+
+    Public Function Find(Of T As Control)(parent As Control, test As Func(Of T, Boolean)) As T
+        For Each c As Control In parent.Controls
+            If TypeOf c Is T AndAlso test(DirectCast(c, T)) Then Return DirectCast(c, T)
+            Dim found As T = Find(Of T)(c, test)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+End Module

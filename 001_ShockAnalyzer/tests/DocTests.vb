@@ -1,0 +1,323 @@
+''' <summary>Part 001's tests: open, save, grid, exports, filters and spring data.</summary>
+Public Class DocTests
+
+    ''' <summary>
+    ''' Runs before the test methods, whose compiling already builds modulo's comms, which takes
+    ''' the current folder as the one holding its ports.
+    ''' </summary>
+    Shared Sub New()
+        Directory.SetCurrentDirectory(DataFolder)
+    End Sub
+
+    ''' <summary>The main window with no tests open, and autosave on or off.</summary>
+    Private Shared Function Main(Optional autosaveOn As Boolean = True) As frmMain
+        cTests.Clear() : total_tests = 0 : current_test = -1 : at = Nothing
+        Dim f As frmMain = StartMain()
+        autosave = If(autosaveOn, 1, 0)
+        comp_spring = 0
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' Saves with the program's own code a test of three speed steps (multi "2;2;2": two laps each
+    ''' at 1, 2 and 3 Hz, sampled every 2 ms): position 50 - 40 cos (mm), force 0.1 kg per mm/s plus
+    ''' a spring of 5 kg + 0.2 kg/mm from the centre, temperature 25 ºC rising 1 ºC/s. Returns its path.
+    ''' </summary>
+    Private Shared Function SaveSample(name As String, Optional spikes As Integer() = Nothing) As String
+        Dim t As New TestDoc
+        Dim fase, hz, v As Double
+        t.name = name : t.multi = "2;2;2" : t.counter = 1834
+        ReDim t.channels(CInt(t.counter), 6)
+        For n As Integer = 0 To CInt(t.counter) - 1
+            hz = If(n < 1000, 1, If(n < 1500, 2, 3))
+            v = 40 * 2 * Math.PI * hz * Math.Sin(fase)
+            t.channels(n, 0) = CSng(60 * hz)
+            t.channels(n, 4) = CSng(50 - 40 * Math.Cos(fase))
+            t.channels(n, 3) = CSng(v)
+            t.channels(n, 1) = CSng(0.1 * v + 5 + 0.2 * (t.channels(n, 4) - 50))
+            t.channels(n, 5) = t.channels(n, 1)
+            t.channels(n, 2) = CSng(25 + n * 0.002)
+            t.channels(n, 6) = CSng(n * 0.002)
+            fase += 2 * Math.PI * hz * 0.002
+        Next
+        If spikes IsNot Nothing Then
+            For Each n As Integer In spikes
+                t.channels(n, 1) = 900 : t.channels(n, 5) = 900
+            Next
+        End If
+        doc_AddTest(t)
+        t.SaveTestFile()
+        RemoveAll()
+        Return t.filename
+    End Function
+
+    Private Shared Function Cell(f As frmMain, row As Integer, column As String) As String
+        Return CStr(f.grd.Item(column, row).Value)
+    End Function
+
+    ''' <summary>Types value in the cell of row 0 and leaves the cell.</summary>
+    Private Shared Sub Edit(f As frmMain, column As String, value As String)
+        f.grd.Columns(column).Visible = True
+        f.grd.CurrentCell = f.grd.Item(column, 0)
+        f.grd.BeginEdit(True)
+        ' Mono's grid takes neither the editor's text nor the dirty mark given from code
+        f.grd.EditingControl.Text = value
+        f.grd.CurrentCell.Value = value
+        f.grd.CurrentCell = f.grd.Item("date", 0)
+    End Sub
+
+    Private Shared Sub Key(f As frmMain, k As Keys)
+        f.GetType().GetMethod("frmMain_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, New KeyEventArgs(k)})
+    End Sub
+
+    Private Shared ReadOnly GridColumns As String() = {"name", "comments", "Vmax", "Vmin", "Ften", "Fcom", "Tmax", "date", "Time",
+        "length", "channels", "multi", "target_speeds", "spring_offset", "spring_slope", "Lmax", "Lmin", "center", "filters", "processed"}
+
+    <Fact>
+    Public Sub OpensFromToolbarAndRecentFiles()
+        Dim f As frmMain = Main()
+        Dim a As String = SaveSample("open_a"), b As String = SaveSample("open_b")
+        ChooseFile("""open_a.shkx"" ""open_b.shkx""")
+        f.cmdMenu_1.PerformClick()
+        Assert.Equal(2, f.grd.Rows.Count)
+        Assert.Equal(2, f.pgb.Value)
+        Assert.Equal("open_b", Cell(f, 1, "name"))
+        Assert.Same(at, cTests.Item(2))
+        ' Three speed steps of two laps each, peaks in mm/s
+        Assert.Equal(3, at.number_of_subtests)
+        Dim vmax As String() = Cell(f, 1, "Vmax").Split(";"c)
+        Assert.Equal(3, vmax.Length)
+        Assert.InRange(Val(vmax(0)), 245, 252)
+        Assert.InRange(Val(vmax(2)), 740, 754)
+        Assert.InRange(Val(Cell(f, 1, "Tmax")), 28.5, 28.7)
+        Assert.Equal("1834", Cell(f, 1, "length"))
+        Assert.Equal("50;100;200;300", Cell(f, 1, "target_speeds"))
+        ' The recent files menu lists both, last opened first, each item carrying its path
+        Assert.Equal(b, f.mnRecent.MenuItems(0).Tag)
+        Assert.Equal(a, f.mnRecent.MenuItems(1).Tag)
+
+        f.mnNuevo.PerformClick()
+        Assert.Equal(0, f.grd.Rows.Count)
+        f.mnRecent.MenuItems(1).PerformClick()
+        Assert.Equal(1, f.grd.Rows.Count)
+        Assert.Equal("open_a", Cell(f, 0, "name"))
+        Assert.Equal(a, f.mnRecent.MenuItems(0).Tag)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsAndReloadGiveTheSameRow()
+        Dim f As frmMain = Main()
+        doc_LoadTest(SaveSample("saveas"))
+        Dim samples(,) As Single = at.channels
+        Dim before As String() = Array.ConvertAll(GridColumns, Function(c) Cell(f, 0, c))
+        Dim target As String = Path.Combine(CurDir(), "copy.shkx")
+        ChooseFile(target)
+        f.cmdMenu_2.PerformClick()
+        Assert.Equal("copy", Cell(f, 0, "name"))
+        Assert.Equal(target, Cell(f, 0, "filename"))
+        Assert.True(File.Exists(Path.Combine(CurDir(), "saveas.shkx")))
+
+        f.mnNuevo.PerformClick()
+        doc_LoadTest(target)
+        before(0) = "copy"
+        Assert.Equal(before, Array.ConvertAll(GridColumns, Function(c) Cell(f, 0, c)))
+        For c As Integer = 0 To 6
+            Assert.Equal(samples(1500, c), at.channels(1500, c))
+        Next
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EditingTheNameRenamesTheFile()
+        Dim f As frmMain = Main()
+        Dim old As String = SaveSample("before")
+        doc_LoadTest(old)
+        Edit(f, "name", "after")
+        Assert.Equal("after", at.name)
+        Assert.False(File.Exists(old))
+        Assert.True(File.Exists(Path.Combine(CurDir(), "after.shkx")))
+        Assert.Equal(Path.Combine(CurDir(), "after.shkx"), Cell(f, 0, "filename"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CommentsMarkTheTestAndNewAsksToSaveIt()
+        Dim f As frmMain = Main(autosaveOn:=False)
+        Dim file1 As String = SaveSample("noted")
+        doc_LoadTest(file1)
+        WhenShown("frmComments", Sub(d)
+                                     CType(d, frmComments).txtComments.Text = "soft" & vbLf & "rebound"
+                                     CType(d, frmComments).cmdAceptar.PerformClick()
+                                 End Sub)
+        f.grd.CurrentCell = f.grd.Item("comments", 0)
+        f.GetType().GetMethod("grd_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f,
+            {f.grd, New DataGridViewCellEventArgs(f.grd.Columns("comments").Index, 0)})
+        Assert.Equal("soft|rebound", Cell(f, 0, "comments"))
+        Assert.Equal("*", Cell(f, 0, "changed"))
+        Dim question As Func(Of String) = Answer("Yes")
+        f.cmdMenu_0.PerformClick()
+        Assert.Contains("noted", question())
+        Assert.Equal(0, f.grd.Rows.Count)
+        Assert.Contains("comments=soft|rebound", File.ReadAllText(file1))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RemoveAndDeleteTakeTheRowAndDeleteTheFile()
+        Dim f As frmMain = Main()
+        Dim a As String = SaveSample("keep"), b As String = SaveSample("gone"), c As String = SaveSample("third")
+        doc_LoadGroup({a, b, c})
+        f.grd.CurrentCell = f.grd.Item("name", 2)
+        f.pmRemove.PerformClick()
+        Assert.Equal(2, total_tests)
+        Assert.True(File.Exists(c))
+        f.grd.CurrentCell = f.grd.Item("name", 1)
+        Dim question As Func(Of String) = Answer("Yes")
+        f.GetType().GetMethod("grd_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.grd, New KeyEventArgs(Keys.Delete)})
+        Assert.Contains("gone", question())
+        Assert.False(File.Exists(b))
+        Assert.Equal(1, cTests.Count)
+        Assert.Equal("keep", Cell(f, 0, "name"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GridFollowsNewUnits()
+        Dim f As frmMain = Main()
+        doc_LoadTest(SaveSample("units"))
+        Dim kg As Double = Val(Cell(f, 0, "Ften").Split(";"c)(1))
+        Dim mm As Double = Val(Cell(f, 0, "Lmax"))
+        unitsForce = 0 : unitsVel = 0
+        Try
+            ConstantesEscalas()
+            f.LoadGrid()
+            at.UpdateGrid()
+            Assert.Equal("Fcom", f.grd.Columns("Fcom").Name)
+            Assert.EndsWith("(N)", f.grd.Columns("Ften").HeaderText)
+            Assert.InRange(Val(Cell(f, 0, "Ften").Split(";"c)(1)), kg * 9.8 - 1, kg * 9.8 + 1)
+            Assert.InRange(Val(Cell(f, 0, "Lmax")), mm / 1000 - 0.001, mm / 1000 + 0.001)
+        Finally
+            unitsForce = 1 : unitsVel = 1
+            ConstantesEscalas()
+        End Try
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExportsHoldTheTestsNumbersAndImportReadsThemBack()
+        Dim f As frmMain = Main()
+        doc_LoadGroup({SaveSample("exp_a"), SaveSample("exp_b")})
+        Dim csv As String = Path.Combine(CurDir(), "exp.csv")
+        ChooseFile(csv)
+        Dim done As Func(Of String) = Answer("OK")
+        f.mnExportTestExcel.PerformClick()
+        Assert.Contains(csv, done())
+        Dim lines As String() = File.ReadAllLines(csv)
+        Dim first As Integer = Array.FindIndex(lines, Function(l) l.StartsWith("TIME"))
+        Assert.Equal(CInt(at.counter), lines.Length - first - 1)
+        Dim row As String() = lines(first + 1 + 700).Split(";"c)
+        Assert.InRange(Val(row(1)), at.channels(700, 4) - 0.001, at.channels(700, 4) + 0.001)
+        Assert.InRange(Val(row(3)), at.channels(700, 1) - 0.001, at.channels(700, 1) + 0.001)
+
+        ' All tests, to the default folder
+        default_folder = Path.Combine(CurDir(), "exports")
+        done = Answer("OK")
+        f.mnExportAllExcel.PerformClick()
+        Assert.Contains("exports", done())
+        Assert.True(File.Exists(Path.Combine(CurDir(), "exports", "exp_a.csv")))
+        Assert.True(File.Exists(Path.Combine(CurDir(), "exports", "exp_b.csv")))
+
+        ' Forces at the target speeds, between the peaks of the speed steps
+        Dim txt As String = Path.Combine(CurDir(), "speeds.txt")
+        ChooseFile(txt)
+        done = Answer("OK")
+        f.mnExportSpeed.PerformClick()
+        Assert.Equal("Export Speed OK", done())
+        Dim report As String() = File.ReadAllLines(txt)
+        Assert.Equal("SPEED" & vbTab & "FORCE", report(0))
+        Assert.Equal("300", report(5).Split(vbTab(0))(0))
+        Dim ften As String() = Cell(f, 1, "Ften").Split(";"c)
+        Assert.InRange(Val(report(5).Split(vbTab(0))(1)), Val(ften(0)), Val(ften(1)))
+
+        ' The exported CSV comes back as a new test with the same values
+        at.ImportTest(csv)
+        Assert.Equal(3, total_tests)
+        For Each c As String In {"Vmax", "Vmin", "Ften", "Fcom", "Tmax", "Time", "length", "multi", "Lmax", "Lmin"}
+            Assert.Equal(Cell(f, 1, c), Cell(f, 2, c))
+        Next
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GlitchFilterReplacesTheSpikesAndSaysHowMany()
+        Dim f As frmMain = Main()
+        doc_LoadTest(SaveSample("spiky", {300, 800, 1200}))
+        Dim before(,) As Single = CType(at.channels.Clone(), Single(,))
+        Dim said As Func(Of String) = Answer("OK")
+        f.mnGlitchFilter.PerformClick()
+        Dim changes As Integer = 0
+        For n As Integer = 0 To CInt(at.counter) - 1
+            For c As Integer = 0 To 6
+                If at.channels(n, c) <> before(n, c) Then changes += 1
+            Next
+        Next
+        For Each n As Integer In {300, 800, 1200}
+            Assert.InRange(at.channels(n, 5), -200, 200)
+            Assert.InRange(at.channels(n, 1), -200, 200)
+        Next
+        Assert.Contains(changes & " samples", said())
+        Assert.Equal(CStr(at.MaxPosT), Cell(f, 0, "Lmax"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SpeedFilterAndReprocessKeys()
+        Dim f As frmMain = Main()
+        doc_LoadTest(SaveSample("keys"))
+        Dim vmax As String = Cell(f, 0, "Vmax")
+        at.channels(400, 3) = 5000
+        Key(f, Keys.F7)
+        Assert.InRange(at.channels(400, 3), 0, 1500)
+        Assert.Contains("speed(4) speed(4)", at.filters)
+        ' Ctrl+F9 derives the speed again from the position and fills the max/min cells
+        For n As Integer = 0 To CInt(at.counter) - 1
+            at.channels(n, 3) = 0
+        Next
+        Key(f, Keys.F9 Or Keys.Control)
+        Assert.Equal(vmax, Cell(f, 0, "Vmax"))
+        Assert.Equal("speed(4)", Cell(f, 0, "filters"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SpringDataPerTestAndCompensation()
+        Dim f As frmMain = Main()
+        doc_LoadTest(SaveSample("spring"))
+        Dim raw As String = Cell(f, 0, "Ften")
+        latest_spring_offset = 5 : latest_spring_slope = 0.2
+        f.grd.CurrentCell = f.grd.Item("spring_offset", 0)
+        current_test = 0
+        f.pmSpring.PerformClick()
+        Assert.Equal(0.2!, at.spring_slope)
+        Assert.Equal(" 5", Cell(f, 0, "spring_offset"))
+
+        ' Checked: each test's own spring line comes off the force
+        f.chkCompensate.CheckState = CheckState.Checked
+        Assert.InRange(Val(Cell(f, 0, "Ften").Split(";"c)(0)), 24.5, 25.5)
+        f.chkCompensate.CheckState = CheckState.Unchecked
+        Assert.Equal(raw, Cell(f, 0, "Ften"))
+        ' Indeterminate (a stored state 2): the line is fitted to the test itself
+        at.spring_offset = 0 : at.spring_slope = 0
+        f.chkCompensate.CheckState = CheckState.Indeterminate
+        Assert.InRange(at.spring_slope, 0.19, 0.21)
+        Assert.InRange(at.spring_offset, 4.8, 5.2)
+        Assert.InRange(Val(Cell(f, 0, "Ften").Split(";"c)(0)), 24.5, 25.5)
+        f.chkCompensate.CheckState = CheckState.Unchecked
+
+        ' A typed spring constant reaches the test
+        Edit(f, "spring_slope", "0.5")
+        Assert.Equal(0.5!, at.spring_slope)
+        f.Close()
+    End Sub
+End Class
