@@ -147,19 +147,22 @@ Public Class DocTests
         Dim file1 As String = SaveSample("noted")
         doc_LoadTest(file1)
         WhenShown("frmComments", Sub(d)
-                                     CType(d, frmComments).txtComments.Text = "soft" & vbLf & "rebound"
+                                     CType(d, frmComments).txtComments.Text = "soft #2" & vbLf & "rebound"
                                      CType(d, frmComments).cmdAceptar.PerformClick()
                                  End Sub)
         f.grd.CurrentCell = f.grd.Item("comments", 0)
         f.GetType().GetMethod("grd_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f,
             {f.grd, New DataGridViewCellEventArgs(f.grd.Columns("comments").Index, 0)})
-        Assert.Equal("soft|rebound", Cell(f, 0, "comments"))
+        Assert.Equal("soft #2|rebound", Cell(f, 0, "comments"))
         Assert.Equal("*", Cell(f, 0, "changed"))
         Dim question As Func(Of String) = Answer("Yes")
         f.cmdMenu_0.PerformClick()
         Assert.Contains("noted", question())
         Assert.Equal(0, f.grd.Rows.Count)
-        Assert.Contains("comments=soft|rebound", File.ReadAllText(file1))
+        ' A "#" inside the comment line does not end the file's header
+        doc_LoadTest(file1)
+        Assert.Equal("soft #2|rebound", Cell(f, 0, "comments"))
+        Assert.Equal("2;2;2", Cell(f, 0, "multi"))
         f.Close()
     End Sub
 
