@@ -13,6 +13,7 @@ Public Class DocTests
     Private Shared Function Main(Optional autosaveOn As Boolean = True) As frmMain
         cTests.Clear() : total_tests = 0 : current_test = -1 : at = Nothing
         Dim f As frmMain = StartMain()
+        CloseForgottenDialogs()
         autosave = If(autosaveOn, 1, 0)
         comp_spring = 0
         Return f

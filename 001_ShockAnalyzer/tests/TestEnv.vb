@@ -75,6 +75,27 @@ Friend Module Dialogs
                                 End Sub)
     End Sub
 
+    Private watchdog As System.Windows.Forms.Timer
+
+    ''' <summary>
+    ''' From now on closes any modal window left open for 10 s, so that a test meeting a dialog it
+    ''' does not expect fails instead of waiting for ever.
+    ''' </summary>
+    Public Sub CloseForgottenDialogs()
+        If watchdog IsNot Nothing Then Exit Sub
+        Dim seen As New System.Collections.Generic.Dictionary(Of Form, Date)
+        watchdog = New System.Windows.Forms.Timer()
+        watchdog.Interval = 1000
+        AddHandler watchdog.Tick, Sub()
+                                      For Each f As Form In Application.OpenForms
+                                          If Not f.Modal OrElse Not f.Visible Then Continue For
+                                          If Not seen.ContainsKey(f) Then seen(f) = Now
+                                          If Now > seen(f).AddSeconds(10) Then f.Close() : Exit For
+                                      Next
+                                  End Sub
+        watchdog.Start()
+    End Sub
+
     Public Function Find(Of T As Control)(parent As Control, test As Func(Of T, Boolean)) As T
         For Each c As Control In parent.Controls
             If TypeOf c Is T AndAlso test(DirectCast(c, T)) Then Return DirectCast(c, T)
