@@ -276,10 +276,10 @@ Partial Friend Class frmMain
 
             On Error GoTo 0
             ret_str = .FileName
-            ' Strips everything up to the last backslash, then a .shk extension in any case:
+            ' Strips everything up to the last folder separator (a backslash on Windows), then a .shk extension in any case:
             ' "C:\data\test1.SHK" becomes "test1".
-            Do While InStr(ret_str, "\")
-                i = InStr(ret_str, "\")
+            Do While InStr(ret_str, IO.Path.DirectorySeparatorChar)
+                i = InStr(ret_str, IO.Path.DirectorySeparatorChar)
                 ret_str = Mid(ret_str, i + 1)
             Loop
             If LCase(Mid(ret_str, Len(ret_str) - 3, 4)) = ".shk" Then

@@ -1,0 +1,108 @@
+Imports System.Reflection
+
+''' <summary>
+''' Tests made and handled through the program's own code: a run ended by its end-of-test routine
+''' (FinalEnsayo, which saves it when autosave is on), and answers to its modal dialogs.
+''' </summary>
+Friend Module Recorded
+    ''' <summary>Calls a private routine of the form by name.</summary>
+    Public Function Priv(o As Object, name As String, ParamArray args() As Object) As Object
+        Return o.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(o, args)
+    End Function
+
+    ''' <summary>
+    ''' Records a test as a run fills it: one sample per tooth (the wheel's gap tooth takes two
+    ''' periods) at each crank speed in rpm for loops turns, force 0.5 Kg per mm/s of shock speed
+    ''' plus a spring, temperature rising 1 degree a turn; then ends the run.
+    ''' </summary>
+    Public Sub Record(f As frmMain, name As String, rpm() As Integer, Optional loops As Integer = 3)
+        test_stroke = 50 : test_angle = 0 : test_conrod = gear_conrod : test_teeth = gear_teeth
+        test_direction = direction
+        multi_test = If(rpm.Length > 1, String.Join(";", Array.ConvertAll(rpm, Function(r) CStr(loops))), "")
+        Priv(f, "añadirEnsayo", name)
+        Dim teeth As Integer = gear_teeth, n As Integer = 0, p As Double
+        inc_ang = 2 * Math.PI / teeth
+        For Each r As Integer In rpm
+            Dim T As Double = 60.0 / r / teeth
+            For turn As Integer = 1 To loops
+                For k As Integer = 0 To teeth - 2
+                    Dim a As Double = AnguloInicial() + k * inc_ang
+                    Dim v As Double = (CalcularPosicion(a - inc_ang, p) - CalcularPosicion(a, p)) / T
+                    CalcularPosicion(a, p)
+                    canal(n, 0) = CSng(If(k = 0, 2 * T, T))
+                    canal(n, 1) = CSng(0.5 * v + 0.2 * p + 3)
+                    canal(n, 2) = 30 + n \ teeth
+                    n += 1
+                Next
+            Next
+        Next
+        contador = n
+        Priv(f, "FinalEnsayo")
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Runs action on the first visible form other than the main window (a dialog).</summary>
+    Public Sub WhenDialog(action As Action(Of Form))
+        Dim tmr As New System.Windows.Forms.Timer()
+        tmr.Interval = 50
+        AddHandler tmr.Tick, Sub()
+                                 For Each d As Form In Application.OpenForms
+                                     If Not TypeOf d Is frmMain AndAlso d.Visible Then
+                                         tmr.Stop()
+                                         action(d)
+                                         Exit For
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>Clicks the button with this text on the next dialog (a message box).</summary>
+    Public Sub Answer(button As String)
+        WhenDialog(Sub(d)
+                       For Each b As Button In Buttons(d)
+                           If b.Text = button Then b.PerformClick() : Exit For
+                       Next
+                   End Sub)
+    End Sub
+
+    ''' <summary>Types text in the file name box of the next file dialog and accepts it.</summary>
+    Public Sub ChooseFile(text As String)
+        WhenDialog(Sub(d)
+                       For Each c As Control In d.Controls
+                           If TypeOf c Is ComboBox AndAlso DirectCast(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = text
+                       Next
+                       d.AcceptButton.PerformClick()
+                   End Sub)
+    End Sub
+
+    Private Function Buttons(c As Control) As Collections.Generic.List(Of Button)
+        Dim l As New Collections.Generic.List(Of Button)
+        For Each x As Control In c.Controls
+            If TypeOf x Is Button Then l.Add(DirectCast(x, Button))
+            l.AddRange(Buttons(x))
+        Next
+        Return l
+    End Function
+
+    ''' <summary>The main window's curves as drawn now (pixels of its picture).</summary>
+    Public Function Pixels(f As frmMain) As Byte()
+        Using ms As New MemoryStream()
+            f.curva.Image.Save(ms, Imaging.ImageFormat.Bmp)
+            Return ms.ToArray()
+        End Using
+    End Function
+
+    ''' <summary>Values of a grid row, by column name.</summary>
+    Public Function RowValues(f As frmMain, row As Integer) As String
+        Dim s As String = ""
+        For Each c As DataGridViewColumn In f.grd.Columns
+            s &= c.Name & "=" & CStr(f.grd.Rows(row).Cells(c.Index).Value) & vbLf
+        Next
+        Return s
+    End Function
+
+    Public Function Saved(name As String) As String
+        Return Path.Combine(DataFolder, "saved", name)
+    End Function
+End Module
