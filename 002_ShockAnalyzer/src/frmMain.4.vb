@@ -245,6 +245,7 @@ Partial Friend Class frmMain
 
         ' The name is relative, so it resolves against the current directory; any Kill error is
         ' ignored and the test is still removed from the list below.
+        num_ensayo = CShort(grd.CurrentRow.Index)
         Kill(grd.Item("name", num_ensayo).Value & ".shk")
 
         On Error GoTo 0

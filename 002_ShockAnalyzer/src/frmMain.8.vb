@@ -604,7 +604,7 @@ e1:
         End If
     End Sub
 
-    Private Sub grd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub grd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grd.KeyDown
         Dim KeyCode As Keys = e.KeyCode
         Select Case KeyCode
             Case Keys.Delete
@@ -742,6 +742,8 @@ e1:
     Private Sub grd_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellEnter
         If cargando Then Exit Sub
         If e.ColumnIndex < 0 Then Exit Sub
+        ' The name a test had on entering its name cell is the file a rename replaces.
+        nombre_antiguo = IIf(grd.Columns(e.ColumnIndex).Name = "name", grd.Item(e.ColumnIndex, e.RowIndex).Value, "")
         ' Comment cells keep cambios, since their dialog sets it.
         If grd.Columns(e.ColumnIndex).Name = "coment" Then Exit Sub
         cambios = False
@@ -758,7 +760,8 @@ e1:
         End If
     End Sub
 
-    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated
+    ' Mono raises CellValidated before an edit is committed (CellValueChanged), CellEndEdit after it.
+    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated, grd.CellEndEdit
         If cargando Then Exit Sub
 
         redibujar()
@@ -766,6 +769,7 @@ e1:
         If cambios Then
             ' Marks the row with "*" and saves at once when autosave is on.
             grd.Item("changed", e.RowIndex).Value = "*"
+            num_ensayo = e.RowIndex
             If autosave Then
                 GuardarEnsayo()
             End If

@@ -66,12 +66,23 @@ Friend Module Recorded
                    End Sub)
     End Sub
 
-    ''' <summary>Types text in the file name box of the next file dialog and accepts it.</summary>
-    Public Sub ChooseFile(text As String)
+    ''' <summary>
+    ''' Types a path in the file name box of the next file dialog and accepts it; for several files
+    ''' it goes to their folder first and then types their names in quotes.
+    ''' </summary>
+    Public Sub ChooseFile(ParamArray paths() As String)
         WhenDialog(Sub(d)
+                       Dim box As Control = Nothing
                        For Each c As Control In d.Controls
-                           If TypeOf c Is ComboBox AndAlso DirectCast(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = text
+                           If TypeOf c Is ComboBox AndAlso DirectCast(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then box = c
                        Next
+                       If paths.Length > 1 Then
+                           box.Text = Path.GetDirectoryName(paths(0))
+                           d.AcceptButton.PerformClick()
+                           box.Text = """" & String.Join(""" """, Array.ConvertAll(paths, AddressOf Path.GetFileName)) & """"
+                       Else
+                           box.Text = paths(0)
+                       End If
                        d.AcceptButton.PerformClick()
                    End Sub)
     End Sub

@@ -25,6 +25,8 @@ Friend Module TestEnv
     ''' <summary>Shows the main window as the program starts it (frmMain_Load) from the data folder.</summary>
     Public Function StartMain() As frmMain
         Directory.SetCurrentDirectory(DataFolder)
+        ' The port stand-in finds its ports in the folder it was made in
+        modulo.com = New comms()
         SaveSetting("ShockAnalyzer", "main", "path", Path.Combine(DataFolder, "saved"))
         SaveSetting("ShockAnalyzer", "main", "commport", "9")
         frmMain.DefInstance = Nothing
