@@ -191,8 +191,9 @@ Partial Friend Class frmMain
         v_velocidadvp = modo
         v_selected = Average
         v_changed = ajustar
-        ' The redraw runs with Average and ajustar forced on. The caller's settings are restored
-        ' once the per-tooth arrays have been read.
+        ' The redraw runs in the force-speed view with Average and ajustar forced on. The caller's
+        ' settings are restored once the per-tooth arrays have been read.
+        modo = 2
         Average = True
         ajustar = True
         RedibujarGraficas(Nothing, Nothing, False, CShort(num_ensayo))

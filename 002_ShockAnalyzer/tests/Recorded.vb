@@ -41,15 +41,17 @@ Friend Module Recorded
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Runs action on the first visible form other than the main window (a dialog).</summary>
-    Public Sub WhenDialog(action As Action(Of Form))
+    ''' <summary>
+    ''' Runs action on the first visible form other than the main window (a dialog) that it
+    ''' takes (returns True for).
+    ''' </summary>
+    Public Sub WhenDialog(action As Func(Of Form, Boolean))
         Dim tmr As New System.Windows.Forms.Timer()
         tmr.Interval = 50
         AddHandler tmr.Tick, Sub()
                                  For Each d As Form In Application.OpenForms
-                                     If Not TypeOf d Is frmMain AndAlso d.Visible Then
+                                     If Not TypeOf d Is frmMain AndAlso d.Visible AndAlso action(d) Then
                                          tmr.Stop()
-                                         action(d)
                                          Exit For
                                      End If
                                  Next
@@ -57,13 +59,14 @@ Friend Module Recorded
         tmr.Start()
     End Sub
 
-    ''' <summary>Clicks the button with this text on the next dialog (a message box).</summary>
+    ''' <summary>Clicks the button with this text on the next dialog that has one (a message box).</summary>
     Public Sub Answer(button As String)
-        WhenDialog(Sub(d)
+        WhenDialog(Function(d)
                        For Each b As Button In Buttons(d)
-                           If b.Text = button Then b.PerformClick() : Exit For
+                           If b.Text = button Then b.PerformClick() : Return True
                        Next
-                   End Sub)
+                       Return False
+                   End Function)
     End Sub
 
     ''' <summary>
@@ -71,7 +74,8 @@ Friend Module Recorded
     ''' it goes to their folder first and then types their names in quotes.
     ''' </summary>
     Public Sub ChooseFile(ParamArray paths() As String)
-        WhenDialog(Sub(d)
+        WhenDialog(Function(d)
+                       If d.GetType().Name <> "DialogForm" Then Return False
                        Dim box As Control = Nothing
                        For Each c As Control In d.Controls
                            If TypeOf c Is ComboBox AndAlso DirectCast(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then box = c
@@ -84,7 +88,8 @@ Friend Module Recorded
                            box.Text = paths(0)
                        End If
                        d.AcceptButton.PerformClick()
-                   End Sub)
+                       Return True
+                   End Function)
     End Sub
 
     Private Function Buttons(c As Control) As Collections.Generic.List(Of Button)

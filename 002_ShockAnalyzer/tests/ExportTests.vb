@@ -1,0 +1,47 @@
+''' <summary>Export Excel (CSV of the selected test) and Export Speed (forces at the target speeds).</summary>
+Public Class ExportTests
+
+    <Fact>
+    Public Sub ExportExcelHoldsEverySampleOfTheSelectedTest()
+        Dim f As frmMain = StartMain()
+        Record(f, "CSV", {120}, 2)
+        ChooseFile(Saved("CSV.csv"))
+        Answer("OK")
+        f.mnExportExcel.PerformClick()
+        Dim lines As String() = File.ReadAllLines(Saved("CSV.csv"))
+        Dim data As Integer = Array.FindIndex(lines, Function(l) l.StartsWith("TOOTH")) + 1
+        Assert.Contains("name=CSV", lines)
+        Assert.Equal(2 * (gear_teeth - 1), lines.Length - data)
+        ' second sample: a tooth at 120 rpm, its force as recorded
+        Dim cells As String() = Split(lines(data + 1), "; ")
+        Assert.Equal("120.000", cells(3))
+        Assert.Equal(CStr(canal(1, 1)), cells(5))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExportSpeedGivesForcesAtTheTargetSpeedsFromAnyView()
+        Dim f As frmMain = StartMain()
+        Record(f, "SPD", {120})
+        ' a view against time, where the plot does not average
+        f.optX_FPT.PerformClick()
+        ChooseFile(Saved("SPD.txt"))
+        Answer("OK")
+        f.mnExportSpeed.PerformClick()
+        Dim lines As String() = File.ReadAllLines(Saved("SPD.txt"))
+        Dim forces As New Collections.Generic.List(Of Single)
+        For Each l As String In lines
+            Dim c As String() = Split(l, vbTab)
+            If c.Length = 3 AndAlso IsNumeric(c(0)) Then
+                ' damping 0.5 Kg per mm/s, within the spring's share; extension then compression
+                Assert.Equal(speed_data(forces.Count Mod 4), CSng(Val(c(0))))
+                Assert.InRange(Math.Abs(Val(c(1))), 0.5 * Val(c(0)) - 10, 0.5 * Val(c(0)) + 10)
+                forces.Add(CSng(Val(c(1))))
+            End If
+        Next
+        Assert.Equal(8, forces.Count)
+        Assert.True(forces(0) > 0 And forces(4) < 0)
+        Assert.Equal(3, modo)
+        f.Close()
+    End Sub
+End Class
