@@ -132,7 +132,7 @@ Partial Friend Class frmImpresora
             Dim img1 As Image
             ' If the logo fails to load, the message is shown and Resume Next skips the failing
             ' draw, so the report continues without it.
-            img1 = Bitmap.FromFile(appdir & "\logo.gif")
+            img1 = Bitmap.FromFile(IO.Path.Combine(appdir, "logo.gif"))
 
             If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
             gr.DrawImage(img1, 0, 0)
@@ -180,7 +180,7 @@ Partial Friend Class frmImpresora
             'Carga el logotipo y lo imprime
             On Error Resume Next
             Dim img2 As Image
-            img2 = Bitmap.FromFile(appdir & "\logo.gif")
+            img2 = Bitmap.FromFile(IO.Path.Combine(appdir, "logo.gif"))
             If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
             gr.DrawImage(img2, 0, 0)
             On Error GoTo 0

@@ -1,0 +1,76 @@
+''' <summary>Print preview and print (frmImpresora) of the tests shown.</summary>
+Public Class PrintTests
+
+    ''' <summary>Opens the preview from the toolbar and counts the report pages it draws.</summary>
+    Private Shared Function Preview(f As frmMain, Optional more As Action(Of frmImpresora) = Nothing) As Collections.Generic.List(Of Printing.PageSettings)
+        Dim pages As New Collections.Generic.List(Of Printing.PageSettings)
+        WhenShown(Of frmImpresora)(Sub(d)
+                                       AddHandler d.doc.PrintPage, Sub(o, e) pages.Add(e.PageSettings)
+                                       ' as the window manager activates it (Xvfb runs none)
+                                       Priv(d, "OnActivated", EventArgs.Empty)
+                                       For i As Integer = 1 To 20 : Application.DoEvents() : Next
+                                       If more IsNot Nothing Then more(d)
+                                       d.Close()
+                                   End Sub)
+        f.cmdMenu_5.PerformClick()
+        Return pages
+    End Function
+
+    <Fact>
+    Public Sub PreviewShowsAReportPagePerTestWithZoomAndPageButtons()
+        Dim f As frmMain = StartMain()
+        Record(f, "PRV1", {120})
+        Record(f, "PRV2", {60})
+        Dim zoomText As String = "", startPage As Integer
+        Dim pages = Preview(f, Sub(d)
+                                   d.cmdNext.PerformClick()
+                                   startPage = d.ppv.StartPage
+                                   d.cmdZoomMas.PerformClick()
+                                   zoomText = d.lblZoom.Text
+                               End Sub)
+        Assert.Equal(2, pages.Count)
+        Assert.Equal(1, startPage)
+        Assert.Equal("180.0%", zoomText)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ScreenshotReportIsOnePageInLandscape()
+        Dim f As frmMain = StartMain()
+        Record(f, "SCR1", {120})
+        Record(f, "SCR2", {60})
+        report_type = 0 : tabla = 1 : apaisado = 1
+        Dim pages = Preview(f)
+        report_type = 1 : tabla = 0
+        Assert.Equal(1, pages.Count)
+        Assert.True(pages(0).Landscape)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PrintSendsTheReportPagesToThePrinter()
+        Dim f As frmMain = StartMain()
+        Record(f, "PRN1", {120})
+        Record(f, "PRN2", {60})
+        ' the PDF printer (cups-pdf) writes to PDF in the user's home
+        Dim pdfs As String = Path.Combine(Run("sh", "-c ""getent passwd $(id -un) | cut -d: -f6""").Trim(), "PDF")
+        Directory.CreateDirectory(pdfs)
+        Dim before As Integer = Directory.GetFiles(pdfs, "*.pdf").Length
+        f.cmdMenu_6.PerformClick()
+        f.Close()
+        Dim t As Date = Now
+        Do While Directory.GetFiles(pdfs, "*.pdf").Length = before And Now < t.AddSeconds(30)
+            Threading.Thread.Sleep(200)
+        Loop
+        Threading.Thread.Sleep(1000)
+        Dim newest As String = New DirectoryInfo(pdfs).GetFiles("*.pdf").OrderByDescending(Function(x) x.LastWriteTime).First().FullName
+        Assert.Matches("Pages: +2\n", Run("pdfinfo", """" & newest & """"))
+    End Sub
+
+    Private Shared Function Run(exe As String, args As String) As String
+        Dim p As Process = Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim o As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return o
+    End Function
+End Class
