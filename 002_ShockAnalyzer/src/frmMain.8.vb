@@ -666,6 +666,11 @@ e1:
         If Not panel.Visible Then
             panel.Top = curva.Top
             panel.Height = curva.Height
+            ' Shown over the curves once the mouse moves on them; OcultaCursor hides it again.
+            panel.Visible = True
+            lblCursor.Visible = True
+            panel.BringToFront()
+            lblCursor.BringToFront()
         End If
 
         panel.Left = x

@@ -27,7 +27,7 @@ Friend Module Recorded
             For turn As Integer = 1 To loops
                 For k As Integer = 0 To teeth - 2
                     Dim a As Double = AnguloInicial() + k * inc_ang
-                    Dim v As Double = (CalcularPosicion(a - inc_ang, p) - CalcularPosicion(a, p)) / T
+                    Dim v As Double = (CalcularPosicion(a - inc_ang / 2, p) - CalcularPosicion(a + inc_ang / 2, p)) / T
                     CalcularPosicion(a, p)
                     canal(n, 0) = CSng(If(k = 0, 2 * T, T))
                     canal(n, 1) = CSng(0.5 * v + 0.2 * p + 3)

@@ -27,6 +27,8 @@ Friend Module TestEnv
         Directory.SetCurrentDirectory(DataFolder)
         ' The port stand-in finds its ports in the folder it was made in
         modulo.com = New comms()
+        ' as in a new process: no tests kept from an earlier window
+        modulo.ensayos = New Collection()
         SaveSetting("ShockAnalyzer", "main", "path", Path.Combine(DataFolder, "saved"))
         SaveSetting("ShockAnalyzer", "main", "commport", "9")
         frmMain.DefInstance = Nothing
