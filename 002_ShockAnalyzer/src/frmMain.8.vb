@@ -817,8 +817,9 @@ e1:
     Private Sub grd_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grd.MouseUp
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            ' grd_rowindex comes from the last CellMouseUp. A negative value, as on a header,
-            ' opens the column chooser instead of the row menu.
+            ' The row under the mouse (Mono raises no CellMouseUp on a header). A negative value,
+            ' as on a header, opens the column chooser instead of the row menu.
+            grd_rowindex = grd.HitTest(e.X, e.Y).RowIndex
             If grd_rowindex >= 0 Then
                 num_ensayo = grd_rowindex
                 popup.Show(grd, e.Location)

@@ -98,4 +98,42 @@ Public Class FileTests
             SaveSetting("ShockAnalyzer", "main", "autosave", "1")
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ColumnChooserAndWidthsAreKeptForTheNextStart()
+        Dim f As frmMain = StartMain()
+        ' right click on a header opens the column chooser
+        Priv(f.grd, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 100, 5, 0))
+        Assert.True(f.popup2.Visible)
+        Priv(f.popup2, "OnItemClicked", New ToolStripItemClickedEventArgs(f.popup2.Items("coment")))
+        f.popup2.Close()
+        Assert.False(f.grd.Columns("coment").Visible)
+        f.grd.Columns("name").Width = 222
+        f.Close()
+        f = StartMain()
+        Assert.False(f.grd.Columns("coment").Visible)
+        Assert.Equal(222, f.grd.Columns("name").Width)
+        f.grd.Columns("coment").Visible = True
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DirectoryDialogChangesTheSaveFolder()
+        Dim f As frmMain = StartMain()
+        Directory.CreateDirectory(Saved("other"))
+        ' the folder picked in the dialog (its folder tree fills itself in the background here)
+        WhenDialog(Function(d)
+                       For Each fi As Reflection.FieldInfo In d.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                           If TypeOf fi.GetValue(d) Is FolderBrowserDialog Then DirectCast(fi.GetValue(d), FolderBrowserDialog).SelectedPath = Saved("other")
+                       Next
+                       d.AcceptButton.PerformClick()
+                       Return True
+                   End Function)
+        f.cmdMenu_3.PerformClick()
+        Assert.Equal(Saved("other"), CurDir())
+        Assert.EndsWith(Saved("other"), f.Text)
+        Record(f, "INOTHER", {120})
+        Assert.True(File.Exists(Path.Combine(Saved("other"), "INOTHER.shk")))
+        f.Close()
+    End Sub
 End Class
