@@ -136,4 +136,25 @@ Public Class FileTests
         Assert.True(File.Exists(Path.Combine(Saved("other"), "INOTHER.shk")))
         f.Close()
     End Sub
+
+    <Fact>
+    Public Sub FileOnTheCommandLineIsOpenedFromItsFolder()
+        Dim f As frmMain = StartMain()
+        Record(f, "CMDLINE", {120})
+        f.Close()
+        Dim dir As String = Path.Combine(DataFolder, "cmdline")
+        Directory.CreateDirectory(dir)
+        File.Copy(Saved("CMDLINE.shk"), Path.Combine(dir, "CMDLINE.shk"), True)
+        Dim exe As String = GetType(frmMain).Assembly.Location
+        Dim p As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & Path.Combine(dir, "CMDLINE.shk") & """") With {.UseShellExecute = False, .WorkingDirectory = DataFolder})
+        Try
+            ' the window takes the folder of the file it opened as its save folder
+            Dim w As Process = Process.Start(New ProcessStartInfo("timeout", "30 xdotool search --sync --name ""V1.7.20  " & dir & "$""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim found As String = w.StandardOutput.ReadToEnd()
+            w.WaitForExit()
+            Assert.NotEqual("", found.Trim())
+        Finally
+            p.Kill()
+        End Try
+    End Sub
 End Class
