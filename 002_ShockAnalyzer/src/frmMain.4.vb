@@ -277,8 +277,8 @@ Partial Friend Class frmMain
 
             On Error GoTo 0
             ret_str = .FileName
-            ' Strips everything up to the last folder separator (a backslash on Windows), then a .shk extension in any case:
-            ' "C:\data\test1.SHK" becomes "test1".
+            ' Strips everything up to the last folder separator (a backslash on Windows), then a
+            ' .shk extension in any case: "C:\data\test1.SHK" becomes "test1".
             Do While InStr(ret_str, IO.Path.DirectorySeparatorChar)
                 i = InStr(ret_str, IO.Path.DirectorySeparatorChar)
                 ret_str = Mid(ret_str, i + 1)

@@ -92,8 +92,8 @@ Partial Friend Class frmMain
 
         nombre_parcial = filename
 
-        ' Finds the last folder separator (a backslash on Windows). For "C:\a\b.shk", path is "C:\a" and nombre_parcial is
-        ' "b.shk".
+        ' Finds the last folder separator (a backslash on Windows). For "C:\a\b.shk", path is "C:\a"
+        ' and nombre_parcial is "b.shk".
         Do
             i = InStr(i + 1, filename, IO.Path.DirectorySeparatorChar)
             If i > 0 Then
