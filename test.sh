@@ -8,9 +8,10 @@ export HOME=$(mktemp -d)
 passed=0; failed=0
 for part in 002_ShockAnalyzer; do
   dotnet build -nologo -v q "$part/tests/ShockAnalyzer.Tests.vbproj"
+  # a test left waiting on a modal dialog ends the run after 5 minutes
   out=$(mktemp)
   ( cd "$part/tests/bin/Debug/net48" && xvfb-run -a -s "-screen 0 1280x1024x24" \
-      mono xunit.console.exe ShockAnalyzer.Tests.dll -noappdomain ) | tee "$out" || true
+      timeout -k 10 300 mono xunit.console.exe ShockAnalyzer.Tests.dll -noappdomain ) | tee "$out" || true
   total=$(sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$out" | tail -1)
   [ -n "$total" ] || { echo "$part: the test run did not finish"; total="0 1 0 0"; }
   read -r t e f s <<<"$total"
