@@ -59,7 +59,7 @@ Partial Friend Class frmMain
                 .Cells("Ften").ToolTipText = " " + Replace(cadena_maxforce & ";", ";", " " & str_force & vbCrLf)
                 .Cells("Fcom").Value = cadena_minforce
                 .Cells("Fcom").ToolTipText = " " + Replace(cadena_minforce & ";", ";", " " & str_force & vbCrLf)
-                .Cells("tmax").Value = redondeo(ToUserUnits(maxtemp, UT.TEMP), 1)
+                .Cells("Tmax").Value = redondeo(ToUserUnits(maxtemp, UT.TEMP), 1)
                 .Cells("length").Value = test_length
                 .Cells("maximos").Value = maxSpeed & ";" & minSpeed
             End With
@@ -604,7 +604,7 @@ e1:
         End If
     End Sub
 
-    Private Sub grd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub grd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grd.KeyDown
         Dim KeyCode As Keys = e.KeyCode
         Select Case KeyCode
             Case Keys.Delete
@@ -666,6 +666,11 @@ e1:
         If Not panel.Visible Then
             panel.Top = curva.Top
             panel.Height = curva.Height
+            ' Shown over the curves once the mouse moves on them; OcultaCursor hides it again.
+            panel.Visible = True
+            lblCursor.Visible = True
+            panel.BringToFront()
+            lblCursor.BringToFront()
         End If
 
         panel.Left = x
@@ -742,6 +747,8 @@ e1:
     Private Sub grd_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellEnter
         If cargando Then Exit Sub
         If e.ColumnIndex < 0 Then Exit Sub
+        ' The name a test had on entering its name cell is the file a rename replaces.
+        nombre_antiguo = IIf(grd.Columns(e.ColumnIndex).Name = "name", grd.Item(e.ColumnIndex, e.RowIndex).Value, "")
         ' Comment cells keep cambios, since their dialog sets it.
         If grd.Columns(e.ColumnIndex).Name = "coment" Then Exit Sub
         cambios = False
@@ -758,7 +765,8 @@ e1:
         End If
     End Sub
 
-    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated
+    ' Mono raises CellValidated before an edit is committed (CellValueChanged), CellEndEdit after it.
+    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated, grd.CellEndEdit
         If cargando Then Exit Sub
 
         redibujar()
@@ -766,6 +774,7 @@ e1:
         If cambios Then
             ' Marks the row with "*" and saves at once when autosave is on.
             grd.Item("changed", e.RowIndex).Value = "*"
+            num_ensayo = e.RowIndex
             If autosave Then
                 GuardarEnsayo()
             End If
@@ -808,8 +817,9 @@ e1:
     Private Sub grd_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grd.MouseUp
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            ' grd_rowindex comes from the last CellMouseUp. A negative value, as on a header,
-            ' opens the column chooser instead of the row menu.
+            ' The row under the mouse (Mono raises no CellMouseUp on a header). A negative value,
+            ' as on a header, opens the column chooser instead of the row menu.
+            grd_rowindex = grd.HitTest(e.X, e.Y).RowIndex
             If grd_rowindex >= 0 Then
                 num_ensayo = grd_rowindex
                 popup.Show(grd, e.Location)

@@ -25,6 +25,10 @@ Friend Module TestEnv
     ''' <summary>Shows the main window as the program starts it (frmMain_Load) from the data folder.</summary>
     Public Function StartMain() As frmMain
         Directory.SetCurrentDirectory(DataFolder)
+        ' The port stand-in finds its ports in the folder it was made in
+        modulo.com = New comms()
+        ' as in a new process: no tests kept from an earlier window
+        modulo.ensayos = New Collection()
         SaveSetting("ShockAnalyzer", "main", "path", Path.Combine(DataFolder, "saved"))
         SaveSetting("ShockAnalyzer", "main", "commport", "9")
         frmMain.DefInstance = Nothing
