@@ -5,6 +5,7 @@
 Imports System.IO
 Imports System.Threading
 Imports System.Collections.Generic
+Imports System.Linq
 
 Public Class comms
     Public Enum DataParity
@@ -83,6 +84,11 @@ Public Class comms
             queue.Clear()
         End SyncLock
     End Sub
+
+    ' The ports there are, by the names the program parses ("COM<n>")
+    Public Function GetPortNames() As String()
+        Return Directory.GetFiles(folder, "COM*").Select(Function(f) System.IO.Path.GetFileName(f)).Where(Function(n) IsNumeric(n.Substring(3))).ToArray()
+    End Function
 
     ' Waits at most Timeout ms for n bytes; returns how many came, or -1 when none did
     Public Function Read(n As Integer) As Integer

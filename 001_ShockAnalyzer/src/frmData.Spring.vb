@@ -3,10 +3,46 @@ Option Explicit On
 
 ''' <summary>
 ''' Part 001's additions to part 002's frmData: the spring test button and the spring line of the
-''' last spring test.
+''' last spring test (latest_spring_*, shown in user units; an edit replaces it).
 ''' </summary>
 Partial Friend Class frmData
     Public WithEvents cmdSpringTest As New System.Windows.Forms.Button
     Public WithEvents txtSpringSlope As New System.Windows.Forms.TextBox
     Public WithEvents txtSpringOffset As New System.Windows.Forms.TextBox
+    Private lblSpringOffset As New System.Windows.Forms.Label
+    Private lblSpringSlope As New System.Windows.Forms.Label
+
+    Private Sub frmData_Spring_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        cmdSpringTest.SetBounds(325, 404, 90, 30)
+        cmdSpringTest.Text = "Spring Test"
+        lblSpringOffset.SetBounds(425, 398, 90, 14)
+        lblSpringOffset.Text = msg(211) & " (" & str_force & ")"
+        txtSpringOffset.SetBounds(425, 414, 70, 20)
+        lblSpringSlope.SetBounds(520, 398, 100, 14)
+        lblSpringSlope.Text = msg(212) & " (" & str_force & "/" & str_pos & ")"
+        txtSpringSlope.SetBounds(520, 414, 70, 20)
+        Controls.AddRange(New Control() {cmdSpringTest, lblSpringOffset, txtSpringOffset, lblSpringSlope, txtSpringSlope})
+        ShowSpring()
+    End Sub
+
+    Private Sub ShowSpring()
+        txtSpringOffset.Text = redondeo(ToUserUnits(latest_spring_offset, UT.FORCE), 3)
+        txtSpringSlope.Text = redondeo(ToUserUnits(latest_spring_slope, UT.SLOPE), 3)
+    End Sub
+
+    Private Sub cmdSpringTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSpringTest.Click
+        frmSpringTest_ = New frmSpringTest
+        frmSpringTest_.ShowDialog()
+        frmSpringTest_ = Nothing
+        ShowSpring()
+    End Sub
+
+    Private Sub txtSpring_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSpringOffset.Validated, txtSpringSlope.Validated
+        If Not sender.Modified Then Exit Sub
+        sender.Modified = False
+        latest_spring_offset = ToSystemUnits(Val(txtSpringOffset.Text), UT.FORCE)
+        latest_spring_slope = ToSystemUnits(Val(txtSpringSlope.Text), UT.SLOPE)
+        SaveSetting("ShockAnalyzer21", "main", "spring_offset", Str(latest_spring_offset))
+        SaveSetting("ShockAnalyzer21", "main", "spring_slope", Str(latest_spring_slope))
+    End Sub
 End Class

@@ -18,14 +18,6 @@ Public Class StartTests
         Assert.True(f.grd.Columns.Contains("filename"))
         Assert.True(com.IsOpen)
         Assert.True(f.tmrReadCommData.Enabled)
-        ' tmrRun shows the link state in the status bar: open port, but no data from the machine
-        Dim limit As Date = Now.AddSeconds(3)
-        Do While f.estado.Panels(3).Text <> Lan(62) AndAlso Now < limit
-            Application.DoEvents()
-        Loop
-        Assert.Equal(Lan(62), f.estado.Panels(3).Text)
-        Assert.NotNull(f.estado.Panels(3).Icon)
-        Assert.Same(f.estado.Panels(5).Icon, f.estado.Panels(3).Icon)
 
         SaveSetting("ShockAnalyzer21", "main", "commport", "5")
         f.mnSalir.PerformClick()

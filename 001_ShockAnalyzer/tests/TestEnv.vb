@@ -30,4 +30,36 @@ Friend Module TestEnv
         Application.DoEvents()
         Return f
     End Function
+    ''' <summary>
+    ''' Runs action on the first open form of type T once it shows (from a modal loop too), then
+    ''' stops; returns a flag that is set when it ran.
+    ''' </summary>
+    Public Function WhenShown(Of T As Form)(action As Action(Of T)) As Func(Of Boolean)
+        Dim done As Boolean
+        Dim tmr As New System.Windows.Forms.Timer()
+        tmr.Interval = 50
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms
+                                     If TypeOf f Is T AndAlso f.Visible Then
+                                         tmr.Stop()
+                                         done = True
+                                         action(DirectCast(f, T))
+                                         Exit For
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Return Function() done
+    End Function
+
+    ''' <summary>Lets the program run (timers, the link) until until() holds or seconds pass.</summary>
+    Public Function Wait(until As Func(Of Boolean), Optional seconds As Double = 10) As Boolean
+        Dim limit As DateTime = DateTime.Now.AddSeconds(seconds)
+        Do Until until()
+            If DateTime.Now > limit Then Return False
+            Application.DoEvents()
+            System.Threading.Thread.Sleep(5)
+        Loop
+        Return True
+    End Function
 End Module
