@@ -121,7 +121,7 @@ Public Class Machine
     ''' <summary>Stroke, mm; position sensor: counts at the lowest rod position and mm over 65536 counts.</summary>
     Public Const STROKE As Single = 50, POT_BASE As Integer = 9000, POT_MM As Single = 120
     ''' <summary>Shock: gas force at full extension (kg, pushing out), spring rate (kg/mm), damping kg per mm/s.</summary>
-    Public Const SPRING_F0 As Single = 20, SPRING_K As Single = 0.8, DAMPING As Single = 0.5
+    Public Const SPRING_F0 As Single = 20, SPRING_K As Single = 0.8, DAMPING As Single = 0.15
     ''' <summary>Load cell: kg per count and its counts at no load.</summary>
     Public Const LC_KG As Single = 0.01, LC_ZERO As Integer = 37
     Public Const AMBIENT As Single = 22, HEAT_J_PER_K As Single = 400, COOL_TAU As Single = 600

@@ -13,14 +13,18 @@ Partial Friend Class frmData
     Private lblSpringSlope As New System.Windows.Forms.Label
 
     Private Sub frmData_Spring_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        cmdSpringTest.SetBounds(325, 404, 90, 30)
+        ' Below the speed check box, left of Start
+        Dim y As Integer = GroupBox1.Bottom + 6
+        cmdSpringTest.SetBounds(GroupBox1.Left, y + 4, 100, 30)
         cmdSpringTest.Text = "Spring Test"
-        lblSpringOffset.SetBounds(425, 398, 90, 14)
+        lblSpringOffset.AutoSize = True
+        lblSpringOffset.Location = New Point(cmdSpringTest.Right + 12, y)
         lblSpringOffset.Text = msg(211) & " (" & str_force & ")"
-        txtSpringOffset.SetBounds(425, 414, 70, 20)
-        lblSpringSlope.SetBounds(520, 398, 100, 14)
+        txtSpringOffset.SetBounds(lblSpringOffset.Left, y + 18, 80, 20)
+        lblSpringSlope.AutoSize = True
+        lblSpringSlope.Location = New Point(txtSpringOffset.Right + 40, y)
         lblSpringSlope.Text = msg(212) & " (" & str_force & "/" & str_pos & ")"
-        txtSpringSlope.SetBounds(520, 414, 70, 20)
+        txtSpringSlope.SetBounds(lblSpringSlope.Left, y + 18, 80, 20)
         Controls.AddRange(New Control() {cmdSpringTest, lblSpringOffset, txtSpringOffset, lblSpringSlope, txtSpringSlope})
         ShowSpring()
     End Sub

@@ -89,6 +89,11 @@ Public Class MachineTests
         Assert.Equal(1, cTests.Count)
         Assert.Same(test_rec, at)
         Assert.Equal(test_rec.counter, f.grd.Rows(0).Cells("length").Value)
+        ' Set From Last Spring Data
+        latest_spring_slope = 0.75
+        f.pmSpring.PerformClick()
+        Assert.Equal(0.75F, at.spring_slope)
+        Assert.Equal(Str(0.75F), f.grd.Rows(0).Cells("spring_slope").Value)
         ' Samples every 2 ms from 0 s; whole laps of the stroke; force as the shock gives it at
         ' the position and speed recorded
         Dim c(,) As Single = at.channels, k, xmin As Single
