@@ -14,7 +14,7 @@ Imports System.Collections.Generic
 Imports System.Linq
 
 Module commsDLL
-    Public fifo As New Queue(Of Single())
+    Public fifo As New Queue(Of Double())
 
     Public Sub COMM_Init()
         fifo.Clear()
@@ -52,7 +52,7 @@ Module commsDLL
     End Function
 
     ''' <summary>Takes the oldest record, or Nothing when there is none.</summary>
-    Public Function COMM_Read_FIFO() As Single()
+    Public Function COMM_Read_FIFO() As Double()
         If fifo.Count = 0 Then Return Nothing
         Return fifo.Dequeue()
     End Function
@@ -140,7 +140,7 @@ Public Class Machine
             clock = Stopwatch.StartNew()
             angle = 2 : temperature = AMBIENT
         End If
-        fifo.Enqueue(New Single() {Asc("#"), VERSION_NUMBER})
+        fifo.Enqueue(New Double() {Asc("#"), VERSION_NUMBER})
     End Sub
 
     ''' <summary>Takes bytes from the program: letters, "X" plus one byte, or frames of key+128, low, high, check.</summary>
@@ -164,7 +164,7 @@ Public Class Machine
                     Case "S" : streaming = False
                     Case "&"
                         For Each k As String In settings.Keys
-                            fifo.Enqueue(New Single() {Asc(k), settings(k)})
+                            fifo.Enqueue(New Double() {Asc(k), settings(k)})
                         Next
                 End Select
                 rx.RemoveAt(0)
@@ -180,7 +180,7 @@ Public Class Machine
         End Select
     End Sub
 
-    ''' <summary>Rod position (0 at the bottom), mm, and speed, mm/s, at the crank angle.</summary>
+    ''' <summary>Rod position at the crank angle, mm from the bottom of the stroke.</summary>
     Private Shared Function Position() As Double
         Return STROKE / 2 * (1 - Math.Cos(angle))
     End Function
@@ -207,7 +207,7 @@ Public Class Machine
             If t >= next_sample AndAlso com.IsOpen AndAlso File.Exists(com.PortFile) Then
                 next_sample = t + IIf(streaming, 1 / RATE, 1 / IDLE_RATE) - dt / 2
                 Dim lc As Integer = (CInt(Math.Round(Force(x, v) / LC_KG)) + LC_ZERO) And &HFFFF
-                fifo.Enqueue(New Single() {0, t, POT_BASE + CInt(x / POT_MM * 65536), lc, CInt(temperature), rpm})
+                fifo.Enqueue(New Double() {0, t, POT_BASE + CInt(x / POT_MM * 65536), lc, CInt(temperature), rpm})
             End If
         Loop
     End Sub

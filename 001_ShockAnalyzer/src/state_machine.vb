@@ -42,9 +42,9 @@ Module state_machine
     Const LAP_SPEED As Single = 1
     Private calibrating, going_down, going_up As Boolean
     ' Last position readings and times, for the speed
-    Private xs(), ts() As Single
+    Private xs() As Single, ts() As Double
     ' Time of the first sample stored
-    Private t0 As Single
+    Private t0 As Double
     ' Set once the machine turns during a move
     Private turned As Boolean
     ' When the last record came (DateAndTime.Timer)
@@ -104,7 +104,7 @@ e1:
     ''' the spring test (frmSpringTest_.addSample); a reply goes to frmConfiguracion_.
     ''' </summary>
     Public Sub ReadFifo()
-        Dim s() As Single = COMM_Read_FIFO()
+        Dim s() As Double = COMM_Read_FIFO()
         If s Is Nothing Then Exit Sub
         eco = True
         last_record = DateAndTime.Timer
@@ -116,7 +116,7 @@ e1:
             Exit Sub
         End If
 
-        Dim t As Single = s(1), pot As Single = s(2), i As Integer
+        Dim t As Double = s(1), pot As Single = s(2), i As Integer
         Dim lap, top As Boolean
         ' Load cell, with its zero; 16-bit two's complement, e.g. 65535 is -1
         ch_raw(1) = s(3)
@@ -199,7 +199,7 @@ e1:
     End Sub
 
     ''' <summary>Row counter of d gets channels 0 to 5 and the time since row 0.</summary>
-    Private Sub Store(ByVal d As TestDoc, ByVal t As Single)
+    Private Sub Store(ByVal d As TestDoc, ByVal t As Double)
         If d.counter > UBound(d.channels, 1) Then Exit Sub
         If d.counter = 0 Then t0 = t
         Dim c As Integer
