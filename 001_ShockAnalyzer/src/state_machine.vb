@@ -47,6 +47,8 @@ Module state_machine
     Private t0 As Double
     ' Set once the machine turns during a move
     Private turned As Boolean
+    ' Peaks of the lap running
+    Private lap_rpm_max, lap_speed_max, lap_force_top, lap_force_bottom As Single
     ' When the last record came (DateAndTime.Timer)
     Private last_record As Double
     ' Steps of the recorded test still to run ("speed,wait,record;"), and laps left in this one
@@ -152,6 +154,21 @@ e1:
             going_down = False
             lap = True
             NewLap = True
+        End If
+        ' Peaks of each lap, shown by frmData: every lap's, or with peak_max the fastest lap's
+        lap_rpm_max = Math.Max(lap_rpm_max, ch_value(0))
+        lap_speed_max = Math.Max(lap_speed_max, Math.Abs(ch_value(3)))
+        lap_force_top = Math.Max(lap_force_top, ch_value(1))
+        lap_force_bottom = Math.Min(lap_force_bottom, ch_value(1))
+        If lap Then
+            If peak_max = 0 Or max_peak_speed < lap_speed_max Then
+                peak_detected = True
+                max_peak_rpm = lap_rpm_max
+                max_peak_speed = lap_speed_max
+                max_peak_force = lap_force_top
+                min_peak_force = lap_force_bottom
+            End If
+            lap_rpm_max = 0 : lap_speed_max = 0 : lap_force_top = 0 : lap_force_bottom = 0
         End If
         If ch_value(3) > LAP_SPEED Then going_up = True
         If ch_value(3) < -LAP_SPEED And going_up Then
@@ -317,6 +334,7 @@ e1:
     Public Sub StopCalibration()
         If Not calibrating Then Exit Sub
         calibrating = False
+        primera_calibracion = True
         frmMain.DefInstance.lblpos.Visible = True
     End Sub
 

@@ -80,6 +80,8 @@ Public Class MachineTests
     Private Sub RecordedUntilEscape(f As frmMain)
         Assert.True(Wait(Function() test_rec.counter > 600))
         Assert.Equal(ST_REC.ST_RECORDING, status_record)
+        ' frmData's peaks of a lap
+        Assert.InRange(max_peak_speed, 290, 310)
         Try
             Key(f, Keys.Escape)
         Catch ex As TargetInvocationException When TypeOf ex.InnerException Is NotImplementedException
