@@ -7,15 +7,15 @@ export MONO_IOMAP=all
 pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
 for i in 1 2 3 4 5; do [ "$(lpstat -r 2>/dev/null)" = "scheduler is running" ] && break; sleep 1; done
 lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null; lpadmin -d PDF
-# The tests' settings (Mono's registry) go to a home of their own
-export HOME=$(mktemp -d)
 passed=0; failed=0
 for part in 002_ShockAnalyzer 001_ShockAnalyzer; do
   dotnet build -nologo -v q "$part/tests/ShockAnalyzer.Tests.vbproj"
+  # each part's tests keep their settings (Mono's registry and file dialogs) in a home of their own
+  export HOME=$(mktemp -d)
   # a test left waiting on a modal dialog ends the run after 5 minutes
   out=$(mktemp)
   ( cd "$part/tests/bin/Debug/net48" && xvfb-run -a -s "-screen 0 1280x1024x24" \
-      timeout -k 10 300 mono xunit.console.exe ShockAnalyzer.Tests.dll -noappdomain ) | tee "$out" || true
+      timeout -k 10 300 mono xunit.console.exe ShockAnalyzer.Tests.dll -noappdomain -verbose ) | tee "$out" || true
   total=$(sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$out" | tail -1)
   [ -n "$total" ] || { echo "$part: the test run did not finish"; total="0 1 0 0"; }
   read -r t e f s <<<"$total"

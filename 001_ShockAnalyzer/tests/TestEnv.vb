@@ -32,26 +32,9 @@ Friend Module TestEnv
         Application.DoEvents()
         Return f
     End Function
-    ''' <summary>
-    ''' Runs action on the first open form of type T once it shows (from a modal loop too), then
-    ''' stops; returns a flag that is set when it ran.
-    ''' </summary>
+    ''' <summary>Runs action on the first open form of type T once it shows (see the other WhenShown).</summary>
     Public Function WhenShown(Of T As Form)(action As Action(Of T)) As Func(Of Boolean)
-        Dim done As Boolean
-        Dim tmr As New System.Windows.Forms.Timer()
-        tmr.Interval = 50
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms
-                                     If TypeOf f Is T AndAlso f.Visible Then
-                                         tmr.Stop()
-                                         done = True
-                                         action(DirectCast(f, T))
-                                         Exit For
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Return Function() done
+        Return WhenShown(GetType(T).Name, Sub(f) action(DirectCast(f, T)))
     End Function
 
     ''' <summary>Lets the program run (timers, the link) until until() holds or seconds pass.</summary>
@@ -64,10 +47,9 @@ Friend Module TestEnv
         Loop
         Return True
     End Function
-End Module
 
-''' <summary>Mono's modal dialogs, driven from a timer while they show.</summary>
-Friend Module Dialogs
+    ' Mono's modal dialogs, driven from a timer while they show.
+
     ''' <summary>
     ''' Runs action on the first visible form whose type is named typeName (Mono's "MessageBoxForm"
     ''' and "DialogForm" of the file dialogs, or a form of the program) once it shows, from a modal
