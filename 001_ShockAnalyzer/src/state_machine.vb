@@ -295,27 +295,15 @@ e1:
 
         Dim f As frmMain = frmMain.DefInstance
         f.StatusBarPanel3.Text = msg(51)
-        cTests.Add(test_rec)
-        total_tests = cTests.Count
-        current_test = total_tests - 1
-        at = test_rec
-        f.cargando = True
-        f.grd.Rows.Add()
-        With f.grd.Rows(current_test)
-            .Cells("view").Value = True
-            .Cells("name").Value = at.name
-            .Cells("comments").Value = test_comment
-            .Cells("date").Value = Now
-            .Cells("multi").Value = multi_test
-            .Cells("sensor_length").Value = gear_teeth
-            .Cells("channels").Value = 7
-            .Cells("length").Value = at.counter
-        End With
-        f.cargando = False
-        at.ChangeColours()
+        test_rec.comments = test_comment
+        test_rec.date_str = CStr(Now)
+        test_rec.multi = multi_test
+        test_rec.sensor_length = gear_teeth
+        doc_AddTest(test_rec)
+        at.old_ApplyFiltersToTest()
+        at.Recalculate()
+        ' Marks the new test as changed; with autosave this writes its file
         at.SetChanged(current_test, "*")
-        at.UpdateGrid()
-        If autosave Then at.SaveTestFile()
         f.LoadSpeedCombo()
         Reset_Zoom()
         ReDrawAll()

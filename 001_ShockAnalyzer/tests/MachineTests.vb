@@ -82,15 +82,14 @@ Public Class MachineTests
         Assert.Equal(ST_REC.ST_RECORDING, status_record)
         ' frmData's peaks of a lap
         Assert.InRange(max_peak_speed, 290, 310)
-        Try
-            Key(f, Keys.Escape)
-        Catch ex As TargetInvocationException When TypeOf ex.InnerException Is NotImplementedException
-        End Try
+        Key(f, Keys.Escape)
         Assert.Equal(ST_REC.ST_NODATA, status_record)
         Assert.False(Machine.streaming)
         Assert.Equal(1, cTests.Count)
         Assert.Same(test_rec, at)
         Assert.Equal(test_rec.counter, f.grd.Rows(0).Cells("length").Value)
+        ' processed as a loaded test: the row's peak speed is the step's
+        Assert.InRange(Val(f.grd.Rows(0).Cells("Vmax").Value), 290, 310)
         ' Set From Last Spring Data
         latest_spring_slope = 0.75
         f.pmSpring.PerformClick()
