@@ -115,7 +115,8 @@ Module Config
         ch_max(1) = Val(GetSetting("ShockAnalyzer21", "channels", "ch01_max", "500"))
         ch_scale(1) = Val(GetSetting("ShockAnalyzer21", "channels", "ch01_scale", "0.01"))
         ch_decs(1) = Val(GetSetting("ShockAnalyzer21", "channels", "ch01_decs", "1"))
-        loadcell_zero = Val(GetSetting("ShockAnalyzer21", "channels", "ch01_zero", "1"))
+        ' The zero is kept where frmLoadCell and frmData (shared with 1.7) write it
+        loadcell_zero = Val(GetSetting("ShockAnalyzer", "channels", "ch01_zero", "1"))
 
         ch_max(2) = Val(GetSetting("ShockAnalyzer21", "channels", "ch02_max", "300"))
         ch_scale(2) = Val(GetSetting("ShockAnalyzer21", "channels", "ch02_scale", "1"))

@@ -137,14 +137,22 @@ Public Class MachineTests
     Public Sub LoadCellZeroAndConfigurationRepliesComeFromTheMachine()
         Dim f As frmMain = Start()
         Assert.True(Wait(Function() ch_value(0) = 0))
+        Dim zero As Long = -1
         Dim lc = WhenShown(Of frmLoadCell)(Sub(x)
                                                x.btnZero.PerformClick()
-                                               x.Close()
+                                               zero = loadcell_zero
+                                               x.tab.SelectedTab = x.step2
+                                               x.btnOK.PerformClick()
                                            End Sub)
         f.cmdLoadCell.PerformClick()
         Assert.True(lc())
         ' The machine stands still: with the zero taken, its load reads 0 (SetDataScales)
         Assert.True(Wait(Function() Math.Abs(ch_value(1)) < 0.02, 2))
+        ' and the next start keeps that zero
+        f.Close()
+        loadcell_zero = 0
+        f = Start()
+        Assert.Equal(zero, loadcell_zero)
 
         Dim kp As Integer = -1
         Dim conf = WhenShown(Of frmConfiguracion)(Sub(x)
