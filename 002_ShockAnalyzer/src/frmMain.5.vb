@@ -263,7 +263,10 @@ Partial Friend Class frmMain
                                         ' counted as part of a data frame.
                                         leidos = -1
                                         reading = False
-                                        BotonPulsado()
+                                        ' Run after this tick: under Mono a timer does not tick
+                                        ' again while its Tick runs, so the dialogs it opens
+                                        ' would get no data.
+                                        BeginInvoke(New MethodInvoker(AddressOf BotonPulsado))
                                         Exit Sub
                                     ' A "#" starts a text line read byte by byte up to carriage
                                     ' return (13); the whole line, including "#", goes to

@@ -23,10 +23,10 @@ Friend Module TestEnv
     End Function
 
     ''' <summary>Shows the main window as the program starts it (frmMain_Load) from the data folder.</summary>
-    Public Function StartMain() As frmMain
+    Public Function StartMain(Optional port As Integer = 9) As frmMain
         Directory.SetCurrentDirectory(DataFolder)
         SaveSetting("ShockAnalyzer", "main", "path", Path.Combine(DataFolder, "saved"))
-        SaveSetting("ShockAnalyzer", "main", "commport", "9")
+        SaveSetting("ShockAnalyzer", "main", "commport", CStr(port))
         frmMain.DefInstance = Nothing
         Dim f As frmMain = frmMain.DefInstance
         f.Show()
@@ -54,5 +54,40 @@ Friend Module TestEnv
                              End Sub
         tmr.Start()
         Return Function() done
+    End Function
+
+    Private socat, dynoProc As Process
+    Public ReadOnly DynoSaid As New List(Of String)
+
+    ''' <summary>
+    ''' Starts the dyno stand-in on COM2 of the data folder (with socat, once) when it is not
+    ''' running, then gives it a control line ("load 10", "button", "bad 6", "quit" ...).
+    ''' </summary>
+    Public Sub Dyno(Optional command As String = "state")
+        If socat Is Nothing Then
+            socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=COM2 pty,raw,echo=0,link=dyno") With {.UseShellExecute = False, .WorkingDirectory = DataFolder})
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not socat.HasExited Then socat.Kill()
+            While Not File.Exists(Path.Combine(DataFolder, "dyno")) : Thread.Sleep(50) : End While
+        End If
+        If dynoProc Is Nothing OrElse dynoProc.HasExited Then
+            Dim exe As String = Path.Combine(Repo, "..", "stubs", "dyno", "bin", "Debug", "net48", "dyno.exe")
+            dynoProc = Process.Start(New ProcessStartInfo("mono", """" & exe & """ dyno") With {.UseShellExecute = False, .WorkingDirectory = DataFolder, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+            AddHandler dynoProc.OutputDataReceived, Sub(s, e)
+                                                        If e.Data IsNot Nothing Then SyncLock DynoSaid : DynoSaid.Add(e.Data) : End SyncLock
+                                                    End Sub
+            dynoProc.BeginOutputReadLine()
+        End If
+        dynoProc.StandardInput.WriteLine(command)
+    End Sub
+
+    ''' <summary>Lets the program run (timers, port reading) until until() holds or seconds pass.</summary>
+    Public Function Wait(until As Func(Of Boolean), Optional seconds As Double = 10) As Boolean
+        Dim limit As DateTime = DateTime.Now.AddSeconds(seconds)
+        Do Until until()
+            If DateTime.Now > limit Then Return False
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+        Return True
     End Function
 End Module
