@@ -27,6 +27,9 @@ Friend Module TestEnv
         Directory.SetCurrentDirectory(DataFolder)
         SaveSetting("ShockAnalyzer", "main", "path", Path.Combine(DataFolder, "saved"))
         SaveSetting("ShockAnalyzer", "main", "commport", CStr(port))
+        ' a new port object finds its ports in the data folder, as when the program starts there
+        com.Close()
+        com = New comms
         frmMain.DefInstance = Nothing
         Dim f As frmMain = frmMain.DefInstance
         f.Show()
@@ -61,10 +64,10 @@ Friend Module TestEnv
 
     ''' <summary>
     ''' Starts the dyno stand-in on COM2 of the data folder (with socat, once) when it is not
-    ''' running, then gives it a control line ("load 10", "button", "bad 6", "quit" ...).
+    ''' running, then gives it a control line ("load 10", "button", "bad 6", "off" ...).
     ''' </summary>
     Public Sub Dyno(Optional command As String = "state")
-        If socat Is Nothing Then
+        If socat Is Nothing OrElse socat.HasExited Then
             socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=COM2 pty,raw,echo=0,link=dyno") With {.UseShellExecute = False, .WorkingDirectory = DataFolder})
             AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not socat.HasExited Then socat.Kill()
             While Not File.Exists(Path.Combine(DataFolder, "dyno")) : Thread.Sleep(50) : End While

@@ -9,7 +9,7 @@
 ' Commands, one a line on standard input (or on the FIFO named by control=):
 '   load KG    static load on the load cell       temp C    temperature
 '   button     the machine's start/stop button    bad N     drop a pulse in each of the next N turns
-'   state      print the state                    quit
+'   off, on    power off (silent, deaf) and on     state     print the state       quit
 Module Dyno
     Const CLK As Double = 115200         ' period ticks per second
     Const ZERO_DEV As Integer = 1        ' load-cell count at no load
@@ -23,7 +23,7 @@ Module Dyno
     Private port As FileStream
     Private ReadOnly gate As New Object
     Private ReadOnly clock As Stopwatch = Stopwatch.StartNew()
-    Private streaming, paused As Boolean
+    Private streaming, paused, off As Boolean
     Private rpmSet, rpm As Double
     Private teeth As Integer = 120, teethSet As Integer = 120
     Private kp As Integer = 3, ki As Integer = 1, offs As Integer = 0, zeroSet As Integer, scaleSet As Integer
@@ -58,8 +58,12 @@ Module Dyno
     Private Sub Send(bytes As Byte())
         If bytes.Length = 0 Then Exit Sub
         SyncLock port
-            port.Write(bytes, 0, bytes.Length)
-            port.Flush()
+            Try
+                port.Write(bytes, 0, bytes.Length)
+                port.Flush()
+            Catch ex As IOException
+                Environment.Exit(0)
+            End Try
         End SyncLock
     End Sub
 
@@ -149,6 +153,7 @@ Module Dyno
             Dim now As Double = clock.Elapsed.TotalSeconds
             Dim out As New List(Of Byte)
             SyncLock gate
+                If off Then Continue Do
                 If rpm = 0 AndAlso Target() > 0 Then
                     teeth = teethSet
                     rpm = Math.Min(Target(), CRAWL)
@@ -187,7 +192,7 @@ Module Dyno
                 last = now
                 pend.Add(CByte(b))
                 SyncLock gate
-                    Parse(pend)
+                    If off Then pend.Clear() Else Parse(pend)
                 End SyncLock
             Loop
         Catch ex As IOException
@@ -269,6 +274,8 @@ Module Dyno
                 Case "load" : loadKg = Val(w(1))
                 Case "temp" : tempC = Val(w(1))
                 Case "bad" : badTurns = CInt(Val(w(1)))
+                Case "off" : off = True : streaming = False : rpm = 0 : rpmSet = 0
+                Case "on" : off = False
                 Case "button" : Send(New Byte() {AscW("@"c), 0})
                 Case "quit" : Environment.Exit(0)
                 Case "state", ""
