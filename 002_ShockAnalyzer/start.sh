@@ -12,9 +12,10 @@ mkdir -p "C:/TMP"
 export MONO_IOMAP=all
 port=COM${DYNO_PORT:-2}
 [ -p dyno.in ] || mkfifo dyno.in
-socat pty,raw,echo=0,link="$port" pty,raw,echo=0,link=dyno & socat_pid=$!
+socat pty,raw,echo=0,link="$port",ignoreeof pty,raw,echo=0,link=dyno,ignoreeof & socat_pid=$!
 trap 'kill $socat_pid 2>/dev/null; rm -f dyno.in' EXIT
 while [ ! -e dyno ] || [ ! -e "$port" ]; do sleep 0.1; done
+exec 3>"$port"  # kept open (never read) so that socat goes on when the program closes its port
 mono "$here/../stubs/dyno/bin/Debug/net48/dyno.exe" dyno control=dyno.in &
 if [ -n "${DISPLAY:-}" ]; then
   mono "$here/src/bin/Debug/net48/ShockAnalyzer.exe" "$@"

@@ -5,6 +5,7 @@
 Imports System.IO
 Imports System.Threading
 Imports System.Collections.Generic
+Imports System.Linq
 
 Public Class comms
     Public Enum DataParity
@@ -53,10 +54,21 @@ Public Class comms
         reader.Start()
     End Sub
 
+    Private Structure PollFd
+        Public fd As Integer
+        Public events As Short
+        Public revents As Short
+    End Structure
+    Private Declare Function poll Lib "libc" (ByRef fds As PollFd, ByVal nfds As UInteger, ByVal timeout As Integer) As Integer
+
+    ' Reads only what poll says is there, so that it stops soon after Close, before the file is
+    ' closed: a read left waiting would take bytes from the port opened next
     Private Sub ReadLoop(s As FileStream)
         Dim buf(4095) As Byte
+        Dim p As New PollFd With {.fd = s.SafeFileHandle.DangerousGetHandle().ToInt32(), .events = 1}
         Try
-            Do
+            Do While stream Is s
+                If poll(p, 1, 100) <= 0 Then Continue Do
                 Dim n As Integer = s.Read(buf, 0, buf.Length)
                 If n <= 0 Then Exit Do
                 SyncLock queue
@@ -74,6 +86,7 @@ Public Class comms
         Dim s As FileStream = stream
         stream = Nothing
         If s IsNot Nothing Then
+            reader.Join()
             Try
                 s.Dispose()
             Catch
@@ -83,6 +96,11 @@ Public Class comms
             queue.Clear()
         End SyncLock
     End Sub
+
+    ' The ports there are, by the names the program parses ("COM<n>")
+    Public Function GetPortNames() As String()
+        Return Directory.GetFiles(folder, "COM*").Select(Function(f) System.IO.Path.GetFileName(f)).Where(Function(n) IsNumeric(n.Substring(3))).ToArray()
+    End Function
 
     ' Waits at most Timeout ms for n bytes; returns how many came, or -1 when none did
     Public Function Read(n As Integer) As Integer

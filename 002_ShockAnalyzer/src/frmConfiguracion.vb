@@ -33,7 +33,7 @@ Friend Class frmConfiguracion
         pestaña.TabPages(3).Text = msg(39)
 
         Dim nombresPuertos() As String
-        nombresPuertos = SerialPort.GetPortNames
+        nombresPuertos = com.GetPortNames
         ' "TCP" always sits at index 0, so serial port i of the list is at index i + 1. Port
         ' number 0 stands for TCP.
         cmbCOM.Items.Add("TCP")

@@ -88,7 +88,7 @@ Partial Friend Class frmMain
         If dibujar Then
             ' The max speed text is taken from the grid before CalcularEscalas runs.
             If (grd.Rows.Count > 0) And (num_ensayo >= 0) Then
-                cadena_maxspeed = grd.Item("vmax", num_ensayo).Value
+                cadena_maxspeed = grd.Item("Vmax", num_ensayo).Value
             End If
 
             CalcularEscalas()

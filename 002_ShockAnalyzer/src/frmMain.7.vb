@@ -263,7 +263,7 @@ Partial Friend Class frmMain
             ' Drawing reuses the grid's vmax text and the spring fit from the processing pass. The
             ' spring arrays must already hold at least num_ensayo + 1 entries from
             ' Inicializar(False).
-            cadena_maxspeed = grd.Item("vmax", num_ensayo).Value
+            cadena_maxspeed = grd.Item("Vmax", num_ensayo).Value
             test_spring_offset = spring_offsets(num_ensayo)
             test_spring_slope = spring_slopes(num_ensayo)
         Else

@@ -1,5 +1,77 @@
-''' <summary>The jobs that drive or read the machine, run against the dyno stand-in (stubs/dyno).</summary>
+Imports System.Reflection
+
+''' <summary>
+''' The jobs that drive or read the machine, through the program's own code, against the dyno
+''' stand-in (stubs/dyno: 120 teeth, stroke 50, conrod 50, damper 1.2/0.4 Kg per mm/s in extension
+''' and 0.6/0.2 in compression, knee at 50 mm/s).
+''' </summary>
 Public Class MachineTests
+
+    Private Shared Function Priv(o As Object, name As String, ParamArray args() As Object) As Object
+        Return o.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(o, args)
+    End Function
+
+    ' What a window manager does when a dialog shows (Xvfb has none): activates it
+    Private Shared Sub Activated(d As Form)
+        Priv(d, "OnActivated", EventArgs.Empty)
+    End Sub
+
+    ' Closes the next message box (Mono's MessageBoxForm); returns its text. A box shown from a
+    ' timer's Tick stops Mono's timers, so this looks from another thread, through host's queue.
+    Private Shared Function WhenBox(host As Control) As Func(Of String)
+        Dim said As String = Nothing
+        Dim look As New MethodInvoker(Sub()
+                                          For Each b As Form In Application.OpenForms
+                                              If said Is Nothing AndAlso b.Visible AndAlso b.GetType().Name = "MessageBoxForm" Then
+                                                  said = CStr(b.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(b))
+                                                  b.Close()
+                                                  Exit For
+                                              End If
+                                          Next
+                                      End Sub)
+        Dim t As New Threading.Thread(Sub()
+                                          Do While said Is Nothing AndAlso Not host.IsDisposed
+                                              Threading.Thread.Sleep(100)
+                                              host.BeginInvoke(look)
+                                          Loop
+                                      End Sub) With {.IsBackground = True}
+        t.Start()
+        Return Function() said
+    End Function
+
+    Private Shared Function Said(text As String) As Boolean
+        SyncLock DynoSaid
+            Return DynoSaid.Contains(text)
+        End SyncLock
+    End Function
+
+    ' The main window on the dyno's port, past the start-up time in which Run is ignored
+    Private Shared Function StartOnDyno() As frmMain
+        Dyno()
+        Dim f As frmMain = StartMain(2)
+        Wait(Function() False, 1.5)
+        Wait(Function() f.estado.Panels(3).Text = msg(61), 5)
+        Return f
+    End Function
+
+    ' Runs a test of sequence seq (speed,wait,record;) from Run; returns frmRunning's good|bad turns at its end
+    Private Shared Function RecordTest(f As frmMain, seq As String, Optional during As Action(Of frmRunning) = Nothing) As String
+        Dim turns As String = ""
+        WhenShown(Of frmData)(Sub(d)
+                                  Activated(d)
+                                  d.grd.Rows.Clear()
+                                  For Each stp As String In seq.TrimEnd(";"c).Split(";"c)
+                                      d.grd.Rows.Add(stp.Split(","c))
+                                  Next
+                                  d.cmdEmpezar.PerformClick()
+                              End Sub)
+        WhenShown(Of frmRunning)(Sub(r)
+                                     AddHandler r.FormClosing, Sub() turns = r.estado.Panels(3).Text & "|" & r.estado.Panels(4).Text
+                                     If during IsNot Nothing Then during(r)
+                                 End Sub)
+        f.mnRun.PerformClick()
+        Return turns
+    End Function
 
     <Fact>
     Public Sub StatusShowsConnectedWhileDynoRunsAndReconnects()
@@ -14,66 +86,133 @@ Public Class MachineTests
     End Sub
 
     <Fact>
-    Public Sub MachineButtonOpensDataWithLiveReadings()
+    Public Sub MachineButtonOpensDataWithLiveReadingsAndZero()
         Dyno("load 5")
         Dyno("temp 40")
-        Dim f As frmMain = StartMain(2)
-        Wait(Function() False, 1.5)
-        Dim temp As String = "", force As Single
+        Dim f As frmMain = StartOnDyno()
+        Dim temp As String = "", force As Single, zeroed As Single = -1
         Dim shown As Func(Of Boolean) = WhenShown(Of frmData)(Sub(d)
                                                                   Wait(Function() d.txtTemp.Text = "40.0", 5)
                                                                   temp = d.txtTemp.Text
                                                                   force = d.relRPM.Value1
+                                                                  d.btnZero.PerformClick()
+                                                                  Wait(Function() d.relRPM.Value1 = 0, 2)
+                                                                  zeroed = d.relRPM.Value1
                                                                   d.Close()
                                                               End Sub)
         Dyno("button")
         Assert.True(Wait(shown))
         Assert.Equal("40.0", temp)
-        Assert.Equal(5.0F, force)
+        ' 5 Kg and the shock's spring where the crank stands (within 2.5 Kg)
+        Assert.InRange(force, 2.5F, 7.5F)
+        Assert.Equal(0.0F, zeroed)
+        ' the zero is the raw count of that force at the stand-in's 0.01 Kg a count over its count 1 at no load
+        Assert.InRange(CInt(Val(GetSetting("ShockAnalyzer", "channels", "ch01_zero"))), CInt(force * 100) - 5, CInt(force * 100) + 5)
+        SaveSetting("ShockAnalyzer", "channels", "ch01_zero", "1")
+        loadcell_zero = 1
         Dyno("load 0")
+        Dyno("temp 25")
         f.Close()
     End Sub
 
-    ' The main window on the dyno's port, past the start-up time in which Run is ignored
-    Private Function StartOnDyno() As frmMain
-        Dyno()
-        Dim f As frmMain = StartMain(2)
-        Wait(Function() False, 1.5)
-        Return f
-    End Function
-
-    ' Runs a test of sequence seq (speed,wait,record;) from Run; returns the running window's last status texts
-    Private Function RecordTest(f As frmMain, seq As String, Optional during As Action(Of frmRunning) = Nothing) As String
-        Dim status As String = ""
+    <Fact>
+    Public Sub TestSpeedRunTurnsAtSpeedInClosedAndOpenLoopWithPeaks()
+        Dim f As frmMain = StartOnDyno()
+        Dim rpm As New List(Of String)
         WhenShown(Of frmData)(Sub(d)
-                                  d.grd.Rows.Clear()
-                                  For Each stp As String In seq.TrimEnd(";"c).Split(";"c)
-                                      d.grd.Rows.Add(stp.Split(","c))
+                                  Activated(d)
+                                  d.cmbPosition.SelectedIndex = 0
+                                  d.txtSpeed.Text = "300"
+                                  For Each loopOpt As RadioButton In {d.optSpeed1, d.optSpeed0}
+                                      loopOpt.PerformClick()
+                                      d.cmdRun.PerformClick()
+                                      ' 300 mm/s on 50 mm: 114.6 rpm, sent as R 115 (closed) or O 293 of 1023 at 400 rpm (open)
+                                      Wait(Function() Int(ch_value(0)) >= 114 AndAlso d.txtPeakRPM.Text = "115", 8)
+                                      Wait(Function() False, 2)
+                                      rpm.Add(d.txtRPM.Text & " " & Int(ch_value(0)) & " " & d.txtPeakRPM.Text & " " & Math.Round(Val(d.txtPeakSpeed.Text) / 3))
+                                      d.cmdRun.PerformClick()
+                                      Wait(Function() ch_value(0) = 0, 5)
                                   Next
-                                  d.cmdEmpezar.PerformClick()
+                                  d.Close()
                               End Sub)
-        WhenShown(Of frmRunning)(Sub(r)
-                                     AddHandler r.FormClosing, Sub() status = r.estado.Panels(3).Text & "|" & r.estado.Panels(4).Text
-                                     If during IsNot Nothing Then during(r)
-                                 End Sub)
         f.mnRun.PerformClick()
-        Return status
-    End Function
+        ' peak shock speeds 338 and 336.7 mm/s, to the nearest 3
+        Assert.Equal({"114.6 114 115 113", "114.6 114 115 112"}, rpm)
+        Assert.True(Said("R 115") And Said("O 293"))
+        f.Close()
+    End Sub
 
     <Fact>
     Public Sub RecordedTestAddsRowWithMaximaAndSavesFile()
         Dim f As frmMain = StartOnDyno()
-        Dim status As String
-        Try
-            status = RecordTest(f, "300,1,2;")
-        Catch ex As Exception
-            Console.WriteLine("DBG " & total_ensayos & " " & num_ensayo & " " & f.grd.Rows.Count & " " & ensayos.Count & " " & f.grd.Columns.Contains("vmax"))
-            Throw
-        End Try
+        Dim name As String = test_Name
+        Assert.Equal(msg(110) & ": 2|" & msg(111) & ": 0", RecordTest(f, "300,1,2;"))
         Assert.False(running)
         Dim row As DataGridViewRow = f.grd.Rows(f.grd.Rows.Count - 1)
-        Console.WriteLine(status & " " & row.Cells("name").Value & " V " & row.Cells("Vmax").Value & " Ften " & row.Cells("Ften").Value & " Fcom " & row.Cells("Fcom").Value & " T " & row.Cells("tmax").Value & " len " & row.Cells("length").Value)
-        Console.WriteLine(String.Join(",", Directory.GetFiles(CurDir())))
+        Assert.Equal(name, row.Cells("name").Value)
+        ' two whole turns of 119 teeth; at 115 rpm the peak shock speed is 338 mm/s both ways
+        Assert.Equal(238, CInt(row.Cells("length").Value))
+        Assert.Equal("338.0", row.Cells("Vmax").Value)
+        Assert.InRange(Val(row.Cells("Ften").Value), 175.2 - 3, 175.2 + 3)
+        Assert.InRange(Val(row.Cells("Fcom").Value), 87.6 - 3, 87.6 + 3)
+        Assert.True(File.Exists(Path.Combine(CurDir(), name & ".shk")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EscapeInRunningOrF5OnMainEndsTestEarly()
+        Dim f As frmMain = StartOnDyno()
+        For Each key As Keys In {Keys.Escape, Keys.F5}
+            RecordTest(f, "300,0,50;", Sub(r)
+                                           Wait(Function() status = 1 AndAlso contador > 300, 10)
+                                           Priv(If(key = Keys.F5, CObj(f), r), "OnKeyDown", New KeyEventArgs(key))
+                                       End Sub)
+            Assert.False(running)
+            Dim length As Integer = CInt(f.grd.Rows(f.grd.Rows.Count - 1).Cells("length").Value)
+            Assert.InRange(length, 300, 50 * 119 - 1)
+        Next
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub WrongTurnsStopWithMessageThenRunGoesOn()
+        Dim f As frmMain = StartOnDyno()
+        Dim box As Func(Of String) = WhenBox(f)
+        Dyno("bad 3")
+        Dim turns As String = RecordTest(f, "300,0,1;")
+        Assert.Contains(msg(112) & " 120" & msg(113), box())
+        Assert.Equal(msg(110) & ": 1|" & msg(111) & ": 0", turns)
+        Dyno("bad 0")
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LoadCellZeroAndCalibrationGiveTheWeightPut()
+        Dim f As frmMain = StartOnDyno()
+        Dim shown As Func(Of Boolean) = WhenShown(Of frmLoadCell)(Sub(l)
+                                                                      Dyno("load 6") ' a load that keeps the zero count positive
+                                                                      Wait(Function() Said("stopped at tooth " & 0) OrElse ch_value(0) = 0, 5)
+                                                                      Wait(Function() False, 1)
+                                                                      l.btnZero.PerformClick()
+                                                                      Dyno("load 16")
+                                                                      Wait(Function() ch_raw(1) = loadcell_zero + 1000, 3)
+                                                                      l.btnNext.PerformClick()
+                                                                      l.txtWeight.Text = "10"
+                                                                      l.btnCalibrate.PerformClick()
+                                                                      Wait(Function() l.lblLoadCell.Text = "10.0", 2)
+                                                                      Assert.Equal("10.0", l.lblLoadCell.Text)
+                                                                      l.txtVFD.Text = "100"
+                                                                      Priv(l.txtVFD, "OnValidated", EventArgs.Empty)
+                                                                      Assert.True(Wait(Function() Said("turning"), 3))
+                                                                      l.btnOK.PerformClick()
+                                                                  End Sub)
+        f.cmdLoadCell.PerformClick()
+        Assert.True(shown())
+        Assert.Equal(0.01, Val(GetSetting("ShockAnalyzer", "channels", "ch01_scale")))
+        Assert.True(Wait(Function() Said("stopped at tooth " & 0) OrElse DynoSaid.Any(Function(s) s.StartsWith("stopped")), 5))
+        Dim dRaw As Long = ch_raw(1) - loadcell_zero
+        Assert.Equal(10.0F, CSng(Math.Round(dRaw * ch_scale(1), 1)))
+        Dyno("load 0")
         f.Close()
     End Sub
 End Class

@@ -23,6 +23,7 @@ Friend Module TestEnv
     End Function
 
     ''' <summary>Shows the main window as the program starts it (frmMain_Load) from the data folder.</summary>
+    Private lastMain As frmMain
     Public Function StartMain(Optional port As Integer = 9) As frmMain
         Directory.SetCurrentDirectory(DataFolder)
         SaveSetting("ShockAnalyzer", "main", "path", Path.Combine(DataFolder, "saved"))
@@ -30,8 +31,13 @@ Friend Module TestEnv
         ' a new port object finds its ports in the data folder, as when the program starts there
         com.Close()
         com = New comms
+        ' and no tests yet, as in a new process
+        ensayos.Clear() : total_ensayos = 0
+        ' the last main window's port timers stop with it, as with its process
+        If lastMain IsNot Nothing Then lastMain.tmrReadCommPort.Enabled = False : lastMain.tmrRun.Enabled = False
         frmMain.DefInstance = Nothing
         Dim f As frmMain = frmMain.DefInstance
+        lastMain = f
         f.Show()
         Application.DoEvents()
         Return f
@@ -60,6 +66,7 @@ Friend Module TestEnv
     End Function
 
     Private socat, dynoProc As Process
+    Private holder As FileStream
     Public ReadOnly DynoSaid As New List(Of String)
 
     ''' <summary>
@@ -68,9 +75,11 @@ Friend Module TestEnv
     ''' </summary>
     Public Sub Dyno(Optional command As String = "state")
         If socat Is Nothing OrElse socat.HasExited Then
-            socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=COM2 pty,raw,echo=0,link=dyno") With {.UseShellExecute = False, .WorkingDirectory = DataFolder})
+            socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=COM2,ignoreeof pty,raw,echo=0,link=dyno,ignoreeof") With {.UseShellExecute = False, .WorkingDirectory = DataFolder})
             AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not socat.HasExited Then socat.Kill()
             While Not File.Exists(Path.Combine(DataFolder, "dyno")) : Thread.Sleep(50) : End While
+            ' kept open (never read) so that socat goes on after the program closes its port
+            holder = New FileStream(Path.Combine(DataFolder, "COM2"), FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
         End If
         If dynoProc Is Nothing OrElse dynoProc.HasExited Then
             Dim exe As String = Path.Combine(Repo, "..", "stubs", "dyno", "bin", "Debug", "net48", "dyno.exe")

@@ -20,7 +20,7 @@ Module Dyno
 
     Private ReadOnly opt As New Dictionary(Of String, String) From {
         {"stroke", "50"}, {"conrod", "50"}, {"angle", "0"}, {"spring", "0.1"}, {"vsd", "400"}, {"version", "2.0"}, {"control", ""}}
-    Private port As FileStream
+    Private port, portOut As FileStream         ' one to read, one to write: a read waiting for input holds the stream
     Private ReadOnly gate As New Object
     Private ReadOnly clock As Stopwatch = Stopwatch.StartNew()
     Private streaming, paused, off As Boolean
@@ -38,7 +38,8 @@ Module Dyno
             Dim kv As String() = a.Split("="c)
             opt(kv(0)) = kv(1)
         Next
-        port = New FileStream(args(0), FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
+        port = New FileStream(args(0), FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+        portOut = New FileStream(args(0), FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
         Dim reader As New Thread(AddressOf ReadPort) With {.IsBackground = True}
         reader.Start()
         Dim control As New Thread(AddressOf ReadControl) With {.IsBackground = True}
@@ -57,10 +58,10 @@ Module Dyno
 
     Private Sub Send(bytes As Byte())
         If bytes.Length = 0 Then Exit Sub
-        SyncLock port
+        SyncLock portOut
             Try
-                port.Write(bytes, 0, bytes.Length)
-                port.Flush()
+                portOut.Write(bytes, 0, bytes.Length)
+                portOut.Flush()
             Catch ex As IOException
                 Environment.Exit(0)
             End Try
@@ -222,7 +223,7 @@ Module Dyno
             Else
                 Select Case ChrW(c)
                     Case "R"c : streaming = True : paused = False
-                    Case "S"c : streaming = False : paused = True
+                    Case "S"c : streaming = False : paused = stopAt < 0   ' a pending K stop still ends at its tooth
                     Case "&"c
                         Dim out As New List(Of Byte)
                         Frame(out, &HD0, kp) : Frame(out, &HC9, ki) : Frame(out, &HD4, offs) : Frame(out, &HD8, teethSet)
