@@ -215,4 +215,53 @@ Public Class MachineTests
         Dyno("load 0")
         f.Close()
     End Sub
+
+    Private Shared Function SaidSince(n As Integer, text As String) As Boolean
+        SyncLock DynoSaid
+            Return DynoSaid.Skip(n).Any(Function(l) l.StartsWith(text))
+        End SyncLock
+    End Function
+
+    <Fact>
+    Public Sub ConfigurationReadsBackAndWritesTheController()
+        Dim f As frmMain = StartOnDyno()
+        Dim n As Integer = DynoSaid.Count
+        Dim kp As Integer = -1, teeth As String = ""
+        WhenShown(Of frmConfiguracion)(Sub(c)
+                                           Wait(Function() c.cmbKp.SelectedIndex = 3, 3) ' the stand-in's Kp index; the settings hold 1
+                                           kp = c.cmbKp.SelectedIndex
+                                           teeth = c.txtDientes.Text
+                                           c.cmbKi.SelectedIndex = 2
+                                           Priv(c.txtDientes, "OnValidated", EventArgs.Empty)
+                                           Wait(Function() SaidSince(n, "I 2") AndAlso SaidSince(n, "teeth 120"), 3)
+                                           c.Close()
+                                       End Sub)
+        f.mnConfiguracion.PerformClick()
+        Assert.Equal(3, kp)
+        Assert.Equal("120", teeth.Trim())
+        Assert.True(SaidSince(n, "I 2") And SaidSince(n, "teeth 120"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ComAutoFindsTheDynoPort()
+        Dyno()
+        Dim f As frmMain = StartMain(9)
+        f.mnAuto.PerformClick()
+        Assert.Equal(2, CInt(puerto))
+        Assert.True(Wait(Function() f.estado.Panels(3).Text = msg(61)))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub JogTurnsTheMachineSlowlyAndStopsIt()
+        Dim f As frmMain = StartOnDyno()
+        Wait(Function() ch_value(0) = 0, 5)
+        Dim n As Integer = DynoSaid.Count
+        f.chkMove.Checked = True
+        Assert.True(Wait(Function() SaidSince(n, "O 20") AndAlso SaidSince(n, "turning"), 3))
+        f.chkMove.Checked = False
+        Assert.True(Wait(Function() SaidSince(n, "O 0") AndAlso SaidSince(n, "stopped at tooth"), 5))
+        f.Close()
+    End Sub
 End Class
