@@ -54,10 +54,21 @@ Public Class comms
         reader.Start()
     End Sub
 
+    Private Structure PollFd
+        Public fd As Integer
+        Public events As Short
+        Public revents As Short
+    End Structure
+    Private Declare Function poll Lib "libc" (ByRef fds As PollFd, ByVal nfds As UInteger, ByVal timeout As Integer) As Integer
+
+    ' Reads only what poll says is there, so that it stops soon after Close, before the file is
+    ' closed: a read left waiting would take bytes from the port opened next
     Private Sub ReadLoop(s As FileStream)
         Dim buf(4095) As Byte
+        Dim p As New PollFd With {.fd = s.SafeFileHandle.DangerousGetHandle().ToInt32(), .events = 1}
         Try
-            Do
+            Do While stream Is s
+                If poll(p, 1, 100) <= 0 Then Continue Do
                 Dim n As Integer = s.Read(buf, 0, buf.Length)
                 If n <= 0 Then Exit Do
                 SyncLock queue
@@ -75,6 +86,7 @@ Public Class comms
         Dim s As FileStream = stream
         stream = Nothing
         If s IsNot Nothing Then
+            reader.Join()
             Try
                 s.Dispose()
             Catch

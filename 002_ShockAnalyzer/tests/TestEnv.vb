@@ -23,16 +23,25 @@ Friend Module TestEnv
     End Function
 
     ''' <summary>Shows the main window as the program starts it (frmMain_Load) from the data folder.</summary>
-    Public Function StartMain() As frmMain
+    Private lastMain As frmMain
+    Public Function StartMain(Optional port As Integer = 9) As frmMain
         Directory.SetCurrentDirectory(DataFolder)
         ' The port stand-in finds its ports in the folder it was made in
         modulo.com = New comms()
         ' as in a new process: no tests kept from an earlier window
         modulo.ensayos = New Collection()
         SaveSetting("ShockAnalyzer", "main", "path", Path.Combine(DataFolder, "saved"))
-        SaveSetting("ShockAnalyzer", "main", "commport", "9")
+        SaveSetting("ShockAnalyzer", "main", "commport", CStr(port))
+        ' a new port object finds its ports in the data folder, as when the program starts there
+        com.Close()
+        com = New comms
+        ' and no tests yet, as in a new process
+        ensayos.Clear() : total_ensayos = 0
+        ' the last main window's port timers stop with it, as with its process
+        If lastMain IsNot Nothing Then lastMain.tmrReadCommPort.Enabled = False : lastMain.tmrRun.Enabled = False
         frmMain.DefInstance = Nothing
         Dim f As frmMain = frmMain.DefInstance
+        lastMain = f
         f.Show()
         Application.DoEvents()
         Return f
@@ -58,5 +67,43 @@ Friend Module TestEnv
                              End Sub
         tmr.Start()
         Return Function() done
+    End Function
+
+    Private socat, dynoProc As Process
+    Private holder As FileStream
+    Public ReadOnly DynoSaid As New List(Of String)
+
+    ''' <summary>
+    ''' Starts the dyno stand-in on COM2 of the data folder (with socat, once) when it is not
+    ''' running, then gives it a control line ("load 10", "button", "bad 6", "off" ...).
+    ''' </summary>
+    Public Sub Dyno(Optional command As String = "state")
+        If socat Is Nothing OrElse socat.HasExited Then
+            socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=COM2,ignoreeof pty,raw,echo=0,link=dyno,ignoreeof") With {.UseShellExecute = False, .WorkingDirectory = DataFolder})
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not socat.HasExited Then socat.Kill()
+            While Not File.Exists(Path.Combine(DataFolder, "dyno")) : Thread.Sleep(50) : End While
+            ' kept open (never read) so that socat goes on after the program closes its port
+            holder = New FileStream(Path.Combine(DataFolder, "COM2"), FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
+        End If
+        If dynoProc Is Nothing OrElse dynoProc.HasExited Then
+            Dim exe As String = Path.Combine(Repo, "..", "stubs", "dyno", "bin", "Debug", "net48", "dyno.exe")
+            dynoProc = Process.Start(New ProcessStartInfo("mono", """" & exe & """ dyno") With {.UseShellExecute = False, .WorkingDirectory = DataFolder, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+            AddHandler dynoProc.OutputDataReceived, Sub(s, e)
+                                                        If e.Data IsNot Nothing Then SyncLock DynoSaid : DynoSaid.Add(e.Data) : End SyncLock
+                                                    End Sub
+            dynoProc.BeginOutputReadLine()
+        End If
+        dynoProc.StandardInput.WriteLine(command)
+    End Sub
+
+    ''' <summary>Lets the program run (timers, port reading) until until() holds or seconds pass.</summary>
+    Public Function Wait(until As Func(Of Boolean), Optional seconds As Double = 10) As Boolean
+        Dim limit As DateTime = DateTime.Now.AddSeconds(seconds)
+        Do Until until()
+            If DateTime.Now > limit Then Return False
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+        Return True
     End Function
 End Module
