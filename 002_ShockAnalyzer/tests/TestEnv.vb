@@ -22,14 +22,11 @@ Friend Module TestEnv
         Return dir
     End Function
 
-    ''' <summary>Shows the main window as the program starts it (frmMain_Load) from the data folder.</summary>
     Private lastMain As frmMain
+
+    ''' <summary>Shows the main window as the program starts it (frmMain_Load) from the data folder.</summary>
     Public Function StartMain(Optional port As Integer = 9) As frmMain
         Directory.SetCurrentDirectory(DataFolder)
-        ' The port stand-in finds its ports in the folder it was made in
-        modulo.com = New comms()
-        ' as in a new process: no tests kept from an earlier window
-        modulo.ensayos = New Collection()
         SaveSetting("ShockAnalyzer", "main", "path", Path.Combine(DataFolder, "saved"))
         SaveSetting("ShockAnalyzer", "main", "commport", CStr(port))
         ' a new port object finds its ports in the data folder, as when the program starts there
