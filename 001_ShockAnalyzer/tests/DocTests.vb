@@ -192,11 +192,15 @@ Public Class DocTests
         doc_LoadTest(SaveSample("units"))
         Dim kg As Double = Val(Cell(f, 0, "Ften").Split(";"c)(1))
         Dim mm As Double = Val(Cell(f, 0, "Lmax"))
-        unitsForce = 0 : unitsVel = 0
+        ' Newton and metre chosen in the configuration dialog
+        Dim shown = WhenShown(Of frmConfiguracion)(Sub(x)
+                                                      x.cmbForce.SelectedIndex = 0
+                                                      x.cmbVel.SelectedIndex = 0
+                                                      x.cmdAceptar.PerformClick()
+                                                  End Sub)
         Try
-            ConstantesEscalas()
-            f.LoadGrid()
-            at.UpdateGrid()
+            f.mnConfiguracion.PerformClick()
+            Assert.True(shown())
             Assert.Equal("Fcom", f.grd.Columns("Fcom").Name)
             Assert.EndsWith("(N)", f.grd.Columns("Ften").HeaderText)
             Assert.InRange(Val(Cell(f, 0, "Ften").Split(";"c)(1)), kg * 9.8 - 1, kg * 9.8 + 1)
@@ -204,6 +208,8 @@ Public Class DocTests
         Finally
             unitsForce = 1 : unitsVel = 1
             ConstantesEscalas()
+            SaveSetting("ShockAnalyzer21", "main", "units_force", "1")
+            SaveSetting("ShockAnalyzer21", "main", "units_vel", "1")
         End Try
         f.Close()
     End Sub
