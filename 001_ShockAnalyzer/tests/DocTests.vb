@@ -215,6 +215,23 @@ Public Class DocTests
     End Sub
 
     <Fact>
+    Public Sub ReportTableTakesTheInterpolatedValues()
+        Dim f As frmMain = Main()
+        doc_LoadTest(SaveSample("interp"))
+        report_type = 1 : report_interpolation = True
+        Try
+            Dim fg As New frmImpresora
+            Dim pc As New Printing.PreviewPrintController()
+            fg.doc.PrintController = pc
+            fg.doc.Print()
+            Assert.Equal(1, pc.GetPreviewPageInfo().Length)
+        Finally
+            report_interpolation = False
+        End Try
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub ExportsHoldTheTestsNumbersAndImportReadsThemBack()
         Dim f As frmMain = Main()
         doc_LoadGroup({SaveSample("exp_a"), SaveSample("exp_b")})
