@@ -18,13 +18,13 @@ Public Class MachineTests
 
     ' Closes the next message box (Mono's MessageBoxForm); returns its text. A box shown from a
     ' timer's Tick stops Mono's timers, so this looks from another thread, through host's queue.
-    Private Shared Function WhenBox(host As Control) As Func(Of String)
+    Private Shared Function WhenBox(host As Control, Optional answer As DialogResult = DialogResult.None) As Func(Of String)
         Dim said As String = Nothing
         Dim look As New MethodInvoker(Sub()
                                           For Each b As Form In Application.OpenForms
                                               If said Is Nothing AndAlso b.Visible AndAlso b.GetType().Name = "MessageBoxForm" Then
                                                   said = CStr(b.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(b))
-                                                  b.Close()
+                                                  If answer = DialogResult.None Then b.Close() Else b.DialogResult = answer
                                                   Exit For
                                               End If
                                           Next
@@ -112,6 +112,36 @@ Public Class MachineTests
         loadcell_zero = 1
         Dyno("load 0")
         Dyno("temp 25")
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DataProfilesKeepTheirSequencesAndPositionGivesStroke()
+        Dim f As frmMain = StartOnDyno()
+        Dim seen As New List(Of String), n As Integer
+        WhenShown(Of frmData)(Sub(d)
+                                  Activated(d)
+                                  d.cmbPosition.SelectedIndex = 1 ' Long|75|0 in position.ini
+                                  seen.Add(Val(d.txtStroke.Text) & " " & Val(d.txtAngle.Text))
+                                  n = d.cmbProfiles.Items.Count
+                                  d.cmdAddProfile.PerformClick()
+                                  seen.Add(d.cmbProfiles.Text & " " & d.grd.Rows.Count)
+                                  d.grd.Rows.Add("100", "1", "2")
+                                  Priv(d.grd, "OnCellValidated", New DataGridViewCellEventArgs(2, 0))
+                                  seen.Add(GetSetting("ShockAnalyzer", "profiles", "profile_" & n))
+                                  d.cmbProfiles.SelectedIndex = 0
+                                  Dim first As String = test_seq
+                                  d.cmbProfiles.SelectedIndex = n
+                                  seen.Add(d.grd.Item(0, 0).Value & " " & d.grd.Rows.Count)
+                                  WhenBox(f, DialogResult.Yes)
+                                  d.cmdRemoveProfile.PerformClick()
+                                  seen.Add(GetSetting("ShockAnalyzer", "profiles", "number") & " " & GetSetting("ShockAnalyzer", "profiles", "profile_" & n, "gone") & " " & (test_seq = first))
+                                  d.cmbPosition.SelectedIndex = 0
+                                  d.Close()
+                              End Sub)
+        f.mnRun.PerformClick()
+        ' the new profile (empty grid), its grid row saved with it, chosen again, removed (back to the first)
+        Assert.Equal({"75 0", "PROFILE " & n + 1 & " 1", "PROFILE " & n + 1 & "|100,1,2;", "100 2", n & " gone True"}, seen)
         f.Close()
     End Sub
 
