@@ -274,6 +274,42 @@ Public Class MachineTests
     End Sub
 
     <Fact>
+    Public Sub ConfigurationMotorTestsTurnTheMachineAndStopItAtThePosition()
+        ' min PWM 100 (39 rpm, a turn in 1.5 s); stop a quarter turn past the position's angle (0): 30 teeth past the index
+        For Each kv As String() In {({"min_pwm", "100"}), ({"stop_position", "3"}), ({"teeth_to_stop", "0"})}
+            SaveSetting("ShockAnalyzer", "main", kv(0), kv(1))
+        Next
+        Dim f As frmMain = StartOnDyno()
+        Dim n As Integer = DynoSaid.Count
+        Dim pid As String = ""
+        WhenShown(Of frmConfiguracion)(Sub(c)
+                                           c.pestaña.SelectedTab = c.tab_VFD
+                                           c.txtTestRPM.Text = "120"
+                                           For Each t As Button In {c.cmdTestMax, c.cmdTestMin, c.cmdTestPID}
+                                               Dim m As Integer = DynoSaid.Count
+                                               t.PerformClick()
+                                               Wait(Function() If(t Is c.cmdTestPID, c.txtRPM.Text = "120", SaidSince(m, "turning")), 5)
+                                               If t Is c.cmdTestPID Then pid = c.txtRPM.Text
+                                               t.PerformClick()
+                                               Wait(Function() SaidSince(m, "stopped at tooth"), 8)
+                                           Next
+                                           c.Close()
+                                       End Sub)
+        f.mnConfiguracion.PerformClick()
+        f.Close()
+        For Each kv As String() In {({"min_pwm", "20"}), ({"stop_position", "0"}), ({"teeth_to_stop", "15"})}
+            SaveSetting("ShockAnalyzer", "main", kv(0), kv(1))
+        Next
+        Assert.Equal("120", pid)
+        Dim sent As String()
+        SyncLock DynoSaid
+            sent = DynoSaid.Skip(n).Where(Function(l) l.StartsWith("O") OrElse l.StartsWith("R") OrElse l.StartsWith("K") OrElse l.StartsWith("stopped")).ToArray()
+        End SyncLock
+        Assert.Equal({"O 1023", "O 100", "K 30", "stopped at tooth 30", "O 100", "O 100", "K 30", "stopped at tooth 30",
+                      "R 120", "O 100", "K 30", "stopped at tooth 30"}, sent)
+    End Sub
+
+    <Fact>
     Public Sub ComAutoFindsTheDynoPort()
         Dyno()
         Dim f As frmMain = StartMain(9)
