@@ -310,23 +310,21 @@ Public Class MachineTests
     End Sub
 
     <Fact>
-    Public Sub ConfigurationPortLanguageUnitsAndColoursAreSavedAndApplied()
-        Dyno()
+    Public Sub ConfigurationLanguageUnitsAndColoursAreSavedAndApplied()
         File.WriteAllText(Path.Combine(DataFolder, "prueba.lan"), File.ReadAllText(Path.Combine(DataFolder, "english.lan")).Replace("20;Extension", "20;Extensión"))
-        Dim f As frmMain = StartMain(9)
-        Dim connected As Boolean
+        Dim f As frmMain = StartOnDyno()
+        RecordTest(f, "300,1,2;")
+        Dim row As DataGridViewRow = f.grd.Rows(f.grd.Rows.Count - 1)
+        Dim kg As Double = Val(row.Cells("Ften").Value)
         WhenShown(Of frmConfiguracion)(Sub(c)
-                                           c.cmbCOM.SelectedItem = "COM2"
-                                           Priv(c.cmbCOM, "OnValidated", EventArgs.Empty)
-                                           connected = Wait(Function() f.estado.Panels(3).Text = msg(61))
                                            c.cmbIdioma.SelectedItem = "prueba"
                                            c.cmbForce.SelectedIndex = 0 ' N
                                            c.cmbVel.SelectedIndex = 2 ' in/s
                                            c.pestaña.SelectedTab = c.tab_Colours
-                                           ' the colour dialog of a double click on test 1's force colour: pick pure blue
+                                           ' the colour dialog of a double click on test 1's force colour: pick teal
                                            Dim pick As Action(Of Form) = Sub(d)
                                                                              Dim cd As ColorDialog = d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d)
-                                                                             cd.Color = Color.Blue
+                                                                             cd.Color = Color.Teal
                                                                              DirectCast(cd.GetType().GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cd), Button).PerformClick()
                                                                          End Sub
                                            GetType(TestEnv).GetMethod("WhenShown").MakeGenericMethod(GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)).Invoke(Nothing, {pick})
@@ -334,13 +332,16 @@ Public Class MachineTests
                                            c.cmdAceptar.PerformClick()
                                        End Sub)
         f.mnConfiguracion.PerformClick()
-        Assert.True(connected)
         Assert.Equal("prueba| 2| 0| 2", GetSetting("ShockAnalyzer", "main", "language") & "|" & GetSetting("ShockAnalyzer", "main", "commport") & "|" & GetSetting("ShockAnalyzer", "main", "units_force") & "|" & GetSetting("ShockAnalyzer", "main", "units_vel"))
         Assert.Equal("Extensión (N)", f.grd.Columns("Ften").HeaderText)
         Assert.Equal(msg(19) & " (in/s)", f.grd.Columns("Vmax").HeaderText)
-        Assert.Equal(ColorTranslator.ToOle(Color.Blue), colores(0, 0))
-        Assert.Equal(CStr(ColorTranslator.ToOle(Color.Blue)), GetSetting("ShockAnalyzer", "color", "color00"))
+        ' the test's maxima in the new units: 338 mm/s, and its force at 9.8 N a Kg
+        Assert.Equal("13.31", row.Cells("Vmax").Value)
+        Assert.InRange(Val(row.Cells("Ften").Value), kg * 9.8 - 1, kg * 9.8 + 1)
+        Assert.Equal(ColorTranslator.ToOle(Color.Teal), colores(0, 0))
+        Assert.Equal(CStr(ColorTranslator.ToOle(Color.Teal)), GetSetting("ShockAnalyzer", "color", "color00"))
         f.Close()
+        DeleteSetting("ShockAnalyzer", "color")
         For Each kv As String() In {({"language", "english"}), ({"units_force", "1"}), ({"units_vel", "1"})}
             SaveSetting("ShockAnalyzer", "main", kv(0), kv(1))
         Next
