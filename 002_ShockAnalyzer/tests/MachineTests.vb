@@ -18,13 +18,13 @@ Public Class MachineTests
 
     ' Closes the next message box (Mono's MessageBoxForm); returns its text. A box shown from a
     ' timer's Tick stops Mono's timers, so this looks from another thread, through host's queue.
-    Private Shared Function WhenBox(host As Control) As Func(Of String)
+    Private Shared Function WhenBox(host As Control, Optional answer As DialogResult = DialogResult.None) As Func(Of String)
         Dim said As String = Nothing
         Dim look As New MethodInvoker(Sub()
                                           For Each b As Form In Application.OpenForms
                                               If said Is Nothing AndAlso b.Visible AndAlso b.GetType().Name = "MessageBoxForm" Then
                                                   said = CStr(b.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(b))
-                                                  b.Close()
+                                                  If answer = DialogResult.None Then b.Close() Else b.DialogResult = answer
                                                   Exit For
                                               End If
                                           Next
@@ -112,6 +112,36 @@ Public Class MachineTests
         loadcell_zero = 1
         Dyno("load 0")
         Dyno("temp 25")
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DataProfilesKeepTheirSequencesAndPositionGivesStroke()
+        Dim f As frmMain = StartOnDyno()
+        Dim seen As New List(Of String), n As Integer
+        WhenShown(Of frmData)(Sub(d)
+                                  Activated(d)
+                                  d.cmbPosition.SelectedIndex = 1 ' Long|75|0 in position.ini
+                                  seen.Add(Val(d.txtStroke.Text) & " " & Val(d.txtAngle.Text))
+                                  n = d.cmbProfiles.Items.Count
+                                  d.cmdAddProfile.PerformClick()
+                                  seen.Add(d.cmbProfiles.Text & " " & d.grd.Rows.Count)
+                                  d.grd.Rows.Add("100", "1", "2")
+                                  Priv(d.grd, "OnCellValidated", New DataGridViewCellEventArgs(2, 0))
+                                  seen.Add(GetSetting("ShockAnalyzer", "profiles", "profile_" & n))
+                                  d.cmbProfiles.SelectedIndex = 0
+                                  Dim first As String = test_seq
+                                  d.cmbProfiles.SelectedIndex = n
+                                  seen.Add(d.grd.Item(0, 0).Value & " " & d.grd.Rows.Count)
+                                  WhenBox(f, DialogResult.Yes)
+                                  d.cmdRemoveProfile.PerformClick()
+                                  seen.Add(GetSetting("ShockAnalyzer", "profiles", "number") & " " & GetSetting("ShockAnalyzer", "profiles", "profile_" & n, "gone") & " " & (test_seq = first))
+                                  d.cmbPosition.SelectedIndex = 0
+                                  d.Close()
+                              End Sub)
+        f.mnRun.PerformClick()
+        ' the new profile (empty grid), its grid row saved with it, chosen again, removed (back to the first)
+        Assert.Equal({"75 0", "PROFILE " & n + 1 & " 1", "PROFILE " & n + 1 & "|100,1,2;", "100 2", n & " gone True"}, seen)
         f.Close()
     End Sub
 
@@ -241,6 +271,80 @@ Public Class MachineTests
         Assert.Equal("120", teeth.Trim())
         Assert.True(SaidSince(n, "I 2") And SaidSince(n, "teeth 120"))
         f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ConfigurationMotorTestsTurnTheMachineAndStopItAtThePosition()
+        ' min PWM 100 (39 rpm, a turn in 1.5 s); stop a quarter turn past the position's angle (0): 30 teeth past the index
+        For Each kv As String() In {({"min_pwm", "100"}), ({"stop_position", "3"}), ({"teeth_to_stop", "0"})}
+            SaveSetting("ShockAnalyzer", "main", kv(0), kv(1))
+        Next
+        Dim f As frmMain = StartOnDyno()
+        Dim n As Integer = DynoSaid.Count
+        Dim pid As String = ""
+        WhenShown(Of frmConfiguracion)(Sub(c)
+                                           c.pestaña.SelectedTab = c.tab_VFD
+                                           c.txtTestRPM.Text = "120"
+                                           For Each t As Button In {c.cmdTestMax, c.cmdTestMin, c.cmdTestPID}
+                                               Dim m As Integer = DynoSaid.Count
+                                               t.PerformClick()
+                                               Wait(Function() If(t Is c.cmdTestPID, c.txtRPM.Text = "120", SaidSince(m, "turning")), 5)
+                                               If t Is c.cmdTestPID Then pid = c.txtRPM.Text
+                                               t.PerformClick()
+                                               Wait(Function() SaidSince(m, "stopped at tooth"), 8)
+                                           Next
+                                           c.Close()
+                                       End Sub)
+        f.mnConfiguracion.PerformClick()
+        f.Close()
+        For Each kv As String() In {({"min_pwm", "20"}), ({"stop_position", "0"}), ({"teeth_to_stop", "15"})}
+            SaveSetting("ShockAnalyzer", "main", kv(0), kv(1))
+        Next
+        Assert.Equal("120", pid)
+        Dim sent As String()
+        SyncLock DynoSaid
+            sent = DynoSaid.Skip(n).Where(Function(l) l.StartsWith("O") OrElse l.StartsWith("R") OrElse l.StartsWith("K") OrElse l.StartsWith("stopped")).ToArray()
+        End SyncLock
+        Assert.Equal({"O 1023", "O 100", "K 30", "stopped at tooth 30", "O 100", "O 100", "K 30", "stopped at tooth 30",
+                      "R 120", "O 100", "K 30", "stopped at tooth 30"}, sent)
+    End Sub
+
+    <Fact>
+    Public Sub ConfigurationLanguageUnitsAndColoursAreSavedAndApplied()
+        File.WriteAllText(Path.Combine(DataFolder, "prueba.lan"), File.ReadAllText(Path.Combine(DataFolder, "english.lan")).Replace("20;Extension", "20;Extensión"))
+        Dim f As frmMain = StartOnDyno()
+        RecordTest(f, "300,1,2;")
+        Dim row As DataGridViewRow = f.grd.Rows(f.grd.Rows.Count - 1)
+        Dim kg As Double = Val(row.Cells("Ften").Value)
+        WhenShown(Of frmConfiguracion)(Sub(c)
+                                           c.cmbIdioma.SelectedItem = "prueba"
+                                           c.cmbForce.SelectedIndex = 0 ' N
+                                           c.cmbVel.SelectedIndex = 2 ' in/s
+                                           c.pestaña.SelectedTab = c.tab_Colours
+                                           ' the colour dialog of a double click on test 1's force colour: pick teal
+                                           Dim pick As Action(Of Form) = Sub(d)
+                                                                             Dim cd As ColorDialog = d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d)
+                                                                             cd.Color = Color.Teal
+                                                                             DirectCast(cd.GetType().GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cd), Button).PerformClick()
+                                                                         End Sub
+                                           GetType(TestEnv).GetMethod("WhenShown").MakeGenericMethod(GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)).Invoke(Nothing, {pick})
+                                           Priv(c.grd, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 0))
+                                           c.cmdAceptar.PerformClick()
+                                       End Sub)
+        f.mnConfiguracion.PerformClick()
+        Assert.Equal("prueba| 2| 0| 2", GetSetting("ShockAnalyzer", "main", "language") & "|" & GetSetting("ShockAnalyzer", "main", "commport") & "|" & GetSetting("ShockAnalyzer", "main", "units_force") & "|" & GetSetting("ShockAnalyzer", "main", "units_vel"))
+        Assert.Equal("Extensión (N)", f.grd.Columns("Ften").HeaderText)
+        Assert.Equal(msg(19) & " (in/s)", f.grd.Columns("Vmax").HeaderText)
+        ' the test's maxima in the new units: 338 mm/s, and its force at 9.8 N a Kg
+        Assert.Equal("13.31", row.Cells("Vmax").Value)
+        Assert.InRange(Val(row.Cells("Ften").Value), kg * 9.8 - 1, kg * 9.8 + 1)
+        Assert.Equal(ColorTranslator.ToOle(Color.Teal), colores(0, 0))
+        Assert.Equal(CStr(ColorTranslator.ToOle(Color.Teal)), GetSetting("ShockAnalyzer", "color", "color00"))
+        f.Close()
+        DeleteSetting("ShockAnalyzer", "color")
+        For Each kv As String() In {({"language", "english"}), ({"units_force", "1"}), ({"units_vel", "1"})}
+            SaveSetting("ShockAnalyzer", "main", kv(0), kv(1))
+        Next
     End Sub
 
     <Fact>
