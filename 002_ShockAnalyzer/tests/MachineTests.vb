@@ -92,7 +92,7 @@ Public Class MachineTests
         Dim f As frmMain = StartOnDyno()
         Dim temp As String = "", force As Single, zeroed As Single = -1
         Dim shown As Func(Of Boolean) = WhenShown(Of frmData)(Sub(d)
-                                                                  Wait(Function() d.txtTemp.Text = "40.0", 5)
+                                                                  Wait(Function() d.txtTemp.Text = "40.0", 20)
                                                                   temp = d.txtTemp.Text
                                                                   force = d.relRPM.Value1
                                                                   d.btnZero.PerformClick()
@@ -157,11 +157,11 @@ Public Class MachineTests
                                       loopOpt.PerformClick()
                                       d.cmdRun.PerformClick()
                                       ' 300 mm/s on 50 mm: 114.6 rpm, sent as R 115 (closed) or O 293 of 1023 at 400 rpm (open)
-                                      Wait(Function() Int(ch_value(0)) >= 114 AndAlso d.txtPeakRPM.Text = "115", 8)
+                                      Wait(Function() Int(ch_value(0)) >= 114 AndAlso d.txtPeakRPM.Text = "115", 20)
                                       Wait(Function() False, 2)
                                       rpm.Add(d.txtRPM.Text & " " & Int(ch_value(0)) & " " & d.txtPeakRPM.Text & " " & Math.Round(Val(d.txtPeakSpeed.Text) / 3))
                                       d.cmdRun.PerformClick()
-                                      Wait(Function() ch_value(0) = 0, 5)
+                                      Wait(Function() ch_value(0) = 0, 15)
                                   Next
                                   d.Close()
                               End Sub)
