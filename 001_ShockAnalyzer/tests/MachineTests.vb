@@ -21,11 +21,6 @@ Public Class MachineTests
         f.GetType().GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(k)})
     End Sub
 
-    Private Shared Function Lan(i As Integer) As String
-        Dim line As String = File.ReadAllLines(Path.Combine(Repo, "data", "english.lan"))(i - 1)
-        Return line.Substring(line.IndexOf(";"c) + 1)
-    End Function
-
     <Fact>
     Public Sub ConnectionIconAndReconnect()
         Dim f As frmMain = Start()

@@ -1,11 +1,6 @@
 ''' <summary>Start-up of part 001.</summary>
 Public Class StartTests
 
-    Private Shared Function Lan(i As Integer) As String
-        Dim line As String = File.ReadAllLines(Path.Combine(Repo, "data", "english.lan"))(i - 1)
-        Return line.Substring(line.IndexOf(";"c) + 1)
-    End Function
-
     <Fact>
     Public Sub StartsWithCaptionsAndExitSavesSettings()
         Dim f As frmMain = StartMain()

@@ -8,6 +8,12 @@ Friend Module TestEnv
     Public ReadOnly Repo As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
     Public ReadOnly DataFolder As String = NewDataFolder()
 
+    ''' <summary>Message i of the language file (its text after the ";").</summary>
+    Public Function Lan(i As Integer) As String
+        Dim line As String = File.ReadAllLines(Path.Combine(Repo, "data", "english.lan"))(i - 1)
+        Return line.Substring(line.IndexOf(";"c) + 1)
+    End Function
+
     Private Function NewDataFolder() As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "shk21" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Path.Combine(dir, "saved"))
