@@ -32,7 +32,11 @@ Public Class MachineTests
         Dim t As New Threading.Thread(Sub()
                                           Do While said Is Nothing AndAlso Not host.IsDisposed
                                               Threading.Thread.Sleep(100)
-                                              host.BeginInvoke(look)
+                                              Try
+                                                  host.BeginInvoke(look)
+                                              Catch ex As InvalidOperationException ' the host closed while this slept
+                                                  Exit Do
+                                              End Try
                                           Loop
                                       End Sub) With {.IsBackground = True}
         t.Start()

@@ -36,8 +36,10 @@ Friend Module TestEnv
         ensayos.Clear() : total_ensayos = 0
         ' the last main window's port timers stop with it, as with its process
         If lastMain IsNot Nothing Then lastMain.tmrReadCommPort.Enabled = False : lastMain.tmrRun.Enabled = False
+        ' The program runs My.Forms.frmMain, which is also frmMain.DefInstance (frmImpresora calls the first)
+        ShockAnalyzer.My.MyProject.Forms.frmMain = Nothing
         frmMain.DefInstance = Nothing
-        Dim f As frmMain = frmMain.DefInstance
+        Dim f As frmMain = ShockAnalyzer.My.MyProject.Forms.frmMain
         lastMain = f
         f.Show()
         Application.DoEvents()
@@ -46,13 +48,15 @@ Friend Module TestEnv
 
     ''' <summary>
     ''' Runs action on the first open form of type T once it shows (from a modal loop too), then
-    ''' stops; returns a flag that is set when it ran.
+    ''' stops; returns a flag that is set when it ran. Not from inside the port reading's DoEvents
+    ''' (a loaded machine): that timer would not tick again while action waits, so the next tick runs it.
     ''' </summary>
     Public Function WhenShown(Of T As Form)(action As Action(Of T)) As Func(Of Boolean)
         Dim done As Boolean
         Dim tmr As New System.Windows.Forms.Timer()
         tmr.Interval = 50
         AddHandler tmr.Tick, Sub()
+                                 If New StackTrace().GetFrames().Any(Function(s) s.GetMethod().Name = "tmrReadCommPort_Tick") Then Exit Sub
                                  For Each f As Form In Application.OpenForms
                                      If TypeOf f Is T AndAlso f.Visible Then
                                          tmr.Stop()
