@@ -8,7 +8,7 @@
 '   mono dyno.exe PORT [stroke=50] [conrod=50] [angle=0] [spring=0.1] [vsd=400] [version=2.0] [control=FILE]
 ' Commands, one a line on standard input (or on the FIFO named by control=):
 '   load KG    static load on the load cell       temp C    temperature
-'   button     the machine's start/stop button    bad N     drop a pulse in each of the next N turns
+'   button     the machine's start/stop button    bad N     drop a pulse in each of the next N whole turns
 '   off, on    power off (silent, deaf) and on     state     print the state       quit
 Module Dyno
     Const CLK As Double = 115200         ' period ticks per second
@@ -274,7 +274,7 @@ Module Dyno
             Select Case w(0)
                 Case "load" : loadKg = Val(w(1))
                 Case "temp" : tempC = Val(w(1))
-                Case "bad" : badTurns = CInt(Val(w(1)))
+                Case "bad" : badTurns = CInt(Val(w(1))) : dropped = True   ' from the next whole turn on
                 Case "off" : off = True : streaming = False : rpm = 0 : rpmSet = 0
                 Case "on" : off = False
                 Case "button" : Send(New Byte() {AscW("@"c), 0})
