@@ -352,9 +352,21 @@ Public Class MachineTests
     End Sub
 
     <Fact>
-    Public Sub ComAutoFindsTheDynoPort()
+    Public Sub ConfigurationPortAndComAutoFindTheDynoPort()
         Dyno()
         Dim f As frmMain = StartMain(9)
+        Dim seen As New List(Of String)
+        WhenShown(Of frmConfiguracion)(Sub(c)
+                                           For Each p As String In {"COM2", "COM9"}
+                                               c.cmbCOM.SelectedItem = p
+                                               Priv(c.cmbCOM, "OnValidated", EventArgs.Empty)
+                                               Wait(Function() f.estado.Panels(3).Text = If(p = "COM2", msg(61), msg(62)), 5)
+                                               seen.Add(puerto & " " & f.estado.Panels(3).Text)
+                                           Next
+                                           c.Close()
+                                       End Sub)
+        f.mnConfiguracion.PerformClick()
+        Assert.Equal({"2 " & msg(61), "9 " & msg(62)}, seen)
         f.mnAuto.PerformClick()
         Assert.Equal(2, CInt(puerto))
         Assert.True(Wait(Function() f.estado.Panels(3).Text = msg(61)))
