@@ -22,8 +22,6 @@ Friend Module TestEnv
         Return dir
     End Function
 
-    Private lastMain As frmMain
-
     ''' <summary>Shows the main window as the program starts it (frmMain_Load) from the data folder.</summary>
     Public Function StartMain(Optional port As Integer = 9) As frmMain
         Directory.SetCurrentDirectory(DataFolder)
@@ -34,13 +32,11 @@ Friend Module TestEnv
         com = New comms
         ' and no tests yet, as in a new process
         ensayos.Clear() : total_ensayos = 0
-        ' the last main window's port timers stop with it, as with its process
-        If lastMain IsNot Nothing Then lastMain.tmrReadCommPort.Enabled = False : lastMain.tmrRun.Enabled = False
-        ' The program runs My.Forms.frmMain, which is also frmMain.DefInstance (frmImpresora calls the first)
+        ' The program runs My.Forms.frmMain, which is also frmMain.DefInstance (frmImpresora calls the
+        ' first); the last one is disposed, so its port timers stop with it, as with its process
         ShockAnalyzer.My.MyProject.Forms.frmMain = Nothing
         frmMain.DefInstance = Nothing
         Dim f As frmMain = ShockAnalyzer.My.MyProject.Forms.frmMain
-        lastMain = f
         f.Show()
         Application.DoEvents()
         Return f
