@@ -5,8 +5,9 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 # The PDF printer queue (cups-pdf): print preview and printing need an installed printer
 pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
-for i in 1 2 3 4 5; do [ "$(lpstat -r 2>/dev/null)" = "scheduler is running" ] && break; sleep 1; done
-lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null; lpadmin -d PDF
+for _ in $(seq 20); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 0.5; done
+lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd
+lpadmin -d PDF
 passed=0; failed=0
 for part in 002_ShockAnalyzer 001_ShockAnalyzer; do
   dotnet build -nologo -v q "$part/tests/ShockAnalyzer.Tests.vbproj"
