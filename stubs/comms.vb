@@ -5,18 +5,14 @@
 Imports System.IO
 Imports System.Threading
 Imports System.Collections.Generic
-Imports System.Linq
 
 Public Class comms
     Public Enum DataParity
         Parity_None = 0
-        Parity_Odd = 1
-        Parity_Even = 2
     End Enum
 
     Public Enum DataStopBit
         StopBit_1 = 1
-        StopBit_2 = 2
     End Enum
 
     Private ReadOnly folder As String = Directory.GetCurrentDirectory()
@@ -48,10 +44,9 @@ Public Class comms
         If Not File.Exists(path) Then Throw New IOException("COM" & port & ": port not found")
         Me.bufferSize = Math.Max(bufferSize, 32000)
         stream = New FileStream(path, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
-        Dim s As FileStream = stream
-        reader = New Thread(Sub() ReadLoop(s))
+        reader = New Thread(AddressOf ReadLoop)
         reader.IsBackground = True
-        reader.Start()
+        reader.Start(stream)
     End Sub
 
     Private Structure PollFd
@@ -63,7 +58,8 @@ Public Class comms
 
     ' Reads only what poll says is there, so that it stops soon after Close, before the file is
     ' closed: a read left waiting would take bytes from the port opened next
-    Private Sub ReadLoop(s As FileStream)
+    Private Sub ReadLoop(port As Object)
+        Dim s As FileStream = CType(port, FileStream)
         Dim buf(4095) As Byte
         Dim p As New PollFd With {.fd = s.SafeFileHandle.DangerousGetHandle().ToInt32(), .events = 1}
         Try
@@ -99,7 +95,11 @@ Public Class comms
 
     ' The ports there are, by the names the program parses ("COM<n>")
     Public Function GetPortNames() As String()
-        Return Directory.GetFiles(folder, "COM*").Select(Function(f) System.IO.Path.GetFileName(f)).Where(Function(n) IsNumeric(n.Substring(3))).ToArray()
+        Dim names As New List(Of String)
+        For Each f As String In Directory.GetFiles(folder, "COM*")
+            If IsNumeric(Mid(System.IO.Path.GetFileName(f), 4)) Then names.Add(System.IO.Path.GetFileName(f))
+        Next
+        Return names.ToArray()
     End Function
 
     ' Waits at most Timeout ms for n bytes; returns how many came, or -1 when none did

@@ -11,7 +11,6 @@
 ' {key, value} for a reply ("#" its version, "P", "I", "T", "X" its settings).
 Imports System.IO
 Imports System.Collections.Generic
-Imports System.Linq
 
 Module commsDLL
     Public fifo As New Queue(Of Double())
@@ -62,13 +61,10 @@ End Module
 Public Class comms
     Public Enum DataParity
         Parity_None = 0
-        Parity_Odd = 1
-        Parity_Even = 2
     End Enum
 
     Public Enum DataStopBit
         StopBit_1 = 1
-        StopBit_2 = 2
     End Enum
 
     Private ReadOnly folder As String = Directory.GetCurrentDirectory()
@@ -91,7 +87,11 @@ Public Class comms
 
     ' The ports there are, by the names the program parses ("COM<n>")
     Public Function GetPortNames() As String()
-        Return Directory.GetFiles(folder, "COM*").Select(Function(f) System.IO.Path.GetFileName(f)).Where(Function(n) IsNumeric(n.Substring(3))).ToArray()
+        Dim names As New List(Of String)
+        For Each f As String In Directory.GetFiles(folder, "COM*")
+            If IsNumeric(Mid(Path.GetFileName(f), 4)) Then names.Add(Path.GetFileName(f))
+        Next
+        Return names.ToArray()
     End Function
 
     Public Sub Close()

@@ -11,16 +11,13 @@ Friend Class frmAcerca
     Public WithEvents lblVersion As System.Windows.Forms.Label
     Public WithEvents cmdAceptar As System.Windows.Forms.Button
 
-    Public Shared Property DefInstance() As frmAcerca
+    Public Shared ReadOnly Property DefInstance() As frmAcerca
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_vb6FormDefInstance = New frmAcerca()
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As frmAcerca)
-            m_vb6FormDefInstance = Value
-        End Set
     End Property
 
     Public Sub New()

@@ -455,7 +455,7 @@ Partial Friend Class frmImpresora
 
         currentY += inc_fila
 
-        vmax = grid.Rows(i).Cells("Vmax").Value
+        vmax = grid.Rows(i).Cells("vmax").Value
         ften = grid.Rows(i).Cells("Ften").Value
         fcom = grid.Rows(i).Cells("Fcom").Value
         offset = grid.Rows(i).Cells("spring_offset").Value

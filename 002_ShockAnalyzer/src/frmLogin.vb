@@ -2,9 +2,9 @@ Option Strict Off
 Option Explicit On
 ''' <summary>
 ''' Changes the user level (operator, engineer, administrator). Each level's password is kept in
-''' the registry beside password_enabled (app_name, "admin", "password" and the level); a level
-''' whose password was never set takes an empty one. A new password, given after the right
-''' current one, replaces the password of the chosen level.
+''' the registry (app_name, "admin", "password" and the level); the operator's is empty until one
+''' is set, and a higher level whose password was never set is refused. A new password, given
+''' after the right current one, replaces the password of the chosen level.
 ''' </summary>
 Friend Class frmLogin
     Inherits System.Windows.Forms.Form
@@ -57,7 +57,8 @@ Friend Class frmLogin
     ''' password when one is given. Returns False, leaving the level as it was, otherwise.
     ''' </summary>
     Public Function Entrar(ByVal nivel As Short, ByVal clave As String, Optional ByVal nueva As String = "") As Boolean
-        If clave <> GetSetting(app_name, "admin", "password" & nivel, "") Then Return False
+        Dim guardada As String = GetSetting(app_name, "admin", "password" & nivel, "")
+        If clave <> guardada Or (nivel > 0 And guardada = "") Then Return False
         If nueva <> "" Then SaveSetting(app_name, "admin", "password" & nivel, nueva)
         user = nivel
         Return True

@@ -142,7 +142,7 @@ Partial Friend Class frmMain
                     ' chcount, are ignored.
                     Select Case parametro
                         Case "max_time"
-                            ultimo_ensayo.Cells("Time").Value = valor
+                            ultimo_ensayo.Cells("time").Value = valor
                         Case "max_speed"
                             ultimo_ensayo.Cells("Vmax").Value = valor
                         ' Alternative key names fill the same column.
@@ -151,7 +151,7 @@ Partial Friend Class frmMain
                         Case "fcom"
                             ultimo_ensayo.Cells("Fcom").Value = valor
                         Case "max_temp"
-                            ultimo_ensayo.Cells("Tmax").Value = valor
+                            ultimo_ensayo.Cells("tmax").Value = valor
                         Case "diameter", "stroke"
                             ultimo_ensayo.Cells("stroke").Value = valor
                         Case "angle"
@@ -230,7 +230,7 @@ Partial Friend Class frmMain
         cabecera_texto = cabecera_texto & "version=1.7.20" & vbNewLine
 
         cabecera_texto = cabecera_texto & "name=" & fila.Cells("name").Value & vbNewLine
-        cabecera_texto = cabecera_texto & "max_time=" & fila.Cells("Time").Value & vbNewLine
+        cabecera_texto = cabecera_texto & "max_time=" & fila.Cells("time").Value & vbNewLine
         cabecera_texto = cabecera_texto & "max_speed=" & fila.Cells("Vmax").Value & vbNewLine
         cabecera_texto = cabecera_texto & "Ften=" & fila.Cells("Ften").Value & vbNewLine
         cabecera_texto = cabecera_texto & "Fcom=" & fila.Cells("Fcom").Value & vbNewLine

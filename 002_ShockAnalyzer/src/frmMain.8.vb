@@ -59,7 +59,7 @@ Partial Friend Class frmMain
                 .Cells("Ften").ToolTipText = " " + Replace(cadena_maxforce & ";", ";", " " & str_force & vbCrLf)
                 .Cells("Fcom").Value = cadena_minforce
                 .Cells("Fcom").ToolTipText = " " + Replace(cadena_minforce & ";", ";", " " & str_force & vbCrLf)
-                .Cells("Tmax").Value = redondeo(ToUserUnits(maxtemp, UT.TEMP), 1)
+                .Cells("tmax").Value = redondeo(ToUserUnits(maxtemp, UT.TEMP), 1)
                 .Cells("length").Value = test_length
                 .Cells("maximos").Value = maxSpeed & ";" & minSpeed
             End With

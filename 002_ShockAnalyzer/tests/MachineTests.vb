@@ -7,41 +7,10 @@ Imports System.Reflection
 ''' </summary>
 Public Class MachineTests
 
-    Private Shared Function Priv(o As Object, name As String, ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(o, args)
-    End Function
-
     ' What a window manager does when a dialog shows (Xvfb has none): activates it
     Private Shared Sub Activated(d As Form)
         Priv(d, "OnActivated", EventArgs.Empty)
     End Sub
-
-    ' Closes the next message box (Mono's MessageBoxForm); returns its text. A box shown from a
-    ' timer's Tick stops Mono's timers, so this looks from another thread, through host's queue.
-    Private Shared Function WhenBox(host As Control, Optional answer As DialogResult = DialogResult.None) As Func(Of String)
-        Dim said As String = Nothing
-        Dim look As New MethodInvoker(Sub()
-                                          For Each b As Form In Application.OpenForms
-                                              If said Is Nothing AndAlso b.Visible AndAlso b.GetType().Name = "MessageBoxForm" Then
-                                                  said = CStr(b.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(b))
-                                                  If answer = DialogResult.None Then b.Close() Else b.DialogResult = answer
-                                                  Exit For
-                                              End If
-                                          Next
-                                      End Sub)
-        Dim t As New Threading.Thread(Sub()
-                                          Do While said Is Nothing AndAlso Not host.IsDisposed
-                                              Threading.Thread.Sleep(100)
-                                              Try
-                                                  host.BeginInvoke(look)
-                                              Catch ex As InvalidOperationException ' the host closed while this slept
-                                                  Exit Do
-                                              End Try
-                                          Loop
-                                      End Sub) With {.IsBackground = True}
-        t.Start()
-        Return Function() said
-    End Function
 
     Private Shared Function Said(text As String) As Boolean
         SyncLock DynoSaid

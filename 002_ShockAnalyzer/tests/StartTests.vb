@@ -60,22 +60,32 @@ Public Class StartTests
     Public Sub LoginChangesUserLevelOnlyWithItsPassword()
         SaveSetting("ShockAnalyzer", "admin", "password_enabled", "1")
         SaveSetting("ShockAnalyzer", "admin", "password2", "secret")
+        If GetSetting("ShockAnalyzer", "admin", "password1") <> "" Then DeleteSetting("ShockAnalyzer", "admin", "password1")
         Try
             Dim f As frmMain = StartMain()
             Assert.Equal(0, CInt(modulo.user))
             Assert.False(f.mnConfiguracion.Enabled)
             Assert.Equal(Lan(176), f.estado.Panels(1).Text)
 
-            Dim wrong As New frmLogin
-            Assert.False(wrong.Entrar(2, "guess"))
-            Assert.Equal(0, CInt(modulo.user))
-
+            ' a wrong password, and a level whose password was never set, are refused
+            Dim refused As New List(Of String)
+            Dim levelThen As Integer = -1
             WhenShown(Of frmLogin)(Sub(d)
+                                       For Each t As String() In {New String() {"2", "guess"}, New String() {"1", ""}}
+                                           d.cmbUser.SelectedIndex = CInt(t(0))
+                                           d.txtPassword.Text = t(1)
+                                           Dim box As Func(Of String) = WhenBox(d)
+                                           d.cmdAceptar.PerformClick()
+                                           refused.Add(box())
+                                       Next
+                                       levelThen = modulo.user
                                        d.cmbUser.SelectedIndex = 2
                                        d.txtPassword.Text = "secret"
                                        d.cmdAceptar.PerformClick()
                                    End Sub)
             f.cmdUsers.PerformClick()
+            Assert.Equal({"Wrong password", "Wrong password"}, refused)
+            Assert.Equal(0, levelThen)
             Assert.Equal(2, CInt(modulo.user))
             Assert.True(f.mnConfiguracion.Enabled)
             Assert.Equal(Lan(178), f.estado.Panels(1).Text)

@@ -5,7 +5,7 @@
 ' missing gives one period frame ("0") per present tooth; the load cell ("1", raw counts) reads a
 ' damper force of the crank's linear speed, a spring term and the static load; "2" is the
 ' temperature. Idle it sends "#SHK <version>" twice a second.
-'   mono dyno.exe PORT [stroke=50] [conrod=50] [angle=0] [spring=0.1] [vsd=400] [version=2.0] [control=FILE]
+'   mono dyno.exe PORT [control=FILE]
 ' Commands, one a line on standard input (or on the FIFO named by control=):
 '   load KG    static load on the load cell       temp C    temperature
 '   button     the machine's start/stop button    bad N     drop a pulse in each of the next N whole turns
@@ -17,9 +17,14 @@ Module Dyno
     Const CRAWL As Double = 5            ' rpm the motor starts turning at
     Const RAMP As Double = 1.1           ' largest speed change per tooth
     Const MIN_RPM As Double = 2          ' below this the motor stands
+    Const STROKE As Double = 50          ' mm
+    Const CONROD As Double = 50          ' mm
+    Const ANGLE As Double = 0            ' index tooth's crank angle, degrees
+    Const SPRING As Double = 0.1         ' kg per mm
+    Const VSD As Double = 400            ' rpm at the drive's full scale (1023)
+    Const VERSION As String = "2.0"
 
-    Private ReadOnly opt As New Dictionary(Of String, String) From {
-        {"stroke", "50"}, {"conrod", "50"}, {"angle", "0"}, {"spring", "0.1"}, {"vsd", "400"}, {"version", "2.0"}, {"control", ""}}
+    Private controlFile As String = ""   ' FIFO or file of control lines, else standard input
     Private port, portOut As FileStream         ' one to read, one to write: a read waiting for input holds the stream
     Private ReadOnly gate As New Object
     Private ReadOnly clock As Stopwatch = Stopwatch.StartNew()
@@ -34,10 +39,7 @@ Module Dyno
     Private stopAt As Integer = -1, stopArmed As Boolean
 
     Sub Main(args As String())
-        For Each a As String In args.Skip(1)
-            Dim kv As String() = a.Split("="c)
-            opt(kv(0)) = kv(1)
-        Next
+        If args.Length > 1 AndAlso args(1).StartsWith("control=") Then controlFile = args(1).Substring(8)
         port = New FileStream(args(0), FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
         portOut = New FileStream(args(0), FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
         Dim reader As New Thread(AddressOf ReadPort) With {.IsBackground = True}
@@ -47,10 +49,6 @@ Module Dyno
         Say("dyno on " & args(0))
         Simulate()
     End Sub
-
-    Private Function Num(name As String) As Double
-        Return Val(opt(name))
-    End Function
 
     Private Sub Say(text As String)
         Console.WriteLine(text)
@@ -79,12 +77,12 @@ Module Dyno
 
     ' ---- mechanics ----
     Private Function Phi(k As Integer) As Double
-        Return (Num("angle") + k * 360.0 / teeth) * Math.PI / 180
+        Return (ANGLE + k * 360.0 / teeth) * Math.PI / 180
     End Function
 
     ' Linear speed of the rod in mm/s (positive = extension) at crank angle p (direction -1, crank and conrod)
     Private Function Speed(p As Double) As Double
-        Dim r As Double = Num("stroke") / 2, l As Double = Num("conrod")
+        Dim r As Double = STROKE / 2, l As Double = CONROD
         Dim w As Double = 2 * Math.PI * rpm / 60
         Return w * (r * Math.Cos(p) - r * r * Math.Sin(p) * Math.Cos(p) / Math.Sqrt(l * l - r * r * Math.Cos(p) ^ 2))
     End Function
@@ -97,7 +95,7 @@ Module Dyno
         Else
             damper = -(0.6 * Math.Min(-v, 50) + 0.2 * Math.Max(-v - 50, 0))
         End If
-        Return damper + Num("spring") * Num("stroke") / 2 * Math.Sin(p) + loadKg
+        Return damper + SPRING * STROKE / 2 * Math.Sin(p) + loadKg
     End Function
 
     Private Function LoadRaw(kg As Double) As Integer
@@ -110,7 +108,7 @@ Module Dyno
 
     Private Function Target() As Double
         If paused OrElse rpmSet < MIN_RPM Then Return 0
-        Return Math.Min(rpmSet, Num("vsd"))
+        Return Math.Min(rpmSet, VSD)
     End Function
 
     ' The crank reaches the next tooth position: a pulse (unless it is the missing tooth), then the speed ramps
@@ -165,7 +163,7 @@ Module Dyno
                     NextTooth(out)
                 Loop
                 If Not streaming Then
-                    If now - lastIdle >= 0.5 Then Line(out, "#SHK " & opt("version")) : lastIdle = now
+                    If now - lastIdle >= 0.5 Then Line(out, "#SHK " & VERSION) : lastIdle = now
                 ElseIf rpm = 0 AndAlso now - lastStill >= 0.04 Then
                     Frame(out, AscW("1"c), LoadRaw(Force(Phi(tooth), 0)))
                     Frame(out, AscW("2"c), TempRaw())
@@ -227,7 +225,7 @@ Module Dyno
                     Case "&"c
                         Dim out As New List(Of Byte)
                         Frame(out, &HD0, kp) : Frame(out, &HC9, ki) : Frame(out, &HD4, offs) : Frame(out, &HD8, teethSet)
-                        Line(out, "#SHK " & opt("version"))
+                        Line(out, "#SHK " & VERSION)
                         Send(out.ToArray())
                 End Select
                 pend.RemoveAt(0)
@@ -238,7 +236,7 @@ Module Dyno
     Private Sub Command(key As Char, v As Integer)
         Select Case key
             Case "O"c
-                rpmSet = v * Num("vsd") / 1023
+                rpmSet = v * VSD / 1023
                 If v > 0 Then paused = False
             Case "R"c
                 rpmSet = v
@@ -258,13 +256,13 @@ Module Dyno
     Private Sub ReadControl()
         Do
             Dim input As TextReader = Console.In
-            If opt("control") <> "" Then input = New StreamReader(opt("control"))
+            If controlFile <> "" Then input = New StreamReader(controlFile)
             Do
                 Dim text As String = input.ReadLine()
                 If text Is Nothing Then Exit Do
                 Act(text.Trim().Split(" "c))
             Loop
-            If opt("control") = "" Then Exit Sub
+            If controlFile = "" Then Exit Sub
             input.Dispose()
         Loop
     End Sub
