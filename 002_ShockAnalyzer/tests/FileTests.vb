@@ -2,34 +2,24 @@
 Public Class FileTests
 
     <Fact>
-    Public Sub RecordedTestReopensWithSameValuesAndCurves()
+    Public Sub RecordedTestsReopenWithSameValuesAndCurves()
         Dim f As frmMain = StartMain()
         Record(f, "REOPEN", {120})
+        Record(f, "REOPEN2", {60})
         Assert.True(File.Exists(Saved("REOPEN.shk")))
-        Dim values As String = RowValues(f, 0), curves As Byte() = Pixels(f)
+        Dim values As String = RowValues(f, 0) & RowValues(f, 1), curves As Byte() = Pixels(f)
         Assert.Contains("Vmax=35", values)
 
         f.cmdMenu_0.PerformClick()
         Assert.Equal(0, f.grd.Rows.Count)
 
-        ChooseFile(Saved("REOPEN.shk"))
+        ' two at once, from the toolbar's Open (which calls the menu's)
+        ChooseFile(Saved("REOPEN.shk"), Saved("REOPEN2.shk"))
         f.cmdMenu_1.PerformClick()
-        Assert.Equal(1, f.grd.Rows.Count)
-        Assert.Equal(values, RowValues(f, 0))
-        Assert.Equal(curves, Pixels(f))
-        f.Close()
-    End Sub
-
-    <Fact>
-    Public Sub OpensSeveralFromTheMenu()
-        Dim f As frmMain = StartMain()
-        Record(f, "SEV1", {120})
-        Record(f, "SEV2", {60})
-        f.mnNuevo.PerformClick()
-        ChooseFile(Saved("SEV1.shk"), Saved("SEV2.shk"))
-        f.mnAbrir.PerformClick()
         Assert.Equal(2, f.grd.Rows.Count)
-        Assert.Equal("SEV2", f.grd.Item("name", 1).Value)
+        Assert.Equal("REOPEN2", f.grd.Item("name", 1).Value)
+        Assert.Equal(values, RowValues(f, 0) & RowValues(f, 1))
+        Assert.Equal(curves, Pixels(f))
         f.Close()
     End Sub
 

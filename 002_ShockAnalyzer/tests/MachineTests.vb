@@ -300,7 +300,7 @@ Public Class MachineTests
                                                                              cd.Color = Color.Teal
                                                                              DirectCast(cd.GetType().GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cd), Button).PerformClick()
                                                                          End Sub
-                                           GetType(TestEnv).GetMethod("WhenShown").MakeGenericMethod(GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)).Invoke(Nothing, {pick})
+                                           WhenShown("DialogForm", pick)
                                            Priv(c.grd, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 0))
                                            c.cmdAceptar.PerformClick()
                                        End Sub)

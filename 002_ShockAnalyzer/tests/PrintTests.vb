@@ -66,11 +66,4 @@ Public Class PrintTests
         Dim newest As String = New DirectoryInfo(pdfs).GetFiles("*.pdf").OrderByDescending(Function(x) x.LastWriteTime).First().FullName
         Assert.Matches("Pages: +2\n", Run("pdfinfo", """" & newest & """"))
     End Sub
-
-    Private Shared Function Run(exe As String, args As String) As String
-        Dim p As Process = Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim o As String = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
-        Return o
-    End Function
 End Class

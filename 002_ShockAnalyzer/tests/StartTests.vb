@@ -3,11 +3,6 @@ Imports System.Reflection
 ''' <summary>Start-up of part 002 and the small dialogs its main window opens.</summary>
 Public Class StartTests
 
-    Private Shared Function Lan(i As Integer) As String
-        Dim line As String = File.ReadAllLines(Path.Combine(Repo, "data", "english.lan"))(i - 1)
-        Return line.Substring(line.IndexOf(";"c) + 1)
-    End Function
-
     <Fact>
     Public Sub StartsWithCaptionsAndExitSavesSettings()
         Dim f As frmMain = StartMain()

@@ -1,27 +1,10 @@
 Imports System.Threading
 
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
-''' The program's data folder for the tests: a copy of ../data made once (comms finds its ports in
-''' the folder the program started in) with a save folder, and the port setting pointed at COM9
-''' in it (a plain file unless a test starts the dyno).
+''' Part 002's main window on the tests' data folder (TestCommon), with the port setting pointed at
+''' COM9 in it (a plain file) unless a test starts the dyno.
 ''' </summary>
 Friend Module TestEnv
-    Public ReadOnly Repo As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
-    Public ReadOnly DataFolder As String = NewDataFolder()
-
-    Private Function NewDataFolder() As String
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "shk" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(Path.Combine(dir, "saved"))
-        For Each f As String In Directory.GetFiles(Path.Combine(Repo, "data"))
-            File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
-        Next
-        File.WriteAllBytes(Path.Combine(dir, "COM9"), New Byte() {})
-        Directory.SetCurrentDirectory(dir)
-        Return dir
-    End Function
-
     ''' <summary>Shows the main window as the program starts it (frmMain_Load) from the data folder.</summary>
     Public Function StartMain(Optional port As Integer = 9) As frmMain
         Directory.SetCurrentDirectory(DataFolder)
@@ -40,30 +23,6 @@ Friend Module TestEnv
         f.Show()
         Application.DoEvents()
         Return f
-    End Function
-
-    ''' <summary>
-    ''' Runs action on the first open form of type T once it shows (from a modal loop too), then
-    ''' stops; returns a flag that is set when it ran. Not from inside the port reading's DoEvents
-    ''' (a loaded machine): that timer would not tick again while action waits, so the next tick runs it.
-    ''' </summary>
-    Public Function WhenShown(Of T As Form)(action As Action(Of T)) As Func(Of Boolean)
-        Dim done As Boolean
-        Dim tmr As New System.Windows.Forms.Timer()
-        tmr.Interval = 50
-        AddHandler tmr.Tick, Sub()
-                                 If New StackTrace().GetFrames().Any(Function(s) s.GetMethod().Name = "tmrReadCommPort_Tick") Then Exit Sub
-                                 For Each f As Form In Application.OpenForms
-                                     If TypeOf f Is T AndAlso f.Visible Then
-                                         tmr.Stop()
-                                         done = True
-                                         action(DirectCast(f, T))
-                                         Exit For
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Return Function() done
     End Function
 
     Private socat, dynoProc As Process
@@ -93,14 +52,4 @@ Friend Module TestEnv
         dynoProc.StandardInput.WriteLine(command)
     End Sub
 
-    ''' <summary>Lets the program run (timers, port reading) until until() holds or seconds pass.</summary>
-    Public Function Wait(until As Func(Of Boolean), Optional seconds As Double = 10) As Boolean
-        Dim limit As DateTime = DateTime.Now.AddSeconds(seconds)
-        Do Until until()
-            If DateTime.Now > limit Then Return False
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop
-        Return True
-    End Function
 End Module
