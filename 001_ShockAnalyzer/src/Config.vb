@@ -5,7 +5,6 @@ Option Explicit On
 ''' Settings (under "ShockAnalyzer21"), the save folder, the grid columns and the recent files.
 ''' </summary>
 Module Config
-    ''' <summary>Folder the tests are saved in and opened from.</summary>
     Public save_path As String
     ''' <summary>Folder the exports go to, ending with a separator.</summary>
     Public default_folder As String
@@ -16,7 +15,6 @@ Module Config
     Public comp_spring As Integer
     ''' <summary>Second chart of the detailed report: 0 FVP, 1 FV, 2 PFV.</summary>
     Public report_second_graph As Integer
-    ''' <summary>The report prints the forces interpolated at the target speeds.</summary>
     Public report_interpolation As Boolean
 
     Public Sub LoadConfig()
@@ -331,7 +329,6 @@ Module Config
         file = Mid(file, i + 1)
     End Sub
 
-    ''' <summary>The extension of file, without the dot; "" when it has none.</summary>
     Public Function GetExt(ByVal file As String) As String
         Dim i As Integer = InStrRev(file, ".")
         If i = 0 Then Return ""

@@ -55,7 +55,6 @@ Public Class CustomFP
         pic.Image = img
     End Sub
 
-    ''' <summary>Draws a segment between two (position, force) points on the chart drawn last.</summary>
     Public Sub DrawLine(ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal p As Pen)
         If img Is Nothing Then Exit Sub
         Using g As Graphics = Graphics.FromImage(img)

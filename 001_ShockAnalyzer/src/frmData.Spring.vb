@@ -2,8 +2,8 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' Part 001's additions to part 002's frmData: the spring test button and the spring line of the
-''' last spring test (latest_spring_*, shown in user units; an edit replaces it).
+''' frmData's spring test button and the spring line of the last spring test (latest_spring_*,
+''' shown in user units; an edit replaces it).
 ''' </summary>
 Partial Friend Class frmData
     Public WithEvents cmdSpringTest As New System.Windows.Forms.Button

@@ -94,7 +94,6 @@ e1:
         Next i
     End Sub
 
-    ''' <summary>Stops the machine's data stream; nothing is recorded afterwards.</summary>
     Public Sub StopDataTransfer()
         COMM_Stop_Record()
         status_record = ST_REC.ST_NODATA
@@ -318,7 +317,6 @@ e1:
         calibrating = True
     End Sub
 
-    ''' <summary>Ends a calibration, if one runs; the position read-out then shows.</summary>
     Public Sub StopCalibration()
         If Not calibrating Then Exit Sub
         calibrating = False
