@@ -360,7 +360,7 @@ Module Config
     End Function
 
     ''' <summary>
-    ''' Hands the load cell's scale and zero, the thermocouple's scale and the position sensor's
+    ''' Hands the load cell's scale, the thermocouple's scale and the position sensor's
     ''' (its length, in mm over 65536 counts: gear_teeth, shown as "Sensor length") to the sample
     ''' reading (state_machine.ReadFifo). A zero scale counts as 1, so a channel never reads a
     ''' constant 0.
@@ -368,7 +368,6 @@ Module Config
     Public Sub SetDataScales()
         pos_scale = gear_teeth / 65536
         force_scale = IIf(ch_scale(1) = 0, 1, ch_scale(1))
-        force_zero = loadcell_zero
         temp_scale = IIf(ch_scale(2) = 0, 1, ch_scale(2))
     End Sub
 End Module

@@ -35,8 +35,8 @@ Module state_machine
     ''' <summary>The test being recorded (Run), added to the grid by EndOfTest.</summary>
     Public test_rec As TestDoc
     Public frmSpringTest_ As frmSpringTest
-    ''' <summary>Scales and zero the samples are read with (SetDataScales).</summary>
-    Public force_scale, force_zero, temp_scale, pos_scale As Single
+    ''' <summary>Scales the samples are read with (SetDataScales).</summary>
+    Public force_scale, temp_scale, pos_scale As Single
 
     ' A lap ends at the bottom of the stroke: the speed turns from below -LAP_SPEED to above it.
     Const LAP_SPEED As Single = 1
@@ -126,8 +126,9 @@ e1:
             load_cell_raw_filtered(i) = load_cell_raw_filtered(i + 1)
         Next
         load_cell_raw_filtered(UBound(load_cell_raw_filtered)) = s(3)
-        Dim d As Long = s(3) - force_zero
+        Dim d As Long = s(3) - loadcell_zero
         If d > 32767 Then d = d - 65536
+        If d < -32768 Then d = d + 65536
         ch_value(1) = d * force_scale
         ch_value(5) = ch_value(1)
         ch_value(2) = s(4) * temp_scale

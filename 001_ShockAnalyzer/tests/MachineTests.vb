@@ -54,25 +54,32 @@ Public Class MachineTests
 
     <Fact>
     Public Sub RunRecordsTheLapsOfAStepUntilEscape()
+        SaveSetting("ShockAnalyzer", "channels", "ch01_zero", "0")
         Dim f As frmMain = Start()
         Threading.Thread.Sleep(1500)
+        ' Set to zero under the gas spring's load reads 0 at once; x0 is where the rod stands
+        Dim zeroed As Boolean, x0 As Single
         Dim shown = WhenShown(Of frmData)(Sub(d)
+                                              d.btnZero.PerformClick()
+                                              x0 = ch_value(4)
+                                              zeroed = Wait(Function() ch_value(1) = 0, 2)
                                               d.grd.Rows.Insert(0, "300", "1", "20")
                                               d.txtStroke.Text = "50"
                                               d.cmdEmpezar.PerformClick()
                                           End Sub)
         Key(f, Keys.F5)
         Assert.True(shown())
+        Assert.True(zeroed)
         ' 300 mm/s on a 50 mm stroke is 114.6 rpm, sent as the closed loop set-point
         Assert.Equal(115, Machine.rpm_set)
         Try
-            RecordedUntilEscape(f)
+            RecordedUntilEscape(f, x0)
         Finally
             cTests.Clear() : total_tests = 0 : at = Nothing
         End Try
     End Sub
 
-    Private Sub RecordedUntilEscape(f As frmMain)
+    Private Sub RecordedUntilEscape(f As frmMain, x0 As Single)
         Assert.True(Wait(Function() test_rec.counter > 600))
         Assert.Equal(ST_REC.ST_RECORDING, status_record)
         ' frmData's peaks of a lap
@@ -91,7 +98,7 @@ Public Class MachineTests
         Assert.Equal(0.75F, at.spring_slope)
         Assert.Equal(Str(0.75F), f.grd.Rows(0).Cells("spring_slope").Value)
         ' Samples every 2 ms from 0 s; whole laps of the stroke; force as the shock gives it at
-        ' the position and speed recorded
+        ' the position and speed recorded, less its force at the zero
         Dim c(,) As Single = at.channels, k, xmin As Single
         xmin = 1000
         For k = 0 To at.counter - 1 : xmin = Math.Min(xmin, c(k, 4)) : Next
@@ -99,7 +106,7 @@ Public Class MachineTests
         For k = 1 To at.counter - 2
             Assert.Equal(k / Machine.RATE, c(k, 6), 3)
             Dim v As Single = (c(k + 1, 4) - c(k - 1, 4)) / (c(k + 1, 6) - c(k - 1, 6))
-            Dim force As Double = Machine.Force(c(k, 4) - xmin, v) + (Machine.LC_ZERO - loadcell_zero) * Machine.LC_KG
+            Dim force As Double = Machine.Force(c(k, 4) - xmin, v) - Machine.Force(x0 - xmin, 0)
             Assert.InRange(c(k, 5), force - 0.6, force + 0.6)
             Assert.InRange(c(k, 3), v - 20, v + 20)
             Assert.InRange(c(k, 0), 114, 116)
