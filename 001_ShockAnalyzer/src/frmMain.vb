@@ -735,6 +735,7 @@ L0:
 
     Private Sub pmSpring_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pmSpring.Click
 
+        Call GetTest()
         at.spring_offset = latest_spring_offset
         at.spring_slope = latest_spring_slope
 
@@ -744,6 +745,7 @@ L0:
         Me.grd.Rows(current_test).Cells("spring_slope").Value = Str(ToUserUnits(latest_spring_slope, UT.SLOPE))
 
         ReDrawAll()
+        at.SetChanged(current_test, "*")
     End Sub
 
     Private Sub grd_Click(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -92,11 +92,14 @@ Public Class MachineTests
         Assert.Equal(test_rec.counter, f.grd.Rows(0).Cells("length").Value)
         ' processed as a loaded test: the row's peak speed is the step's
         Assert.InRange(Val(f.grd.Rows(0).Cells("Vmax").Value), 290, 310)
-        ' Set From Last Spring Data
+        ' Set From Last Spring Data on the row right-clicked, after a spring test (at Nothing):
+        ' into the row and, with autosave, its file
         latest_spring_slope = 0.75
+        at = Nothing : current_test = 0 : autosave = 1
         f.pmSpring.PerformClick()
-        Assert.Equal(0.75F, at.spring_slope)
+        Assert.Equal(0.75F, test_rec.spring_slope)
         Assert.Equal(Str(0.75F), f.grd.Rows(0).Cells("spring_slope").Value)
+        Assert.Contains("spring_slope=" & Str(0.75F), File.ReadAllText(test_rec.filename))
         ' Samples every 2 ms from 0 s; whole laps of the stroke; force as the shock gives it at
         ' the position and speed recorded, less its force at the zero
         Dim c(,) As Single = at.channels, k, xmin As Single
