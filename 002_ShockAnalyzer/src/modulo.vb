@@ -6,8 +6,13 @@ Imports System.Reflection
 
 Module modulo
     Public Const app_name = "ShockAnalyzer"
+#If ShockAnalyzer21 Then
+    Public Const version_software = "2.1"
+    Public Const fecha_software = ""
+#Else
     Public Const version_software = "1.7.20"
     Public Const fecha_software = "2-NOV-2015"
+#End If
     Public version As Single
     Public Const MAX_RPM = 399
     Public Const MAX_PWM = 1023
