@@ -61,9 +61,10 @@ Public Class DocTests
         f.grd.Columns(column).Visible = True
         f.grd.CurrentCell = f.grd.Item(column, 0)
         f.grd.BeginEdit(True)
-        ' Mono's grid takes neither the editor's text nor the dirty mark given from code
+        ' As typing does: the editor's text, marked dirty; leaving the cell commits it after
+        ' CellValidated, as Mono does under the user's hand
         f.grd.EditingControl.Text = value
-        f.grd.CurrentCell.Value = value
+        f.grd.NotifyCurrentCellDirty(True)
         f.grd.CurrentCell = f.grd.Item("date", 0)
     End Sub
 
