@@ -1191,6 +1191,7 @@ L0:
 
             If .FileName = "" Then Exit Sub
 
+            Call GetTest()
 
             'CALL EXPORT
             ' exporta a la ruta .filename

@@ -206,6 +206,11 @@ Public Class DocTests
             Assert.EndsWith("(N)", f.grd.Columns("Ften").HeaderText)
             Assert.InRange(Val(Cell(f, 0, "Ften").Split(";"c)(1)), kg * 9.8 - 1, kg * 9.8 + 1)
             Assert.InRange(Val(Cell(f, 0, "Lmax")), mm / 1000 - 0.001, mm / 1000 + 0.001)
+            ' Export Speed takes the selected test (the dialog leaves none in at)
+            ChooseFile(Path.Combine(CurDir(), "speeds_si.txt"))
+            Dim done As Func(Of String) = Answer("OK")
+            f.mnExportSpeed.PerformClick()
+            Assert.Equal("Export Speed OK", done())
         Finally
             unitsForce = 1 : unitsVel = 1
             ConstantesEscalas()
