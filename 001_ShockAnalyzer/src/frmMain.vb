@@ -197,8 +197,8 @@ Friend Class frmMain
     End Sub
     ''' <summary>
     ''' StopMachine runs while the serial link is still open, and the connection is closed before
-    ''' window and configuration are saved. Cancel is read and written back unchanged, so closing is
-    ''' never cancelled here.
+    ''' window and configuration are saved. Cancel at the question whether to save a changed test
+    ''' keeps the program open.
     ''' </summary>
     Private Sub frmMain_Closing(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Cancel As Short = eventArgs.Cancel
@@ -206,6 +206,7 @@ Friend Class frmMain
         Call PararLaMaquina()
 
         Call RemoveAll()
+        If total_tests > 0 Then eventArgs.Cancel = True : Exit Sub
         Call COMM_Close_Connection()
 
 
