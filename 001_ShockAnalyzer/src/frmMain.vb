@@ -244,9 +244,9 @@ Friend Class frmMain
 
         On Error Resume Next
 
-        ' The file is looked for as the grid name plus ".shkx" in the current directory set by
-        ' ChangeDir. A missing file is ignored, and the test is still removed from the list.
-        Kill(nombre & ".shkx")
+        ' The file is the row's filename cell, its full path. A missing file is ignored, and the
+        ' test is still removed from the list.
+        Kill(grd.Item("filename", current_test).Value)
 
         On Error GoTo 0
 

@@ -177,7 +177,10 @@ Public Class DocTests
     <Fact>
     Public Sub RemoveAndDeleteTakeTheRowAndDeleteTheFile()
         Dim f As frmMain = Main()
-        Dim a As String = SaveSample("keep"), b As String = SaveSample("gone"), c As String = SaveSample("third")
+        Dim a As String = SaveSample("keep"), b As String = Path.Combine(CurDir(), "other", "gone.shkx"), c As String = SaveSample("third")
+        ' "gone" is opened from another folder
+        Directory.CreateDirectory(Path.GetDirectoryName(b))
+        File.Move(SaveSample("gone"), b)
         doc_LoadGroup({a, b, c})
         f.grd.CurrentCell = f.grd.Item("name", 2)
         f.pmRemove.PerformClick()
