@@ -181,18 +181,19 @@ Public Class DocTests
         ' "gone" is opened from another folder
         Directory.CreateDirectory(Path.GetDirectoryName(b))
         File.Move(SaveSample("gone"), b)
-        doc_LoadGroup({a, b, c})
+        doc_LoadGroup({b, a, c})
         f.grd.CurrentCell = f.grd.Item("name", 2)
         f.pmRemove.PerformClick()
         Assert.Equal(2, total_tests)
         Assert.True(File.Exists(c))
-        f.grd.CurrentCell = f.grd.Item("name", 1)
+        f.grd.CurrentCell = f.grd.Item("name", 0)
         Dim question As Func(Of String) = Answer("Yes")
         f.GetType().GetMethod("grd_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.grd, New KeyEventArgs(Keys.Delete)})
         Assert.Contains("gone", question())
         Assert.False(File.Exists(b))
         Assert.Equal(1, cTests.Count)
         Assert.Equal("keep", Cell(f, 0, "name"))
+        Assert.Equal("keep", cTests.Item(1).name)
         f.Close()
     End Sub
 
