@@ -529,7 +529,8 @@ Module View
             Dim border As Integer = (.graph.Width - .graph.ClientSize.Width) \ 2
             .picLineV.Top = .graph.Top
             .picLineV.Height = .graph.Height
-            .picLineV.Left = .graph.Left + border + x
+            ' Beside the pointer, so that a press lands on the graph
+            .picLineV.Left = .graph.Left + border + x + 2
             If scaleX = 0 Then Exit Sub
             xv = (x - ox) / scaleX
             For k = 1 To cur_pts.Count - 1

@@ -163,6 +163,9 @@ Public Class ViewTests
         Assert.InRange(Val(lines(1).Substring(2)), 156.9, 157.3)
         Assert.InRange(Val(lines(2).Substring(2)), -157.3, -156.9)
         Assert.InRange(f.picLineH.Top - f.graph.Top, top - 3, top + 5)
+        ' A press where the pointer is lands on the graph (a drag pans); the top marker is over it
+        Assert.Same(f.graph, f.GetChildAtPoint(f.PointToClient(f.graph.PointToScreen(New Point(im.Width \ 2, 10)))))
+        Assert.Same(f.picLineH, f.GetChildAtPoint(New Point(f.picLineH.Left + 2, f.picLineH.Top + 1)))
         ' A resized window gets a graph of its new size
         f.Width = f.Width - 100
         Application.DoEvents()
