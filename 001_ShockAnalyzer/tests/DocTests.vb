@@ -85,6 +85,9 @@ Public Class DocTests
         Assert.Equal(2, f.pgb.Value)
         Assert.Equal("open_b", Cell(f, 1, "name"))
         Assert.Same(at, cTests.Item(2))
+        ' Each name cell has the colour of its test's curves
+        Assert.Equal(ColorTranslator.FromOle(ColorCanal(0, 0)), f.grd.Item("name", 0).Style.BackColor)
+        Assert.Equal(ColorTranslator.FromOle(ColorCanal(1, 0)), f.grd.Item("name", 1).Style.BackColor)
         ' Three speed steps of two laps each, peaks in mm/s
         Assert.Equal(3, at.number_of_subtests)
         Dim vmax As String() = Cell(f, 1, "Vmax").Split(";"c)
