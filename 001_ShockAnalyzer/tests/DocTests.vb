@@ -206,6 +206,7 @@ Public Class DocTests
         doc_LoadTest(SaveSample("units"))
         Dim kg As Double = Val(Cell(f, 0, "Ften").Split(";"c)(1))
         Dim mm As Double = Val(Cell(f, 0, "Lmax"))
+        at.spring_slope = 0.5
         ' Newton and metre chosen in the configuration dialog
         Dim shown = WhenShown(Of frmConfiguracion)(Sub(x)
                                                       x.cmbForce.SelectedIndex = 0
@@ -224,6 +225,10 @@ Public Class DocTests
             Dim done As Func(Of String) = Answer("OK")
             f.mnExportSpeed.PerformClick()
             Assert.Equal("Export Speed OK", done())
+            ' A spring of 0.5 kg/mm is 4900 N/m; 9800 N/m typed is 1 kg/mm
+            Assert.InRange(Val(Cell(f, 0, "spring_slope")), 4899, 4901)
+            Edit(f, "spring_slope", "9800")
+            Assert.Equal(1, at.spring_slope, 3)
         Finally
             unitsForce = 1 : unitsVel = 1
             ConstantesEscalas()

@@ -275,18 +275,15 @@ Module modulo
                 str_force = "N"
                 dec_force = 0
                 dec_spring = 3
-                str_spring = "N/m"
             Case UT.POS 'Kg
                 coef_force = 1
                 str_force = "Kg"
                 dec_force = 1
                 dec_spring = 5
-                str_spring = "Kg/mm"
             Case UT.VEL 'Lbs
                 coef_force = 2.2272756
                 str_force = "Lbs"
                 dec_spring = 4
-                str_spring = "Lb/in"
         End Select
         Select Case unitsVel
             Case UT.FORCE 'mtr
@@ -305,6 +302,7 @@ Module modulo
                 str_speed = "in/s"
                 dec_speed = 2
         End Select
+        str_spring = str_force & "/" & str_pos
         Select Case unitsTemp
             Case UT.FORCE 'ºC
                 str_temp = "ºC"
@@ -652,7 +650,7 @@ errores:
             Case modulo.UT.TEMP
                 ToUserUnits = value * coef_temp + offset_temp
             Case modulo.UT.SLOPE
-                ToUserUnits = value * coef_force * coef_speed
+                ToUserUnits = value * coef_force / coef_speed
         End Select
     End Function
     Public Function ToSystemUnits(ByVal value As Single, ByVal unit_type As modulo.UT) As Single
@@ -666,7 +664,7 @@ errores:
             Case modulo.UT.TEMP
                 ToSystemUnits = (value - offset_temp) / coef_temp
             Case modulo.UT.SLOPE
-                ToSystemUnits = value / coef_force / coef_speed
+                ToSystemUnits = value / coef_force * coef_speed
         End Select
     End Function
 End Module
