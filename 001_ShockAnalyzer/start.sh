@@ -13,5 +13,5 @@ port=COM${MACHINE_PORT:-2}
 if [ -n "${DISPLAY:-}" ]; then
   mono "$here/src/bin/Debug/net48/ShockAnalyzer.exe" "$@"
 else
-  xvfb-run -a -s "-screen 0 1280x1024x24" mono "$here/src/bin/Debug/net48/ShockAnalyzer.exe" "$@"
+  xvfb-run -a -s "-screen 0 1920x1200x24" mono "$here/src/bin/Debug/net48/ShockAnalyzer.exe" "$@"
 fi
