@@ -197,8 +197,8 @@ Friend Class frmMain
     End Sub
     ''' <summary>
     ''' StopMachine runs while the serial link is still open, and the connection is closed before
-    ''' window and configuration are saved. Cancel is read and written back unchanged, so closing is
-    ''' never cancelled here.
+    ''' window and configuration are saved. Cancel at the question whether to save a changed test
+    ''' keeps the program open.
     ''' </summary>
     Private Sub frmMain_Closing(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Cancel As Short = eventArgs.Cancel
@@ -206,6 +206,7 @@ Friend Class frmMain
         Call PararLaMaquina()
 
         Call RemoveAll()
+        If total_tests > 0 Then eventArgs.Cancel = True : Exit Sub
         Call COMM_Close_Connection()
 
 
@@ -243,9 +244,9 @@ Friend Class frmMain
 
         On Error Resume Next
 
-        ' The file is looked for as the grid name plus ".shkx" in the current directory set by
-        ' ChangeDir. A missing file is ignored, and the test is still removed from the list.
-        Kill(nombre & ".shkx")
+        ' The file is the row's filename cell, its full path. A missing file is ignored, and the
+        ' test is still removed from the list.
+        Kill(grd.Item("filename", current_test).Value)
 
         On Error GoTo 0
 
@@ -735,6 +736,7 @@ L0:
 
     Private Sub pmSpring_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pmSpring.Click
 
+        Call GetTest()
         at.spring_offset = latest_spring_offset
         at.spring_slope = latest_spring_slope
 
@@ -744,6 +746,7 @@ L0:
         Me.grd.Rows(current_test).Cells("spring_slope").Value = Str(ToUserUnits(latest_spring_slope, UT.SLOPE))
 
         ReDrawAll()
+        at.SetChanged(current_test, "*")
     End Sub
 
     Private Sub grd_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -934,7 +937,8 @@ L0:
 
     End Sub
 
-    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated
+    ' Mono raises CellValidated before an edit is committed, CellEndEdit after it.
+    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated, grd.CellEndEdit
         If cargando Then Exit Sub
 
         Dim cad, columna As String
@@ -1188,6 +1192,7 @@ L0:
 
             If .FileName = "" Then Exit Sub
 
+            Call GetTest()
 
             'CALL EXPORT
             ' exporta a la ruta .filename

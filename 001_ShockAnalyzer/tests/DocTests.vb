@@ -61,9 +61,10 @@ Public Class DocTests
         f.grd.Columns(column).Visible = True
         f.grd.CurrentCell = f.grd.Item(column, 0)
         f.grd.BeginEdit(True)
-        ' Mono's grid takes neither the editor's text nor the dirty mark given from code
+        ' As typing does: the editor's text, marked dirty; leaving the cell commits it after
+        ' CellValidated, as Mono does under the user's hand
         f.grd.EditingControl.Text = value
-        f.grd.CurrentCell.Value = value
+        f.grd.NotifyCurrentCellDirty(True)
         f.grd.CurrentCell = f.grd.Item("date", 0)
     End Sub
 
@@ -84,6 +85,9 @@ Public Class DocTests
         Assert.Equal(2, f.pgb.Value)
         Assert.Equal("open_b", Cell(f, 1, "name"))
         Assert.Same(at, cTests.Item(2))
+        ' Each name cell has the colour of its test's curves
+        Assert.Equal(ColorTranslator.FromOle(ColorCanal(0, 0)), f.grd.Item("name", 0).Style.BackColor)
+        Assert.Equal(ColorTranslator.FromOle(ColorCanal(1, 0)), f.grd.Item("name", 1).Style.BackColor)
         ' Three speed steps of two laps each, peaks in mm/s
         Assert.Equal(3, at.number_of_subtests)
         Dim vmax As String() = Cell(f, 1, "Vmax").Split(";"c)
@@ -156,7 +160,13 @@ Public Class DocTests
             {f.grd, New DataGridViewCellEventArgs(f.grd.Columns("comments").Index, 0)})
         Assert.Equal("soft #2|rebound", Cell(f, 0, "comments"))
         Assert.Equal("*", Cell(f, 0, "changed"))
-        Dim question As Func(Of String) = Answer("Yes")
+        ' Exit, then Cancel at the question: the program stays open with the change
+        Dim question As Func(Of String) = Answer("Cancel")
+        f.mnSalir.PerformClick()
+        Assert.Contains("noted", question())
+        Assert.True(f.Visible)
+        Assert.Equal("*", Cell(f, 0, "changed"))
+        question = Answer("Yes")
         f.cmdMenu_0.PerformClick()
         Assert.Contains("noted", question())
         Assert.Equal(0, f.grd.Rows.Count)
@@ -170,19 +180,23 @@ Public Class DocTests
     <Fact>
     Public Sub RemoveAndDeleteTakeTheRowAndDeleteTheFile()
         Dim f As frmMain = Main()
-        Dim a As String = SaveSample("keep"), b As String = SaveSample("gone"), c As String = SaveSample("third")
-        doc_LoadGroup({a, b, c})
+        Dim a As String = SaveSample("keep"), b As String = Path.Combine(CurDir(), "other", "gone.shkx"), c As String = SaveSample("third")
+        ' "gone" is opened from another folder
+        Directory.CreateDirectory(Path.GetDirectoryName(b))
+        File.Move(SaveSample("gone"), b)
+        doc_LoadGroup({b, a, c})
         f.grd.CurrentCell = f.grd.Item("name", 2)
         f.pmRemove.PerformClick()
         Assert.Equal(2, total_tests)
         Assert.True(File.Exists(c))
-        f.grd.CurrentCell = f.grd.Item("name", 1)
+        f.grd.CurrentCell = f.grd.Item("name", 0)
         Dim question As Func(Of String) = Answer("Yes")
         f.GetType().GetMethod("grd_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.grd, New KeyEventArgs(Keys.Delete)})
         Assert.Contains("gone", question())
         Assert.False(File.Exists(b))
         Assert.Equal(1, cTests.Count)
         Assert.Equal("keep", Cell(f, 0, "name"))
+        Assert.Equal("keep", cTests.Item(1).name)
         f.Close()
     End Sub
 
@@ -192,6 +206,7 @@ Public Class DocTests
         doc_LoadTest(SaveSample("units"))
         Dim kg As Double = Val(Cell(f, 0, "Ften").Split(";"c)(1))
         Dim mm As Double = Val(Cell(f, 0, "Lmax"))
+        at.spring_slope = 0.5
         ' Newton and metre chosen in the configuration dialog
         Dim shown = WhenShown(Of frmConfiguracion)(Sub(x)
                                                       x.cmbForce.SelectedIndex = 0
@@ -205,6 +220,15 @@ Public Class DocTests
             Assert.EndsWith("(N)", f.grd.Columns("Ften").HeaderText)
             Assert.InRange(Val(Cell(f, 0, "Ften").Split(";"c)(1)), kg * 9.8 - 1, kg * 9.8 + 1)
             Assert.InRange(Val(Cell(f, 0, "Lmax")), mm / 1000 - 0.001, mm / 1000 + 0.001)
+            ' Export Speed takes the selected test (the dialog leaves none in at)
+            ChooseFile(Path.Combine(CurDir(), "speeds_si.txt"))
+            Dim done As Func(Of String) = Answer("OK")
+            f.mnExportSpeed.PerformClick()
+            Assert.Equal("Export Speed OK", done())
+            ' A spring of 0.5 kg/mm is 4900 N/m; 9800 N/m typed is 1 kg/mm
+            Assert.InRange(Val(Cell(f, 0, "spring_slope")), 4899, 4901)
+            Edit(f, "spring_slope", "9800")
+            Assert.Equal(1, at.spring_slope, 3)
         Finally
             unitsForce = 1 : unitsVel = 1
             ConstantesEscalas()
