@@ -115,6 +115,8 @@ Public Class MachineTests
 
     <Fact>
     Public Sub SpringTestFitsTheShocksSpring()
+        ' the load cell zeroed at no load (a zero taken under load by another test is kept)
+        SaveSetting("ShockAnalyzer", "channels", "ch01_zero", Str(Machine.LC_ZERO))
         Dim f As frmMain = Start()
         Threading.Thread.Sleep(1500)
         Dim d As frmData = Nothing
@@ -126,10 +128,9 @@ Public Class MachineTests
         f.mnRun.PerformClick()
         Assert.True(shown())
         Assert.Equal(ST_REC.ST_NODATA, status_record)
-        ' F = DAMPING v - (SPRING_F0 + SPRING_K (STROKE - x)); at mid-stroke, with the load cell's
-        ' zero as set
+        ' F = DAMPING v - (SPRING_F0 + SPRING_K (STROKE - x)), at mid-stroke
         Assert.Equal(Machine.SPRING_K, latest_spring_slope, 2)
-        Dim mid As Double = Machine.Force(Machine.STROKE / 2, 0) + (Machine.LC_ZERO - loadcell_zero) * Machine.LC_KG
+        Dim mid As Double = Machine.Force(Machine.STROKE / 2, 0)
         Assert.InRange(latest_spring_offset, mid - 0.5, mid + 0.5)
         Assert.Equal(Str(latest_spring_slope), GetSetting("ShockAnalyzer21", "main", "spring_slope"))
         Assert.Equal(redondeo(latest_spring_offset, 3), d.txtSpringOffset.Text)
