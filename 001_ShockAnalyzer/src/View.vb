@@ -148,7 +148,7 @@ Module View
         For i = 0 To n - 1
             If lap + 1 < laps.Count AndAlso i >= laps(lap + 1) Then lap = lap + 1
             s = 0 : used = 0
-            ' As in 002, the part before the first lap counts as the first lap of the first step.
+            ' The part before the first lap counts as the first lap of the first step.
             Do While s < per_step.Count - 1 AndAlso lap + 1 >= used + per_step(s)
                 used = used + per_step(s) : s = s + 1
             Loop
@@ -177,7 +177,6 @@ Module View
         Next
     End Sub
 
-    ''' <summary>Pixels per unit and grid steps of the view, as 002's CalcularEscalas.</summary>
     Private Sub CalcularEscalas()
         If MAX_POS < 0.001 Then MAX_POS = 0.001
         If MaxSecT < 0.1 Then MaxSecT = 0.1
@@ -263,7 +262,6 @@ Module View
         End If
     End Sub
 
-    ''' <summary>Grid lines with their values and the axis names, as 002's DibujaCuadricula.</summary>
     Private Sub DibujaCuadricula(ByVal gr As Graphics, ByVal im As Image)
         Dim font As New Font("Times", 8.25, FontStyle.Regular)
         Dim format As New StringFormat()

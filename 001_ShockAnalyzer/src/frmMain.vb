@@ -576,7 +576,7 @@ L0:
 
     End Sub
     ''' <summary>
-    ''' The name part 002's forms (frmConfiguracion, frmAuto) call to open a port.
+    ''' The name frmConfiguracion and frmAuto call to open a port.
     ''' </summary>
     Public Function AbrirPuerto(ByRef p As Short, Optional ByVal nomsg As Boolean = False) As Boolean
         Return OpenPort(p, nomsg)
