@@ -63,6 +63,8 @@ Public Class MachineTests
                                           End Sub)
         Key(f, Keys.F5)
         Assert.True(shown())
+        ' frmData (part 002's) closed by Start: the main window takes clicks
+        Assert.True(f.Enabled)
         ' 300 mm/s on a 50 mm stroke is 114.6 rpm, sent as the closed loop set-point
         Assert.Equal(115, Machine.rpm_set)
         Try
@@ -118,6 +120,7 @@ Public Class MachineTests
                                           End Sub)
         f.mnRun.PerformClick()
         Assert.True(shown())
+        Assert.True(f.Enabled)
         Assert.Equal(ST_REC.ST_NODATA, status_record)
         ' F = DAMPING v - (SPRING_F0 + SPRING_K (STROKE - x)); at mid-stroke, with the load cell's
         ' zero as set

@@ -240,8 +240,9 @@ Friend Class frmData
         End If
 
         ' Closing is cancelled and the form only hidden, so DefInstance and its state survive for
-        ' the next show.
-        If Not Visible Then Exit Sub
+        ' the next show. A modal show is left to close, which only hides it too (ended by Hide,
+        ' Mono leaves its owner disabled).
+        If Not Visible Or Modal Then Exit Sub
 
         Me.Hide()
         e.Cancel = True
@@ -298,7 +299,7 @@ Friend Class frmData
         abortar = False
 
         UpdateVariables()
-        Hide()
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub btnZero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZero.Click

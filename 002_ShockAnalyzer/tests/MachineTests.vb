@@ -122,9 +122,10 @@ Public Class MachineTests
     <Fact>
     Public Sub DataProfilesKeepTheirSequencesAndPositionGivesStroke()
         Dim f As frmMain = StartOnDyno()
-        Dim seen As New List(Of String), n As Integer
+        Dim seen As New List(Of String), n As Integer, dialog As frmData = Nothing
         WhenShown(Of frmData)(Sub(d)
                                   Activated(d)
+                                  dialog = d
                                   d.cmbPosition.SelectedIndex = 1 ' Long|75|0 in position.ini
                                   seen.Add(Val(d.txtStroke.Text) & " " & Val(d.txtAngle.Text))
                                   n = d.cmbProfiles.Items.Count
@@ -146,6 +147,9 @@ Public Class MachineTests
         f.mnRun.PerformClick()
         ' the new profile (empty grid), its grid row saved with it, chosen again, removed (back to the first)
         Assert.Equal({"75 0", "PROFILE " & n + 1 & " 1", "PROFILE " & n + 1 & "|100,1,2;", "100 2", n & " gone True"}, seen)
+        ' closed, the dialog keeps its state for the next show and the main window takes clicks
+        Assert.Same(dialog, frmData.DefInstance)
+        Assert.True(f.Enabled)
         f.Close()
     End Sub
 
@@ -181,6 +185,8 @@ Public Class MachineTests
         Dim f As frmMain = StartOnDyno()
         Dim name As String = test_Name
         Assert.Equal(msg(110) & ": 2|" & msg(111) & ": 0", RecordTest(f, "300,1,2;"))
+        ' the main window takes clicks after the dialog's Start
+        Assert.True(f.Enabled)
         Assert.False(running)
         Dim row As DataGridViewRow = f.grd.Rows(f.grd.Rows.Count - 1)
         Assert.Equal(name, row.Cells("name").Value)
