@@ -425,7 +425,8 @@ Friend Class frmData
         End If
     End Sub
 
-    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated
+    ' Mono raises CellValidated before an edit is committed, CellEndEdit after it.
+    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated, grd.CellEndEdit
         If cargando Then Exit Sub
 
         UpdateTestSequence()

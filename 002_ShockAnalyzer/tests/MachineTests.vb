@@ -131,8 +131,13 @@ Public Class MachineTests
                                   n = d.cmbProfiles.Items.Count
                                   d.cmdAddProfile.PerformClick()
                                   seen.Add(d.cmbProfiles.Text & " " & d.grd.Rows.Count)
-                                  d.grd.Rows.Add("100", "1", "2")
-                                  Priv(d.grd, "OnCellValidated", New DataGridViewCellEventArgs(2, 0))
+                                  ' typed in the new row, each cell left as Tab leaves it
+                                  For c As Integer = 0 To 2
+                                      d.grd.CurrentCell = d.grd.Item(c, 0)
+                                      d.grd.BeginEdit(True)
+                                      d.grd.EditingControl.Text = {"100", "1", "2"}(c)
+                                  Next
+                                  d.grd.CurrentCell = d.grd.Item(0, 0)
                                   seen.Add(GetSetting("ShockAnalyzer", "profiles", "profile_" & n))
                                   d.cmbProfiles.SelectedIndex = 0
                                   Dim first As String = test_seq
