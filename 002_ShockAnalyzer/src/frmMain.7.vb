@@ -260,10 +260,12 @@ Partial Friend Class frmMain
         ReDim pfv_speed_min(20)
 
         If (dibujar) Then
-            ' Drawing reuses the grid's vmax text and the spring fit from the processing pass. The
-            ' spring arrays must already hold at least num_ensayo + 1 entries from
+            ' Drawing reuses the grid's vmax and force texts and the spring fit from the processing
+            ' pass. The spring arrays must already hold at least num_ensayo + 1 entries from
             ' Inicializar(False).
             cadena_maxspeed = grd.Item("Vmax", num_ensayo).Value
+            cadena_maxforce = grd.Item("Ften", num_ensayo).Value
+            cadena_minforce = grd.Item("Fcom", num_ensayo).Value
             test_spring_offset = spring_offsets(num_ensayo)
             test_spring_slope = spring_slopes(num_ensayo)
         Else

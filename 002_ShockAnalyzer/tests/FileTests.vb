@@ -24,12 +24,15 @@ Public Class FileTests
     Public Sub OpensSeveralFromTheMenu()
         Dim f As frmMain = StartMain()
         Record(f, "SEV1", {120})
+        Dim forces As String = f.grd.Item("Ften", 0).Value & "|" & f.grd.Item("Fcom", 0).Value
         Record(f, "SEV2", {60})
         f.mnNuevo.PerformClick()
         ChooseFile(Saved("SEV1.shk"), Saved("SEV2.shk"))
         f.mnAbrir.PerformClick()
         Assert.Equal(2, f.grd.Rows.Count)
         Assert.Equal("SEV2", f.grd.Item("name", 1).Value)
+        ' each test keeps its own peak forces
+        Assert.Equal(forces, f.grd.Item("Ften", 0).Value & "|" & f.grd.Item("Fcom", 0).Value)
         f.Close()
     End Sub
 
