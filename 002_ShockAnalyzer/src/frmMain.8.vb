@@ -739,6 +739,8 @@ e1:
             If frmComments.ShowDialog = Windows.Forms.DialogResult.OK Then
                 grd.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Replace(frmComments.txtComments.Text, vbLf, "|")
                 cambios = True
+                ' Marked and saved as an edit is (a value set by code raises no CellValidated).
+                grd_CellValidated(grd, e)
             End If
         End If
 

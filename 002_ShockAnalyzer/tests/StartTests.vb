@@ -40,7 +40,8 @@ Public Class StartTests
     <Fact>
     Public Sub CommentsCellOpensEditorAndKeepsLinesWithBars()
         Dim f As frmMain = StartMain()
-        Dim r As Integer = f.grd.Rows.Add()
+        Record(f, "COMMENTS", {120})
+        Dim r As Integer = 0
         Dim c As Integer = f.grd.Columns("coment").Index
         f.grd.Rows(r).Cells(c).Value = "first|second"
         Dim seen As String = ""
@@ -52,6 +53,8 @@ Public Class StartTests
         GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.grd, New Object() {New DataGridViewCellEventArgs(c, r)})
         Assert.Equal("first" & vbLf & "second", seen)
         Assert.Equal("one|two", f.grd.Rows(r).Cells(c).Value)
+        ' and saved (autosave) as an edit is
+        Assert.Contains("comments=one|two" & vbNewLine, File.ReadAllText(Saved("COMMENTS.shk")))
         f.grd.Rows.Clear()
         f.Close()
     End Sub
