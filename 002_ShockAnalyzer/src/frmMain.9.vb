@@ -25,6 +25,8 @@ Partial Friend Class frmMain
                 If resp = MsgBoxResult.Cancel Then Return False
                 If resp = MsgBoxResult.Yes Then
                     num_ensayo = CShort(n)
+                    ' nombre_antiguo may be another row's name, whose file the save would delete.
+                    nombre_antiguo = ""
                     GuardarEnsayo()
                 End If
             End If

@@ -92,9 +92,18 @@ Public Class FileTests
             Dim f As frmMain = StartMain()
             Record(f, "UNSAVED", {120})
             Assert.False(File.Exists(Saved("UNSAVED.shk")))
+            ' a test kept in its file below this one; this one renamed in its name cell and left by
+            ' Return for the name cell below: its save leaves the other's file
+            autosave = 1 : Record(f, "KEPT", {120}) : autosave = 0
+            f.grd.CurrentCell = f.grd.Item("name", 0)
+            f.grd.BeginEdit(True)
+            f.grd.EditingControl.Text = "RENAMED"
+            f.grd.EndEdit()
+            f.grd.CurrentCell = f.grd.Item("name", 1)
             Answer("Yes")
             f.mnNuevo.PerformClick()
-            Assert.True(File.Exists(Saved("UNSAVED.shk")))
+            Assert.True(File.Exists(Saved("RENAMED.shk")))
+            Assert.True(File.Exists(Saved("KEPT.shk")))
             Assert.Equal(0, f.grd.Rows.Count)
             f.Close()
         Finally
