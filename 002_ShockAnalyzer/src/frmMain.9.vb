@@ -215,18 +215,20 @@ Partial Friend Class frmMain
             Exit Sub
         End Try
         ' Averages each tooth as its total divided by its pass count. For example, 300 over 3
-        ' passes gives 100. Teeth with no passes stay at 0, and index 0 is never filled.
+        ' passes gives 100. Teeth with no passes stay at 0, and index 0 is never filled. v_x ends
+        ' on the last tooth's speed, the one before tooth 1.
         For ang = 1 To test_teeth
             If vueltas_pos(ang) > 0 Then
                 v_mspeed(ang) = ToUserUnits(CSng(mSpeed(ang) / vueltas_pos(ang)), UT.VEL)
                 v_mforce(ang) = CSng(mForce(ang) / vueltas_pos(ang))
+                v_x = v_mspeed(ang)
             End If
         Next
         modo = v_velocidadvp
         Average = v_selected
         ajustar = v_changed
         For n = 1 To 2
-            ang = 0
+            ang = 1
             If n = 1 Then
                 FilePut(1, "SPEED" & vbTab & "FORCE" & vbNewLine)
                 FilePut(1, str_speed & vbTab & str_force & " (" & msg(143) & ")" & vbNewLine)

@@ -201,6 +201,15 @@ Public Class MachineTests
         Assert.InRange(Val(row.Cells("Ften").Value), 175.2 - 3, 175.2 + 3)
         Assert.InRange(Val(row.Cells("Fcom").Value), 87.6 - 3, 87.6 + 3)
         Assert.True(File.Exists(Path.Combine(CurDir(), name & ".shk")))
+        ' its speed report: the damper's extension forces at 50, 100, 200 and 300 mm/s (within the spring's)
+        ChooseFile(Path.Combine(CurDir(), name & ".txt"))
+        Answer("OK")
+        f.mnExportSpeed.PerformClick()
+        Dim report As String() = File.ReadAllLines(Path.Combine(CurDir(), name & ".txt"))
+        For i As Integer = 0 To 3
+            Dim damper As Double = 1.2 * Math.Min(speed_data(i), 50) + 0.4 * Math.Max(speed_data(i) - 50, 0)
+            Assert.InRange(Val(Split(report(2 + i), vbTab)(1)), damper - 8, damper + 8)
+        Next
         f.Close()
     End Sub
 
