@@ -139,7 +139,7 @@ Partial Friend Class frmMain
 
                         Case 4 ' Speed
                             proceso(Nothing, Nothing, False)
-                            Print(1, CStr(ToUserUnits(CSng(speed), UT.VEL)) & str_sep)
+                            Print(1, CStr(CSng(speed)) & str_sep)
                             i = i + 1
                             angulo = angulo + inc_ang
                             ' Tooth numbering starts at 2 and wraps to 1 after test_teeth - 1,
@@ -215,11 +215,11 @@ Partial Friend Class frmMain
             Exit Sub
         End Try
         ' Averages each tooth as its total divided by its pass count. For example, 300 over 3
-        ' passes gives 100. Teeth with no passes stay at 0, and index 0 is never filled. v_x ends
-        ' on the last tooth's speed, the one before tooth 1.
+        ' passes gives 100. Teeth with no passes stay at 0, and index 0 is never filled. Speeds go
+        ' back to the units of speed_data; v_x ends on the last tooth's, the one before tooth 1.
         For ang = 1 To test_teeth
             If vueltas_pos(ang) > 0 Then
-                v_mspeed(ang) = ToUserUnits(CSng(mSpeed(ang) / vueltas_pos(ang)), UT.VEL)
+                v_mspeed(ang) = ToSystemUnits(CSng(mSpeed(ang) / vueltas_pos(ang)), UT.VEL)
                 v_mforce(ang) = CSng(mForce(ang) / vueltas_pos(ang))
                 v_x = v_mspeed(ang)
             End If

@@ -3,7 +3,10 @@ Public Class ExportTests
 
     <Fact>
     Public Sub ExportExcelHoldsEverySampleOfTheSelectedTest()
+        ' in m/s, the speeds as the grid gives them (the setting back for the next start)
+        SaveSetting("ShockAnalyzer", "main", "units_vel", "0")
         Dim f As frmMain = StartMain()
+        SaveSetting("ShockAnalyzer", "main", "units_vel", "1")
         Record(f, "CSV", {120}, 2)
         ChooseFile(Saved("CSV.csv"))
         Answer("OK")
@@ -16,12 +19,17 @@ Public Class ExportTests
         Dim cells As String() = Split(lines(data + 1), "; ")
         Assert.Equal("120.000", cells(3))
         Assert.Equal(CStr(canal(1, 1)), cells(5))
+        Assert.Equal(Val(f.grd.Item("Vmax", 0).Value), lines.Skip(data).Max(Function(l) Val(Split(l, "; ")(4))), 3)
         f.Close()
+        SaveSetting("ShockAnalyzer", "main", "units_vel", "1")
     End Sub
 
     <Fact>
     Public Sub ExportSpeedGivesForcesAtTheTargetSpeedsFromAnyView()
+        ' in m/s: the target speeds (mm/s) converted
+        SaveSetting("ShockAnalyzer", "main", "units_vel", "0")
         Dim f As frmMain = StartMain()
+        SaveSetting("ShockAnalyzer", "main", "units_vel", "1")
         Record(f, "SPD", {120})
         ' a view against time, where the plot does not average
         f.optX_FPT.PerformClick()
@@ -34,8 +42,8 @@ Public Class ExportTests
             Dim c As String() = Split(l, vbTab)
             If c.Length = 3 AndAlso IsNumeric(c(0)) Then
                 ' damping 0.5 Kg per mm/s, within the spring's share; extension then compression
-                Assert.Equal(speed_data(forces.Count Mod 4), CSng(Val(c(0))))
-                Assert.InRange(Math.Abs(Val(c(1))), 0.5 * Val(c(0)) - 10, 0.5 * Val(c(0)) + 10)
+                Assert.Equal(speed_data(forces.Count Mod 4) / 1000, Val(c(0)), 6)
+                Assert.InRange(Math.Abs(Val(c(1))), 500 * Val(c(0)) - 10, 500 * Val(c(0)) + 10)
                 forces.Add(CSng(Val(c(1))))
             End If
         Next
@@ -43,5 +51,6 @@ Public Class ExportTests
         Assert.True(forces(0) > 0 And forces(4) < 0)
         Assert.Equal(3, modo)
         f.Close()
+        SaveSetting("ShockAnalyzer", "main", "units_vel", "1")
     End Sub
 End Class
