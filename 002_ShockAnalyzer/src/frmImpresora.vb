@@ -540,6 +540,8 @@ Partial Friend Class frmImpresora
             MsgBox(Err.Description, MsgBoxStyle.Critical)
         Else
             ppv.Document = doc
+            ' The preview leaves its own controller on the document, which prints nothing.
+            doc.PrintController = New StandardPrintController()
             ' Goes to the printer chosen in the dialog, since dialog.Document is this doc.
             ppv.Document.Print()
         End If

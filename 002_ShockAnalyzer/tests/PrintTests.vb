@@ -57,14 +57,25 @@ Public Class PrintTests
         Directory.CreateDirectory(pdfs)
         Dim before As Integer = Directory.GetFiles(pdfs, "*.pdf").Length
         f.cmdMenu_6.PerformClick()
+        ' and from the preview: its print button, then OK in the print dialog
+        Preview(f, Sub(d)
+                       WhenDialog(Function(p)
+                                      If p.GetType().Name <> "DialogForm" Then Return False
+                                      p.AcceptButton.PerformClick()
+                                      Return True
+                                  End Function)
+                       d.cmdImprimir.PerformClick()
+                   End Sub)
         f.Close()
         Dim t As Date = Now
-        Do While Directory.GetFiles(pdfs, "*.pdf").Length = before And Now < t.AddSeconds(30)
+        Do While Directory.GetFiles(pdfs, "*.pdf").Length < before + 2 And Now < t.AddSeconds(30)
             Threading.Thread.Sleep(200)
         Loop
         Threading.Thread.Sleep(1000)
-        Dim newest As String = New DirectoryInfo(pdfs).GetFiles("*.pdf").OrderByDescending(Function(x) x.LastWriteTime).First().FullName
-        Assert.Matches("Pages: +2\n", Run("pdfinfo", """" & newest & """"))
+        Assert.Equal(before + 2, Directory.GetFiles(pdfs, "*.pdf").Length)
+        For Each newest As FileInfo In New DirectoryInfo(pdfs).GetFiles("*.pdf").OrderByDescending(Function(x) x.LastWriteTime).Take(2)
+            Assert.Matches("Pages: +2\n", Run("pdfinfo", """" & newest.FullName & """"))
+        Next
     End Sub
 
     Private Shared Function Run(exe As String, args As String) As String
