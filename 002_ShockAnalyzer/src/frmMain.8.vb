@@ -887,6 +887,8 @@ e1:
         ' Colours cycle by row index, e.g. with UBound(colores) = 8 row 9 takes colour 1. Index
         ' UBound itself is never reached.
         n = it.Index Mod UBound(colores)
+        ' A style of its own: the cells cloned from the column's template share its style.
+        it.Cells("name").Style = New DataGridViewCellStyle(it.Cells("name").Style)
         With it.Cells("name").Style
             .BackColor = ColorTranslator.FromOle(colores(n, 0))
             ' White text on dark backgrounds, black on light ones.

@@ -31,8 +31,11 @@ Public Class FileTests
         f.mnAbrir.PerformClick()
         Assert.Equal(2, f.grd.Rows.Count)
         Assert.Equal("SEV2", f.grd.Item("name", 1).Value)
-        ' each test keeps its own peak forces
+        ' each test keeps its own peak forces, and its name cell has the colour of its curves
         Assert.Equal(forces, f.grd.Item("Ften", 0).Value & "|" & f.grd.Item("Fcom", 0).Value)
+        For i As Integer = 0 To 1
+            Assert.Equal(ColorTranslator.FromOle(colores(i, 0)).ToArgb(), f.grd.Item("name", i).Style.BackColor.ToArgb())
+        Next
         f.Close()
     End Sub
 
