@@ -70,6 +70,8 @@ Public Class MachineTests
         Key(f, Keys.F5)
         Assert.True(shown())
         Assert.True(zeroed)
+        ' frmData closed by Start: the main window takes clicks
+        Assert.True(f.Enabled)
         ' 300 mm/s on a 50 mm stroke is 114.6 rpm, sent as the closed loop set-point
         Assert.Equal(115, Machine.rpm_set)
         Try
@@ -127,6 +129,7 @@ Public Class MachineTests
                                           End Sub)
         f.mnRun.PerformClick()
         Assert.True(shown())
+        Assert.True(f.Enabled)
         Assert.Equal(ST_REC.ST_NODATA, status_record)
         ' F = DAMPING v - (SPRING_F0 + SPRING_K (STROKE - x)), at mid-stroke
         Assert.Equal(Machine.SPRING_K, latest_spring_slope, 2)

@@ -5,6 +5,7 @@ Public Class FileTests
     Public Sub RecordedTestsReopenWithSameValuesAndCurves()
         Dim f As frmMain = StartMain()
         Record(f, "REOPEN", {120})
+        Dim forces As String = f.grd.Item("Ften", 0).Value & "|" & f.grd.Item("Fcom", 0).Value
         Record(f, "REOPEN2", {60})
         Assert.True(File.Exists(Saved("REOPEN.shk")))
         Dim values As String = RowValues(f, 0) & RowValues(f, 1), curves As Byte() = Pixels(f)
@@ -20,6 +21,11 @@ Public Class FileTests
         Assert.Equal("REOPEN2", f.grd.Item("name", 1).Value)
         Assert.Equal(values, RowValues(f, 0) & RowValues(f, 1))
         Assert.Equal(curves, Pixels(f))
+        ' each test keeps its own peak forces, and its name cell has the colour of its curves
+        Assert.Equal(forces, f.grd.Item("Ften", 0).Value & "|" & f.grd.Item("Fcom", 0).Value)
+        For i As Integer = 0 To 1
+            Assert.Equal(ColorTranslator.FromOle(colores(i, 0)).ToArgb(), f.grd.Item("name", i).Style.BackColor.ToArgb())
+        Next
         f.Close()
     End Sub
 
@@ -79,9 +85,18 @@ Public Class FileTests
             Dim f As frmMain = StartMain()
             Record(f, "UNSAVED", {120})
             Assert.False(File.Exists(Saved("UNSAVED.shk")))
+            ' a test kept in its file below this one; this one renamed in its name cell and left by
+            ' Return for the name cell below: its save leaves the other's file
+            autosave = 1 : Record(f, "KEPT", {120}) : autosave = 0
+            f.grd.CurrentCell = f.grd.Item("name", 0)
+            f.grd.BeginEdit(True)
+            f.grd.EditingControl.Text = "RENAMED"
+            f.grd.EndEdit()
+            f.grd.CurrentCell = f.grd.Item("name", 1)
             Answer("Yes")
             f.mnNuevo.PerformClick()
-            Assert.True(File.Exists(Saved("UNSAVED.shk")))
+            Assert.True(File.Exists(Saved("RENAMED.shk")))
+            Assert.True(File.Exists(Saved("KEPT.shk")))
             Assert.Equal(0, f.grd.Rows.Count)
             f.Close()
         Finally

@@ -91,16 +91,22 @@ Public Class MachineTests
     <Fact>
     Public Sub DataProfilesKeepTheirSequencesAndPositionGivesStroke()
         Dim f As frmMain = StartOnDyno()
-        Dim seen As New List(Of String), n As Integer
+        Dim seen As New List(Of String), n As Integer, dialog As frmData = Nothing
         WhenShown(Of frmData)(Sub(d)
                                   Activated(d)
+                                  dialog = d
                                   d.cmbPosition.SelectedIndex = 1 ' Long|75|0 in position.ini
                                   seen.Add(Val(d.txtStroke.Text) & " " & Val(d.txtAngle.Text))
                                   n = d.cmbProfiles.Items.Count
                                   d.cmdAddProfile.PerformClick()
                                   seen.Add(d.cmbProfiles.Text & " " & d.grd.Rows.Count)
-                                  d.grd.Rows.Add("100", "1", "2")
-                                  Priv(d.grd, "OnCellValidated", New DataGridViewCellEventArgs(2, 0))
+                                  ' typed in the new row, each cell left as Tab leaves it
+                                  For c As Integer = 0 To 2
+                                      d.grd.CurrentCell = d.grd.Item(c, 0)
+                                      d.grd.BeginEdit(True)
+                                      d.grd.EditingControl.Text = {"100", "1", "2"}(c)
+                                  Next
+                                  d.grd.CurrentCell = d.grd.Item(0, 0)
                                   seen.Add(GetSetting("ShockAnalyzer", "profiles", "profile_" & n))
                                   d.cmbProfiles.SelectedIndex = 0
                                   Dim first As String = test_seq
@@ -115,6 +121,9 @@ Public Class MachineTests
         f.mnRun.PerformClick()
         ' the new profile (empty grid), its grid row saved with it, chosen again, removed (back to the first)
         Assert.Equal({"75 0", "PROFILE " & n + 1 & " 1", "PROFILE " & n + 1 & "|100,1,2;", "100 2", n & " gone True"}, seen)
+        ' closed, the dialog keeps its state for the next show and the main window takes clicks
+        Assert.Same(dialog, frmData.DefInstance)
+        Assert.True(f.Enabled)
         f.Close()
     End Sub
 
@@ -150,6 +159,8 @@ Public Class MachineTests
         Dim f As frmMain = StartOnDyno()
         Dim name As String = test_Name
         Assert.Equal(msg(110) & ": 2|" & msg(111) & ": 0", RecordTest(f, "300,1,2;"))
+        ' the main window takes clicks after the dialog's Start
+        Assert.True(f.Enabled)
         Assert.False(running)
         Dim row As DataGridViewRow = f.grd.Rows(f.grd.Rows.Count - 1)
         Assert.Equal(name, row.Cells("name").Value)
@@ -159,6 +170,15 @@ Public Class MachineTests
         Assert.InRange(Val(row.Cells("Ften").Value), 175.2 - 3, 175.2 + 3)
         Assert.InRange(Val(row.Cells("Fcom").Value), 87.6 - 3, 87.6 + 3)
         Assert.True(File.Exists(Path.Combine(CurDir(), name & ".shk")))
+        ' its speed report: the damper's extension forces at 50, 100, 200 and 300 mm/s (within the spring's)
+        ChooseFile(Path.Combine(CurDir(), name & ".txt"))
+        Answer("OK")
+        f.mnExportSpeed.PerformClick()
+        Dim report As String() = File.ReadAllLines(Path.Combine(CurDir(), name & ".txt"))
+        For i As Integer = 0 To 3
+            Dim damper As Double = 1.2 * Math.Min(speed_data(i), 50) + 0.4 * Math.Max(speed_data(i) - 50, 0)
+            Assert.InRange(Val(Split(report(2 + i), vbTab)(1)), damper - 8, damper + 8)
+        Next
         f.Close()
     End Sub
 
