@@ -245,24 +245,15 @@ Public Class DocTests
         Dim speed As String = redondeo(ToUserUnits(at.target_speeds_v(1), UT.VEL), dec_speed)
         Dim force As String = redondeo(ToUserUnits(at.target_forces_ten_v(1), UT.FORCE), dec_force)
         report_type = 1 : report_interpolation = True
-        ' the PDF printer (cups-pdf) writes to PDF in the user's home
-        Dim pdfs As New DirectoryInfo(Path.Combine(Run("sh", "-c ""getent passwd $(id -un) | cut -d: -f6""").Trim(), "PDF"))
-        pdfs.Create()
-        Dim before As Integer = pdfs.GetFiles("*.pdf").Length
+        Dim printed As FileInfo()
         Try
-            f.mnImprimir.PerformClick()
+            printed = PrintedPdfs(Sub() f.mnImprimir.PerformClick())
         Finally
             report_interpolation = False
         End Try
-        Dim t As Date = Now
-        Do While pdfs.GetFiles("*.pdf").Length = before And Now < t.AddSeconds(30)
-            Threading.Thread.Sleep(200)
-        Loop
-        Threading.Thread.Sleep(1000)
-        Dim newest As FileInfo = pdfs.GetFiles("*.pdf").OrderByDescending(Function(x) x.LastWriteTime).First()
         ' the speed column holds a target speed, the force column its interpolated force (of which
         ' the PDF keeps all but the last digit: Mono's right-aligned text there is cut)
-        Dim text As String = Run("pdftotext", """" & newest.FullName & """ -")
+        Dim text As String = Run("pdftotext", """" & printed(0).FullName & """ -")
         Assert.Contains(vbLf & speed & vbLf, text)
         Assert.Contains(vbLf & force.Remove(force.Length - 1) & vbLf, text)
         f.Close()

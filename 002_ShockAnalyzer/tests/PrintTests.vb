@@ -52,29 +52,22 @@ Public Class PrintTests
         Dim f As frmMain = StartMain()
         Record(f, "PRN1", {120})
         Record(f, "PRN2", {60})
-        ' the PDF printer (cups-pdf) writes to PDF in the user's home
-        Dim pdfs As String = Path.Combine(Run("sh", "-c ""getent passwd $(id -un) | cut -d: -f6""").Trim(), "PDF")
-        Directory.CreateDirectory(pdfs)
-        Dim before As Integer = Directory.GetFiles(pdfs, "*.pdf").Length
-        f.cmdMenu_6.PerformClick()
-        ' and from the preview: its print button, then OK in the print dialog
-        Preview(f, Sub(d)
-                       WhenDialog(Function(p)
-                                      If p.GetType().Name <> "DialogForm" Then Return False
-                                      p.AcceptButton.PerformClick()
-                                      Return True
-                                  End Function)
-                       d.cmdImprimir.PerformClick()
-                   End Sub)
-        f.Close()
-        Dim t As Date = Now
-        Do While Directory.GetFiles(pdfs, "*.pdf").Length < before + 2 And Now < t.AddSeconds(30)
-            Threading.Thread.Sleep(200)
-        Loop
-        Threading.Thread.Sleep(1000)
-        Assert.Equal(before + 2, Directory.GetFiles(pdfs, "*.pdf").Length)
-        For Each newest As FileInfo In New DirectoryInfo(pdfs).GetFiles("*.pdf").OrderByDescending(Function(x) x.LastWriteTime).Take(2)
-            Assert.Matches("Pages: +2\n", Run("pdfinfo", """" & newest.FullName & """"))
+        Dim printed As FileInfo() = PrintedPdfs(Sub()
+                                                    f.cmdMenu_6.PerformClick()
+                                                    ' and from the preview: its print button, then OK in the print dialog
+                                                    Preview(f, Sub(d)
+                                                                   WhenDialog(Function(p)
+                                                                                  If p.GetType().Name <> "DialogForm" Then Return False
+                                                                                  p.AcceptButton.PerformClick()
+                                                                                  Return True
+                                                                              End Function)
+                                                                   d.cmdImprimir.PerformClick()
+                                                               End Sub)
+                                                    f.Close()
+                                                End Sub, 2)
+        Assert.Equal(2, printed.Length)
+        For Each pdf As FileInfo In printed
+            Assert.Matches("Pages: +2\n", Run("pdfinfo", """" & pdf.FullName & """"))
         Next
     End Sub
 End Class

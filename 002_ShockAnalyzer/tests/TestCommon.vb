@@ -70,6 +70,23 @@ Friend Module TestCommon
         Return True
     End Function
 
+    ''' <summary>
+    ''' Runs print and waits (30 s at most) for n more files from the PDF printer (cups-pdf, into
+    ''' PDF in the user's home); hands back the new files.
+    ''' </summary>
+    Public Function PrintedPdfs(print As Action, Optional n As Integer = 1) As FileInfo()
+        Dim pdfs As New DirectoryInfo(Path.Combine(Run("sh", "-c ""getent passwd $(id -un) | cut -d: -f6""").Trim(), "PDF"))
+        pdfs.Create()
+        Dim before As String() = Array.ConvertAll(pdfs.GetFiles("*.pdf"), Function(x) x.Name)
+        print()
+        Dim limit As Date = Now.AddSeconds(30)
+        Do While pdfs.GetFiles("*.pdf").Length < before.Length + n And Now < limit
+            Thread.Sleep(200)
+        Loop
+        Thread.Sleep(1000)
+        Return pdfs.GetFiles("*.pdf").Where(Function(x) Not before.Contains(x.Name)).ToArray()
+    End Function
+
     ''' <summary>Runs a command and hands back what it printed.</summary>
     Public Function Run(exe As String, args As String) As String
         Dim p As Process = Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
