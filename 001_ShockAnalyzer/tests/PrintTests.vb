@@ -4,17 +4,6 @@ Public Class PrintTests
         Directory.SetCurrentDirectory(DataFolder)
     End Sub
 
-    ''' <summary>Pixels of colour c on the page.</summary>
-    Private Shared Function Count(ByVal page As Printing.PreviewPageInfo, ByVal c As Color) As Integer
-        Dim bm As New Bitmap(page.Image), n As Integer
-        For x As Integer = 0 To bm.Width - 1
-            For y As Integer = 0 To bm.Height - 1
-                If bm.GetPixel(x, y).ToArgb() = c.ToArgb() Then n += 1
-            Next
-        Next
-        Return n
-    End Function
-
     <Fact>
     Public Sub PreviewHasOnePagePerVisibleTest()
         Dim f As frmMain = ShowTests(MakeTest("A", 0.5, 3, 2), MakeTest("B", 0.3, 3, 2), MakeTest("C", 0.2, 3, 2))
@@ -36,8 +25,8 @@ Public Class PrintTests
         Assert.Equal(2, pages.Length)
         Dim a As Color = ColorTranslator.FromOle(Int(colores(0, 0) / 2) And 8355711)
         Dim c As Color = ColorTranslator.FromOle(Int(colores(2, 0) / 2) And 8355711)
-        Assert.True(Count(pages(0), a) > 0 And Count(pages(0), c) = 0)
-        Assert.True(Count(pages(1), c) > 0 And Count(pages(1), a) = 0)
+        Assert.True(CountColour(pages(0).Image, a) > 0 And CountColour(pages(0).Image, c) = 0)
+        Assert.True(CountColour(pages(1).Image, c) > 0 And CountColour(pages(1).Image, a) = 0)
         Assert.False(imprimiendo)
         ' Landscape: the orientation flips and the form closes to be reopened
         Dim landscape As Short = apaisado

@@ -8,13 +8,7 @@ Friend Module TestEnv
         Directory.SetCurrentDirectory(DataFolder)
         SaveSetting("ShockAnalyzer21", "main", "path", Path.Combine(DataFolder, "saved"))
         SaveSetting("ShockAnalyzer21", "main", "commport", "9")
-        ' The program runs My.Forms.frmMain, which is also frmMain.DefInstance.
-        ShockAnalyzer.My.MyProject.Forms.frmMain = Nothing
-        frmMain.DefInstance = Nothing
-        Dim f As frmMain = ShockAnalyzer.My.MyProject.Forms.frmMain
-        f.Show()
-        Application.DoEvents()
-        Return f
+        Return ShowMain()
     End Function
     ''' <summary>Presses the message box's button with this text and hands back its message.</summary>
     Public Function Answer(button As String) As Func(Of String)

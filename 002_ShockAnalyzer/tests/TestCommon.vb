@@ -59,6 +59,31 @@ Friend Module TestCommon
         Return Function() done
     End Function
 
+    ''' <summary>
+    ''' Shows the main window as the program does: My.Forms.frmMain, which is also
+    ''' frmMain.DefInstance (frmImpresora calls the first); the last one is disposed, so its port
+    ''' timers stop with it, as with its process.
+    ''' </summary>
+    Public Function ShowMain() As frmMain
+        ShockAnalyzer.My.MyProject.Forms.frmMain = Nothing
+        frmMain.DefInstance = Nothing
+        Dim f As frmMain = ShockAnalyzer.My.MyProject.Forms.frmMain
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Pixels of colour c in the image.</summary>
+    Public Function CountColour(im As Image, c As Color) As Integer
+        Dim bm As New Bitmap(im), n As Integer
+        For x As Integer = 0 To bm.Width - 1
+            For y As Integer = 0 To bm.Height - 1
+                If bm.GetPixel(x, y).ToArgb() = c.ToArgb() Then n += 1
+            Next
+        Next
+        Return n
+    End Function
+
     ''' <summary>Lets the program run (timers, port reading) until until() holds or seconds pass.</summary>
     Public Function Wait(until As Func(Of Boolean), Optional seconds As Double = 10) As Boolean
         Dim limit As DateTime = DateTime.Now.AddSeconds(seconds)

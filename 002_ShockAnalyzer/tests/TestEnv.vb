@@ -15,14 +15,7 @@ Friend Module TestEnv
         com = New comms
         ' and no tests yet, as in a new process
         ensayos.Clear() : total_ensayos = 0
-        ' The program runs My.Forms.frmMain, which is also frmMain.DefInstance (frmImpresora calls the
-        ' first); the last one is disposed, so its port timers stop with it, as with its process
-        ShockAnalyzer.My.MyProject.Forms.frmMain = Nothing
-        frmMain.DefInstance = Nothing
-        Dim f As frmMain = ShockAnalyzer.My.MyProject.Forms.frmMain
-        f.Show()
-        Application.DoEvents()
-        Return f
+        Return ShowMain()
     End Function
 
     Private socat, dynoProc As Process

@@ -3,13 +3,7 @@ Public Class ViewTests
 
     ''' <summary>Pixels of the curves drawn in this colour.</summary>
     Private Shared Function Count(f As frmMain, c As Color) As Integer
-        Dim b As Bitmap = DirectCast(f.curva.Image, Bitmap), n As Integer
-        For x As Integer = 0 To b.Width - 1
-            For y As Integer = 0 To b.Height - 1
-                If b.GetPixel(x, y).ToArgb() = c.ToArgb() Then n += 1
-            Next
-        Next
-        Return n
+        Return CountColour(f.curva.Image, c)
     End Function
 
     Private Shared ReadOnly Force As Color = Color.FromArgb(255, 50, 0), Second As Color = Color.FromArgb(0, 0, 255)
