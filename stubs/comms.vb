@@ -97,7 +97,8 @@ Public Class comms
     Public Function GetPortNames() As String()
         Dim names As New List(Of String)
         For Each f As String In Directory.GetFiles(folder, "COM*")
-            If IsNumeric(Mid(System.IO.Path.GetFileName(f), 4)) Then names.Add(System.IO.Path.GetFileName(f))
+            f = System.IO.Path.GetFileName(f)
+            If IsNumeric(Mid(f, 4)) Then names.Add(f)
         Next
         Return names.ToArray()
     End Function

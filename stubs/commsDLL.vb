@@ -89,7 +89,8 @@ Public Class comms
     Public Function GetPortNames() As String()
         Dim names As New List(Of String)
         For Each f As String In Directory.GetFiles(folder, "COM*")
-            If IsNumeric(Mid(Path.GetFileName(f), 4)) Then names.Add(Path.GetFileName(f))
+            f = Path.GetFileName(f)
+            If IsNumeric(Mid(f, 4)) Then names.Add(f)
         Next
         Return names.ToArray()
     End Function
