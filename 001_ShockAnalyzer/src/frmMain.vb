@@ -101,9 +101,9 @@ Friend Class frmMain
         Call OpenPort(puerto, False)
 
         ECOMMS_Init()
-        Call LoadButtonsLanguage()
-
         Call LoadGrid()
+
+        Call LoadButtonsLanguage()
 
 
         ' With passwords enabled the session starts at level 0, the most restricted; otherwise it
@@ -884,7 +884,9 @@ L0:
 
             frmComments.txtComments.Text = s
             If frmComments.ShowDialog() = DialogResult.OK Then
-
+                ' A click on the current cell started the grid's own edit, whose old text would
+                ' be written over the comment when it ends.
+                grd.EndEdit()
                 grd.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Replace(frmComments.txtComments.Text, vbLf, "|")
                 cambios = True
                 at.SetChanged(e.RowIndex, "*")
@@ -918,8 +920,7 @@ L0:
     Private Sub grd_CellMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grd.CellMouseUp
         If cargando Then Exit Sub
         If e.ColumnIndex < 0 Then Exit Sub
-        ' Stored before the column check so grd_MouseUp knows the row last released. A negative
-        ' row sends the right click to the column chooser instead.
+        ' The row last released; a header's (negative) row goes no further.
         grd_rowindex = e.RowIndex
         If grd_rowindex < 0 Then Exit Sub
 
@@ -1020,7 +1021,8 @@ L0:
     Private Sub grd_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grd.MouseUp
 
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
-
+            ' The row under the mouse (Mono raises no CellMouseUp on a header): a header's is -1.
+            grd_rowindex = grd.HitTest(e.X, e.Y).RowIndex
             If grd_rowindex >= 0 Then
 
                 current_test = grd_rowindex

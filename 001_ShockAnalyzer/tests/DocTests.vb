@@ -155,9 +155,12 @@ Public Class DocTests
                                      CType(d, frmComments).txtComments.Text = "soft #2" & vbLf & "rebound"
                                      CType(d, frmComments).cmdAceptar.PerformClick()
                                  End Sub)
+        ' a click on the current cell starts the grid's own edit of it, which ends on the next click
         f.grd.CurrentCell = f.grd.Item("comments", 0)
+        f.grd.BeginEdit(False)
         f.GetType().GetMethod("grd_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f,
             {f.grd, New DataGridViewCellEventArgs(f.grd.Columns("comments").Index, 0)})
+        f.grd.EndEdit()
         Assert.Equal("soft #2|rebound", Cell(f, 0, "comments"))
         Assert.Equal("*", Cell(f, 0, "changed"))
         ' Exit, then Cancel at the question: the program stays open with the change
@@ -197,6 +200,17 @@ Public Class DocTests
         Assert.Equal(1, cTests.Count)
         Assert.Equal("keep", Cell(f, 0, "name"))
         Assert.Equal("keep", cTests.Item(1).name)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub HeaderClickLeavesTheRowsInTheTestsOrder()
+        Dim f As frmMain = Main()
+        doc_LoadGroup({SaveSample("second"), SaveSample("first")})
+        Dim click As New DataGridViewCellMouseEventArgs(f.grd.Columns("name").Index, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+        GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.grd, {click})
+        Assert.Equal("second", Cell(f, 0, "name"))
+        Assert.Equal("second", cTests.Item(1).name)
         f.Close()
     End Sub
 

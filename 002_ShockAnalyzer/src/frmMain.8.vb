@@ -737,6 +737,9 @@ e1:
             ' converted back for the editor.
             frmComments.txtComments.Text = Replace(CStr(grd.Rows(e.RowIndex).Cells(e.ColumnIndex).Value), "|", vbLf)
             If frmComments.ShowDialog = Windows.Forms.DialogResult.OK Then
+                ' A click on the current cell started the grid's own edit, whose old text would
+                ' be written over the comment when it ends.
+                grd.EndEdit()
                 grd.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Replace(frmComments.txtComments.Text, vbLf, "|")
                 cambios = True
                 ' Marked and saved as an edit is (a value set by code raises no CellValidated).

@@ -40,13 +40,23 @@ Public Class StartTests
         Dim c As Integer = f.grd.Columns("coment").Index
         f.grd.Rows(r).Cells(c).Value = "first|second"
         Dim seen As String = ""
+        Dim click As Action = Sub() GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.grd, New Object() {New DataGridViewCellEventArgs(c, r)})
         WhenShown(Of frmComments)(Sub(d)
                                       seen = d.txtComments.Text
+                                      d.cmdCancelar.PerformClick()
+                                  End Sub)
+        click()
+        Assert.Equal("first" & vbLf & "second", seen)
+        ' clicked again, the cell is the current one: the grid starts its own edit of it, which
+        ' ends on the next click
+        f.grd.CurrentCell = f.grd.Rows(r).Cells(c)
+        f.grd.BeginEdit(False)
+        WhenShown(Of frmComments)(Sub(d)
                                       d.txtComments.Text = "one" & vbLf & "two"
                                       d.cmdAceptar.PerformClick()
                                   End Sub)
-        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.grd, New Object() {New DataGridViewCellEventArgs(c, r)})
-        Assert.Equal("first" & vbLf & "second", seen)
+        click()
+        f.grd.EndEdit()
         Assert.Equal("one|two", f.grd.Rows(r).Cells(c).Value)
         ' and saved (autosave) as an edit is
         Assert.Contains("comments=one|two" & vbNewLine, File.ReadAllText(Saved("COMMENTS.shk")))
