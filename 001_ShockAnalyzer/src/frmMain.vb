@@ -1022,11 +1022,11 @@ L0:
 
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
             ' The row under the mouse (Mono raises no CellMouseUp on a header): a header's is -1.
-            grd_rowindex = grd.HitTest(e.X, e.Y).RowIndex
+            Dim a As DataGridView.HitTestInfo = Me.grd.HitTest(e.X, e.Y)
+            grd_rowindex = a.RowIndex
             If grd_rowindex >= 0 Then
 
                 current_test = grd_rowindex
-                Dim a As DataGridView.HitTestInfo = Me.grd.HitTest(e.X, e.Y)
 
 
                 ' The item that copies the last spring data appears only when the right click is
