@@ -196,6 +196,7 @@ Partial Friend Class frmMain
 
         'dibuja la selección actual
         RedibujarGraficas(im, gr, dibujar, solo_ensayo_numero_)
+        gr.Dispose()
 
         Cursor = Cursors.Default
 

@@ -65,6 +65,8 @@ Public Class PrintTests
                                                                End Sub)
                                                     f.Close()
                                                 End Sub, 2)
+        ' the report's bitmaps and what drew on them are finalized together
+        GC.Collect() : GC.WaitForPendingFinalizers()
         Assert.Equal(2, printed.Length)
         For Each pdf As FileInfo In printed
             Assert.Matches("Pages: +2\n", Run("pdfinfo", """" & pdf.FullName & """"))
