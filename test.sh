@@ -13,12 +13,13 @@ for part in 002_ShockAnalyzer 001_ShockAnalyzer; do
   dotnet build -nologo -v q "$part/tests/ShockAnalyzer.Tests.vbproj"
   # each part's tests keep their settings (Mono's registry and file dialogs) in a home of their own
   export HOME=$(mktemp -d)
-  # a test left waiting on a modal dialog ends the run after 5 minutes
+  # a test left waiting on a modal dialog ends the run after 5 minutes; once the test process ends,
+  # however it ends, the stand-ins it started (socat and mono, in timeout's process group) end with it
   out=$(mktemp)
   ( cd "$part/tests/bin/Debug/net48" && xvfb-run -a -s "-screen 0 1280x1024x24" \
-      timeout -k 10 300 mono xunit.console.exe ShockAnalyzer.Tests.dll -noappdomain -verbose ) | tee "$out" || true
+      timeout -k 10 300 sh -c 'mono xunit.console.exe ShockAnalyzer.Tests.dll -noappdomain -verbose; pkill -9 -g 0 -x "socat|mono"' ) | tee "$out" || true
   total=$(sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$out" | tail -1)
-  [ -n "$total" ] || { echo "$part: the test run did not finish"; total="0 1 0 0"; }
+  [ -n "$total" ] || { echo "$part: the test run did not finish"; total="1 1 0 0"; }
   read -r t e f s <<<"$total"
   passed=$((passed + t - e - f - s)); failed=$((failed + e + f))
 done
