@@ -69,7 +69,7 @@ Public Class DocTests
     End Sub
 
     Private Shared Sub Key(f As frmMain, k As Keys)
-        f.GetType().GetMethod("frmMain_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, New KeyEventArgs(k)})
+        Priv(f, "frmMain_KeyDown", f, New KeyEventArgs(k))
     End Sub
 
     Private Shared ReadOnly GridColumns As String() = {"name", "comments", "Vmax", "Vmin", "Ften", "Fcom", "Tmax", "date", "Time",
@@ -158,8 +158,7 @@ Public Class DocTests
         ' a click on the current cell starts the grid's own edit of it, which ends on the next click
         f.grd.CurrentCell = f.grd.Item("comments", 0)
         f.grd.BeginEdit(False)
-        f.GetType().GetMethod("grd_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f,
-            {f.grd, New DataGridViewCellEventArgs(f.grd.Columns("comments").Index, 0)})
+        Priv(f, "grd_CellClick", f.grd, New DataGridViewCellEventArgs(f.grd.Columns("comments").Index, 0))
         f.grd.EndEdit()
         Assert.Equal("soft #2|rebound", Cell(f, 0, "comments"))
         Assert.Equal("*", Cell(f, 0, "changed"))
@@ -194,7 +193,7 @@ Public Class DocTests
         Assert.True(File.Exists(c))
         f.grd.CurrentCell = f.grd.Item("name", 0)
         Dim question As Func(Of String) = Answer("Yes")
-        f.GetType().GetMethod("grd_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.grd, New KeyEventArgs(Keys.Delete)})
+        Priv(f, "grd_KeyDown", f.grd, New KeyEventArgs(Keys.Delete))
         Assert.Contains("gone", question())
         Assert.False(File.Exists(b))
         Assert.Equal(1, cTests.Count)
@@ -208,7 +207,7 @@ Public Class DocTests
         Dim f As frmMain = Main()
         doc_LoadGroup({SaveSample("second"), SaveSample("first")})
         Dim click As New DataGridViewCellMouseEventArgs(f.grd.Columns("name").Index, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
-        GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.grd, {click})
+        Priv(f.grd, "OnColumnHeaderMouseClick", click)
         Assert.Equal("second", Cell(f, 0, "name"))
         Assert.Equal("second", cTests.Item(1).name)
         f.Close()

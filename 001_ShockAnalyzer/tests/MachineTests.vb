@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>Part 001 with the machine (the commsDLL stand-in at COM9): link, moves, tests, dialogs.</summary>
 Public Class MachineTests
 
@@ -18,7 +16,7 @@ Public Class MachineTests
     End Function
 
     Private Shared Sub Key(f As frmMain, k As Keys)
-        f.GetType().GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(k)})
+        Priv(f, "OnKeyDown", New KeyEventArgs(k))
     End Sub
 
     <Fact>

@@ -12,7 +12,7 @@ Public Class PrintTests
         ' The preview, as mnPreview opens it; activation gives the preview its document
         Dim fg As New frmImpresora
         fg.Show()
-        fg.GetType().GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fg, New Object() {EventArgs.Empty})
+        Priv(fg, "OnActivated", EventArgs.Empty)
         Assert.Same(fg.doc, fg.ppv.Document)
         Dim zoom As Double = fg.ppv.Zoom
         fg.cmdZoomMas.PerformClick()

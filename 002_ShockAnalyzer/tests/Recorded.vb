@@ -5,11 +5,6 @@ Imports System.Reflection
 ''' (FinalEnsayo, which saves it when autosave is on), and answers to its modal dialogs.
 ''' </summary>
 Friend Module Recorded
-    ''' <summary>Calls a private routine of the form by name.</summary>
-    Public Function Priv(o As Object, name As String, ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(o, args)
-    End Function
-
     ' Closes the next message box (Mono's MessageBoxForm); returns its text. A box shown from a
     ' timer's Tick stops Mono's timers, so this looks from another thread, through host's queue.
     Public Function WhenBox(host As Control, Optional answer As DialogResult = DialogResult.None) As Func(Of String)

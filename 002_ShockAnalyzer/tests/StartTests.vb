@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>Start-up of part 002 and the small dialogs its main window opens.</summary>
 Public Class StartTests
 
@@ -40,7 +38,7 @@ Public Class StartTests
         Dim c As Integer = f.grd.Columns("coment").Index
         f.grd.Rows(r).Cells(c).Value = "first|second"
         Dim seen As String = ""
-        Dim click As Action = Sub() GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.grd, New Object() {New DataGridViewCellEventArgs(c, r)})
+        Dim click As Action = Sub() Priv(f.grd, "OnCellClick", New DataGridViewCellEventArgs(c, r))
         WhenShown(Of frmComments)(Sub(d)
                                       seen = d.txtComments.Text
                                       d.cmdCancelar.PerformClick()

@@ -112,6 +112,11 @@ Friend Module TestCommon
         Return pdfs.GetFiles("*.pdf").Where(Function(x) Not before.Contains(x.Name)).ToArray()
     End Function
 
+    ''' <summary>Calls a routine of o by name, a private or protected one too (a form's handler, a control's On...).</summary>
+    Public Function Priv(o As Object, name As String, ParamArray args() As Object) As Object
+        Return o.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(o, args)
+    End Function
+
     ''' <summary>Runs a command and hands back what it printed.</summary>
     Public Function Run(exe As String, args As String) As String
         Dim p As Process = Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
