@@ -527,6 +527,7 @@ Partial Friend Class frmMain
         Dim frImpresora_Renamed As New frmImpresora()
         frImpresora_Renamed.imprimir()
         frImpresora_Renamed = Nothing
+        redibujar()
     End Sub
 
     Public Sub mnAbrir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnAbrir.Click

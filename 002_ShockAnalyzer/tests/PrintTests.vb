@@ -52,8 +52,11 @@ Public Class PrintTests
         Dim f As frmMain = StartMain()
         Record(f, "PRN1", {120})
         Record(f, "PRN2", {60})
+        Dim shown As Integer
         Dim printed As FileInfo() = PrintedPdfs(Sub()
                                                     f.cmdMenu_6.PerformClick()
+                                                    ' the main graph shows the first test's curves again
+                                                    shown = CountColour(f.curva.Image, ColorTranslator.FromOle(colores(0, 0)))
                                                     ' and from the preview: its print button, then OK in the print dialog
                                                     Preview(f, Sub(d)
                                                                    WhenDialog(Function(p)
@@ -67,6 +70,7 @@ Public Class PrintTests
                                                 End Sub, 2)
         ' the report's bitmaps and what drew on them are finalized together
         GC.Collect() : GC.WaitForPendingFinalizers()
+        Assert.True(shown > 1000)
         Assert.Equal(2, printed.Length)
         For Each pdf As FileInfo In printed
             Assert.Matches("Pages: +2\n", Run("pdfinfo", """" & pdf.FullName & """"))
