@@ -233,8 +233,8 @@ Partial Friend Class frmMain
                 FilePut(1, "SPEED" & vbTab & "FORCE" & vbNewLine)
                 FilePut(1, str_speed & vbTab & str_force & " (" & msg(143) & ")" & vbNewLine)
                 ' Advance to the first tooth where speed turns from zero or negative to positive,
-                ' which is the start of the first stroke.
-                Do While Not (v_x <= 0 And v_mspeed(ang) > 0)
+                ' which is the start of the first stroke, or to the last tooth when none does.
+                Do While Not (v_x <= 0 And v_mspeed(ang) > 0) And ang < test_teeth
                     v_x = v_mspeed(ang)
                     v_fuerzavp = v_mforce(ang)
                     ang = ang + 1
@@ -243,8 +243,8 @@ Partial Friend Class frmMain
                 FilePut(1, "SPEED" & vbTab & "FORCE" & vbNewLine)
                 FilePut(1, str_speed & vbTab & str_force & " (" & msg(144) & ")" & vbNewLine)
                 ' Advance to the first tooth where speed turns from positive to zero or negative,
-                ' which is the start of the second stroke.
-                Do While Not (v_x > 0 And v_mspeed(ang) <= 0)
+                ' which is the start of the second stroke, or to the last tooth when none does.
+                Do While Not (v_x > 0 And v_mspeed(ang) <= 0) And ang < test_teeth
                     v_x = v_mspeed(ang)
                     v_fuerzavp = v_mforce(ang)
                     ang = ang + 1

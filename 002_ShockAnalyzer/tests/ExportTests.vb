@@ -50,6 +50,18 @@ Public Class ExportTests
         Assert.Equal(8, forces.Count)
         Assert.True(forces(0) > 0 And forces(4) < 0)
         Assert.Equal(3, modo)
+        ' a test ended within its first stroke, turning the other way: its speed never rises, so
+        ' it has compression forces alone
+        direction = 1
+        Record(f, "SHORT", {120}, 1, 25)
+        direction = -1
+        f.grd.CurrentCell = f.grd.Item("name", 1)
+        ChooseFile(Saved("SHORT.txt"))
+        Answer("OK")
+        f.mnExportSpeed.PerformClick()
+        lines = File.ReadAllLines(Saved("SHORT.txt"))
+        Assert.Equal(New String("-"c, 28), lines(2))
+        Assert.Equal(10, lines.Length)
         f.Close()
         SaveSetting("ShockAnalyzer", "main", "units_vel", "1")
     End Sub

@@ -35,9 +35,10 @@ Friend Module Recorded
     ''' <summary>
     ''' Records a test as a run fills it: one sample per tooth (the wheel's gap tooth takes two
     ''' periods) at each crank speed in rpm for loops turns, force 0.5 Kg per mm/s of shock speed
-    ''' plus a spring, temperature rising 1 degree a turn; then ends the run.
+    ''' plus a spring, temperature rising 1 degree a turn; then ends the run (after its first
+    ''' samples only, when given).
     ''' </summary>
-    Public Sub Record(f As frmMain, name As String, rpm() As Integer, Optional loops As Integer = 3)
+    Public Sub Record(f As frmMain, name As String, rpm() As Integer, Optional loops As Integer = 3, Optional samples As Integer = Integer.MaxValue)
         test_stroke = 50 : test_angle = 0 : test_conrod = gear_conrod : test_teeth = gear_teeth
         test_direction = direction
         multi_test = If(rpm.Length > 1, String.Join(";", Array.ConvertAll(rpm, Function(r) CStr(loops))), "")
@@ -58,7 +59,7 @@ Friend Module Recorded
                 Next
             Next
         Next
-        contador = n
+        contador = Math.Min(n, samples)
         Priv(f, "FinalEnsayo")
         Application.DoEvents()
     End Sub
