@@ -254,7 +254,7 @@ Partial Friend Class frmMain
     ' Guarda todos los ensayos de la tabla en un solo archivo
     Public Sub GuardarEnsayo_MULTI()
 
-        Dim indice As Short
+        Dim indice As Integer
         Dim j As Short
         Dim fila As DataGridViewRow
         Dim i As Short
@@ -326,7 +326,7 @@ error_kill:
 
     Public Sub GuardarEnsayo()
         ' Guarda el ensayo activo en un archivo
-        Dim num_canal, j, indice As Short
+        Dim num_canal, j As Short, indice As Integer
         Dim fila As DataGridViewRow
         Dim path As String
         Dim atributos_archivo As Short

@@ -26,6 +26,11 @@ Public Class FileTests
         For i As Integer = 0 To 1
             Assert.Equal(ColorTranslator.FromOle(colores(i, 0)).ToArgb(), f.grd.Item("name", i).Style.BackColor.ToArgb())
         Next
+        ' a test of 276 turns, more samples than a Short counts, is saved whole (3 channels of 4 bytes)
+        maxLength = 280
+        Record(f, "LONG", {120}, 276)
+        maxLength = 50
+        Assert.True(FileLen(Saved("LONG.shk")) > 3 * 4 * 276 * 119)
         f.Close()
     End Sub
 
