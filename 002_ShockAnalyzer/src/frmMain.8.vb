@@ -59,7 +59,8 @@ Partial Friend Class frmMain
                 .Cells("Ften").ToolTipText = " " + Replace(cadena_maxforce & ";", ";", " " & str_force & vbCrLf)
                 .Cells("Fcom").Value = cadena_minforce
                 .Cells("Fcom").ToolTipText = " " + Replace(cadena_minforce & ";", ";", " " & str_force & vbCrLf)
-                .Cells("tmax").Value = redondeo(ToUserUnits(maxtemp, UT.TEMP), 1)
+                ' maxtemp is in user units already, less the 30 that the plot takes off in ºF
+                .Cells("tmax").Value = redondeo(maxtemp + IIf(offset_temp > 0, 30, 0), 1)
                 .Cells("length").Value = test_length
                 .Cells("maximos").Value = maxSpeed & ";" & minSpeed
             End With

@@ -313,6 +313,7 @@ Public Class MachineTests
                                            c.cmbIdioma.SelectedItem = "prueba"
                                            c.cmbForce.SelectedIndex = 0 ' N
                                            c.cmbVel.SelectedIndex = 2 ' in/s
+                                           c.cmbTemp.SelectedIndex = 1 ' ºF
                                            c.pestaña.SelectedTab = c.tab_Colours
                                            ' the colour dialog of a double click on test 1's force colour: pick teal
                                            Dim pick As Action(Of Form) = Sub(d)
@@ -331,11 +332,13 @@ Public Class MachineTests
         ' the test's maxima in the new units: 338 mm/s, and its force at 9.8 N a Kg
         Assert.Equal("13.31", row.Cells("Vmax").Value)
         Assert.InRange(Val(row.Cells("Ften").Value), kg * 9.8 - 1, kg * 9.8 + 1)
+        ' and its 25 ºC (within 1 ºC)
+        Assert.InRange(Val(row.Cells("Tmax").Value), 75.2, 78.8)
         Assert.Equal(ColorTranslator.ToOle(Color.Teal), colores(0, 0))
         Assert.Equal(CStr(ColorTranslator.ToOle(Color.Teal)), GetSetting("ShockAnalyzer", "color", "color00"))
         f.Close()
         DeleteSetting("ShockAnalyzer", "color")
-        For Each kv As String() In {({"language", "english"}), ({"units_force", "1"}), ({"units_vel", "1"})}
+        For Each kv As String() In {({"language", "english"}), ({"units_force", "1"}), ({"units_vel", "1"}), ({"units_temp", "0"})}
             SaveSetting("ShockAnalyzer", "main", kv(0), kv(1))
         Next
     End Sub
