@@ -505,7 +505,7 @@ Partial Friend Class frmMain
 
 		' The test just recorded was appended by añadirEnsayo, so it is always the last row.
 		num_ensayo = total_ensayos - 1
-        grd.Item("Tmax", num_ensayo).Value = redondeo(Tiempo, 2)
+        grd.Item("Time", num_ensayo).Value = redondeo(Tiempo, 2)
         grd.Item("length", num_ensayo).Value = contador
 		grd.Item("changed", num_ensayo).Value = "*"
 		test_length = contador
