@@ -36,8 +36,7 @@ Partial Friend Class frmMain
         closed_loop = (Val(GetSetting("ShockAnalyzer", "main", "closed_loop", "1")) <> 0)
         Kp = Val(GetSetting("ShockAnalyzer", "main", "kp", 1))
         Ki = Val(GetSetting("ShockAnalyzer", "main", "ki", 1))
-        direction = GetSetting("ShockAnalyzer", "main", "direction", "1")
-        direction = -1
+        direction = GetSetting("ShockAnalyzer", "main", "direction", "-1")
 
         peak_max = GetSetting("ShockAnalyzer", "main", "peak_max", 0)
         test_comment = GetSetting("ShockAnalyzer", "main", "comment")

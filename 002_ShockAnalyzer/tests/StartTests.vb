@@ -3,7 +3,10 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartsWithCaptionsAndExitSavesSettings()
+        ' the direction the user chose, clockwise
+        SaveSetting("ShockAnalyzer", "main", "direction", "1")
         Dim f As frmMain = StartMain()
+        Assert.Equal(1, CInt(direction))
         Assert.True(f.Visible)
         Assert.Equal(Lan(22), f.mnArchivo.Text)
         Assert.Equal(Lan(30), f.mnSalir.Text)
@@ -12,6 +15,7 @@ Public Class StartTests
         f.mnSalir.PerformClick()
         Application.DoEvents()
         Assert.True(f.IsDisposed)
+        SaveSetting("ShockAnalyzer", "main", "direction", "-1")
         ' GuardarINI wrote the port the program had open back over the one set meanwhile
         Assert.Equal(9, CInt(Val(GetSetting("ShockAnalyzer", "main", "commport"))))
     End Sub
