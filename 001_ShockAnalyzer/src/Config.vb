@@ -43,8 +43,7 @@ Module Config
         closed_loop = (Val(GetSetting("ShockAnalyzer21", "main", "closed_loop", "1")) <> 0)
         Kp = Val(GetSetting("ShockAnalyzer21", "main", "kp", 1))
         Ki = Val(GetSetting("ShockAnalyzer21", "main", "ki", 1))
-        direction = GetSetting("ShockAnalyzer21", "main", "direction", "1")
-        direction = -1
+        direction = GetSetting("ShockAnalyzer21", "main", "direction", "-1")
 
         peak_max = GetSetting("ShockAnalyzer21", "main", "peak_max", 0)
         test_comment = GetSetting("ShockAnalyzer21", "main", "comment")

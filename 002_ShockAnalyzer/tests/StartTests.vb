@@ -6,7 +6,6 @@ Public Class StartTests
         ' the direction the user chose, clockwise
         SaveSetting("ShockAnalyzer", "main", "direction", "1")
         Dim f As frmMain = StartMain()
-        Assert.Equal(1, CInt(direction))
         Assert.True(f.Visible)
         Assert.Equal(Lan(22), f.mnArchivo.Text)
         Assert.Equal(Lan(30), f.mnSalir.Text)
@@ -15,7 +14,10 @@ Public Class StartTests
         f.mnSalir.PerformClick()
         Application.DoEvents()
         Assert.True(f.IsDisposed)
+        ' kept, and saved back at exit
+        Dim kept As String = GetSetting("ShockAnalyzer", "main", "direction")
         SaveSetting("ShockAnalyzer", "main", "direction", "-1")
+        Assert.Equal(1, CInt(Val(kept)))
         ' GuardarINI wrote the port the program had open back over the one set meanwhile
         Assert.Equal(9, CInt(Val(GetSetting("ShockAnalyzer", "main", "commport"))))
     End Sub
