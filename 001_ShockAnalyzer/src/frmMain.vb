@@ -313,6 +313,7 @@ Friend Class frmMain
 
         current_test = Me.grd.CurrentRow.Index
 
+        Call GetTest()
         at.Remove_Test()
 
         LoadSpeedCombo()

@@ -192,6 +192,10 @@ Public Class DocTests
         Assert.Equal(2, total_tests)
         Assert.True(File.Exists(c))
         f.grd.CurrentCell = f.grd.Item("name", 0)
+        ' after the configuration dialog, which leaves no test in at
+        Dim conf = WhenShown(Of frmConfiguracion)(Sub(x) x.Close())
+        f.mnConfiguracion.PerformClick()
+        Assert.True(conf())
         Dim question As Func(Of String) = Answer("Yes")
         Priv(f, "grd_KeyDown", f.grd, New KeyEventArgs(Keys.Delete))
         Assert.Contains("gone", question())
