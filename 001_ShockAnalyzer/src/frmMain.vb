@@ -1453,6 +1453,9 @@ L0:
 
         If total_tests = 0 Then Exit Sub
 
+        current_test = grd.CurrentRow.Index
+        Call GetTest()
+
         DatosCambiados = 0
         For i = 0 To 6
 
@@ -1474,8 +1477,6 @@ L0:
         ' Max and min are recomputed after filtering and written to the Lmax and Lmin cells of the
         ' current row.
         at.AnalizeMaxMinTest()
-
-        current_test = grd.CurrentRow.Index
 
         With grd.Rows(current_test)
             .Cells("Lmax").Value = at.MaxPosT

@@ -326,6 +326,10 @@ Public Class DocTests
         Dim f As frmMain = Main()
         doc_LoadTest(SaveSample("spiky", {300, 800, 1200}))
         Dim before(,) As Single = CType(at.channels.Clone(), Single(,))
+        ' after the configuration dialog, which leaves no test in at
+        Dim conf = WhenShown(Of frmConfiguracion)(Sub(x) x.Close())
+        f.mnConfiguracion.PerformClick()
+        Assert.True(conf())
         Dim said As Func(Of String) = Answer("OK")
         f.mnGlitchFilter.PerformClick()
         Dim changes As Integer = 0
