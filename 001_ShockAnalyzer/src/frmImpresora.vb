@@ -114,6 +114,7 @@ Friend Class frmImpresora
 				MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 			Else
                 gr.DrawImage(Image2, 0, 0)
+                Image2.Dispose()
 			End If
 			On Error GoTo 0
 		End If
@@ -191,6 +192,7 @@ Friend Class frmImpresora
 				MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 			Else
 				gr.DrawImage(Image2, 0, 0)
+				Image2.Dispose()
 			End If
 			On Error GoTo 0
 		End If
@@ -592,6 +594,7 @@ Friend Class frmImpresora
 		End If
         ppv.Document = doc
 		ppv.Document.Print()
+		If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical)
     End Sub
 
 	Private Sub cmdZoomMenos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdZoomMenos.Click
