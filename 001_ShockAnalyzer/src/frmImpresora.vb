@@ -593,6 +593,8 @@ Friend Class frmImpresora
 			Exit Sub
 		End If
         ppv.Document = doc
+		' The preview leaves its own controller on the document, which prints nothing.
+		doc.PrintController = New System.Drawing.Printing.StandardPrintController()
 		ppv.Document.Print()
 		If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical)
     End Sub

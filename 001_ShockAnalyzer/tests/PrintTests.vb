@@ -52,10 +52,18 @@ Public Class PrintTests
         Dim f As frmMain = ShowTests(MakeTest("A", 0.5, 3, 2))
         Dim before As Integer = Jobs()
         f.mnImprimir.PerformClick()
+        ' and from the preview: its print button, then OK in the print dialog
+        Dim fg As New frmImpresora
+        fg.Show()
+        Priv(fg, "OnActivated", EventArgs.Empty)
+        Application.DoEvents()
+        WhenShown("DialogForm", Sub(d) d.AcceptButton.PerformClick())
+        fg.cmdImprimir.PerformClick()
+        fg.Close()
         Dim limit As Date = Now.AddSeconds(10)
-        Do While Jobs() = before AndAlso Now < limit
+        Do While Jobs() < before + 2 AndAlso Now < limit
             Threading.Thread.Sleep(200)
         Loop
-        Assert.Equal(before + 1, Jobs())
+        Assert.Equal(before + 2, Jobs())
     End Sub
 End Class
