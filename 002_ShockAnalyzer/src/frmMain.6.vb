@@ -175,6 +175,10 @@ Partial Friend Class frmMain
                             ultimo_ensayo.Cells("multi").Value = valor
                             'Cargar los multiples
                             rellenar_multiplicador = CType(ultimo_ensayo.Cells("view_speed"), DataGridViewComboBoxCell)
+                            ' The list that añadirEnsayo filled from the session's multi_test starts
+                            ' again from "All"
+                            rellenar_multiplicador.Items.Clear()
+                            rellenar_multiplicador.Items.Add("All")
                             ' The loop ends only when parse has consumed every ';' field of valor.
                             Do While valor <> ""
                                 cuenta = CShort(cuenta + 1)

@@ -31,6 +31,14 @@ Public Class FileTests
         Record(f, "LONG", {120}, 276)
         maxLength = 50
         Assert.True(FileLen(Saved("LONG.shk")) > 3 * 4 * 276 * 119)
+        ' a test of two speed steps, opened while the session holds two (as the Run dialog leaves
+        ' its sequence), lists its own once
+        Record(f, "STEPS2", {60, 120})
+        multi_test = "3;3;"
+        ChooseFile(Saved("STEPS2.shk"))
+        f.cmdMenu_1.PerformClick()
+        Dim steps As DataGridViewComboBoxCell = f.grd.Item("view_speed", f.grd.Rows.Count - 1)
+        Assert.Equal({"All", "1 (3 t)", "2 (3 t)"}, steps.Items.Cast(Of String)())
         f.Close()
     End Sub
 
