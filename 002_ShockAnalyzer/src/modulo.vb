@@ -572,7 +572,7 @@ errores:
             CalculaVelocidad = System.Math.Abs((at - qp) / (60 / rpm / test_teeth))
             at = qp
         Else
-            CalculaVelocidad = ToUserUnits((rpm / 60 * (test_stroke * modulo.pi)), modulo.UT.VEL)
+            CalculaVelocidad = rpm / 60 * (test_stroke * modulo.pi)
         End If
     End Function
     ''' <summary>

@@ -152,6 +152,26 @@ Public Class MachineTests
         Assert.Equal({"114.6 114 115 113", "114.6 114 115 112"}, rpm)
         Assert.True(Said("R 115") And Said("O 293"))
         f.Close()
+        ' a wheel (continuous type) in m/s: the peak speed is its rim's, 0.301 m/s at 115 rpm on 50 mm
+        SaveSetting("ShockAnalyzer", "dyno", "type", "1")
+        SaveSetting("ShockAnalyzer", "main", "units_vel", "0")
+        f = StartOnDyno()
+        Dim peak As String = ""
+        WhenShown(Of frmData)(Sub(d)
+                                  Activated(d)
+                                  d.txtSpeed.Text = "0.3"
+                                  d.cmdRun.PerformClick()
+                                  Wait(Function() d.txtPeakRPM.Text = "115", 20)
+                                  peak = d.txtPeakSpeed.Text
+                                  d.cmdRun.PerformClick()
+                                  Wait(Function() ch_value(0) = 0, 15)
+                                  d.Close()
+                              End Sub)
+        f.mnRun.PerformClick()
+        f.Close()
+        SaveSetting("ShockAnalyzer", "dyno", "type", "0")
+        SaveSetting("ShockAnalyzer", "main", "units_vel", "1")
+        Assert.InRange(Val(peak), 0.29, 0.31)
     End Sub
 
     <Fact>
