@@ -210,6 +210,7 @@ e1:
         Dim amp As Single
         Dim maxforce As Single
         Dim n As Single
+        n = test_length
         For i = 1 To test_length
             amp = amp + canal(i, 0)
             If canal(i, 0) > maxforce Then
