@@ -52,16 +52,17 @@ Module modulo
                         ByVal dwType As Integer, ByVal lpData As String, ByVal cbData As Integer) As Integer
     Declare Function RegDeleteKey Lib "advapi32.dll" Alias "RegDeleteKeyA" (ByVal hKey As Integer, ByVal lpSubKey As String) As Integer
     Public Const HKEY_CLASSES_ROOT = &H80000000
+    Public Const REG_SZ = 1
     ''' <summary>
     ''' The icon and open command use the current directory, so it must be the program folder; %1
     ''' passes the opened file. Return codes are ignored.
     ''' </summary>
     Public Sub RegistraExtension()
         On Error Resume Next ' advapi32.dll is only on Windows
-        RegSetValue(HKEY_CLASSES_ROOT, ".shk", 0, "shk", 0)
-        RegSetValue(HKEY_CLASSES_ROOT, "shk", 0, "Ensayo de amortiguadores", 0)
-        RegSetValue(HKEY_CLASSES_ROOT, "shk\DefaultIcon", 0, CurDir() & "\prilavik.ico", 0)
-        RegSetValue(HKEY_CLASSES_ROOT, "shk\shell\open\command", 0, CurDir() & "\ShockAnalyzer.exe %1", 0)
+        RegSetValue(HKEY_CLASSES_ROOT, ".shk", REG_SZ, "shk", 0)
+        RegSetValue(HKEY_CLASSES_ROOT, "shk", REG_SZ, "Ensayo de amortiguadores", 0)
+        RegSetValue(HKEY_CLASSES_ROOT, "shk\DefaultIcon", REG_SZ, CurDir() & "\prilavik.ico", 0)
+        RegSetValue(HKEY_CLASSES_ROOT, "shk\shell\open\command", REG_SZ, CurDir() & "\ShockAnalyzer.exe %1", 0)
     End Sub
     Public Sub DesRegistraExtension()
         RegDeleteKey(HKEY_CLASSES_ROOT, ".shk")
@@ -397,8 +398,8 @@ errores:
     End Sub
     Public Sub foco(ByRef ctl As Control)
         If Not TypeOf ctl Is TextBox Then Exit Sub
-        DirectCast(ctl, TextBox).SelectionLength = 0
-        DirectCast(ctl, TextBox).SelectionLength = Len(ctl)
+        DirectCast(ctl, TextBox).SelectionStart = 0
+        DirectCast(ctl, TextBox).SelectionLength = Len(ctl.Text)
     End Sub
     ''' <summary>
     ''' The first line is skipped; the rest are "name|distance|angle". Combo index equals array
