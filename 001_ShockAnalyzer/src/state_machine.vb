@@ -234,10 +234,12 @@ e1:
     ''' <summary>
     ''' Run (F5, menu, toolbar). During a recorded test it ends the test. Otherwise frmData takes
     ''' the test's name and sequence and the test starts: each step sets its speed, turns its wait
-    ''' laps, then records its laps. Presses within 0.4 s of the last one are dropped.
+    ''' laps, then records its laps. Presses within 0.4 s of the last one are dropped; past
+    ''' midnight the clock starts again from 0, and so does the last press.
     ''' </summary>
     Public Sub BotonPulsado()
         Static w As Boolean
+        If DateAndTime.Timer < ultimo_ensayo - 1 Then ultimo_ensayo = ultimo_ensayo - 86400
         If DateAndTime.Timer < ultimo_ensayo + 0.4 Then Exit Sub
         ultimo_ensayo = DateAndTime.Timer
 

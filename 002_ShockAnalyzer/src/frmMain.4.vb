@@ -215,8 +215,6 @@ Partial Friend Class frmMain
 		' this one cancelled it.
 		Dim Cancel As Short = eventArgs.Cancel
 		
-        com.Close()
-		
         SaveWindow(Me)
         GuardarINI()
 
@@ -230,6 +228,8 @@ Partial Friend Class frmMain
         Catch exc As System.Exception
         End Try
         PararLaMaquina()
+        ' Closed only once the machine has been told to stop
+        com.Close()
 	End Sub
 	
 	Public Sub mnAcerca_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnAcerca.Click
@@ -419,7 +419,9 @@ Partial Friend Class frmMain
 		
 		' Timer counts seconds since midnight. Presses within 0.4 s of the last accepted one are
 		' dropped; because Load sets ultimo_ensayo to Timer + 1, presses in the first 1.4 s after
-		' loading are dropped too (loaded at 100.0 s, ignored until 101.4 s).
+		' loading are dropped too (loaded at 100.0 s, ignored until 101.4 s). Past midnight the
+		' clock starts again from 0, and so does the last press.
+		If DateAndTime.Timer < ultimo_ensayo - 1 Then ultimo_ensayo = ultimo_ensayo - 86400
 		If DateAndTime.Timer < ultimo_ensayo + 0.4 Then
 			Exit Sub
 		End If
