@@ -309,6 +309,8 @@ Public Class MachineTests
                                            c.Close()
                                        End Sub)
         f.mnConfiguracion.PerformClick()
+        ' what the tests sent, before the stop at exit
+        Dim tests As Integer = DynoSaid.Count - n
         f.Close()
         For Each kv As String() In {({"min_pwm", "20"}), ({"stop_position", "0"}), ({"teeth_to_stop", "15"})}
             SaveSetting("ShockAnalyzer", "main", kv(0), kv(1))
@@ -316,7 +318,7 @@ Public Class MachineTests
         Assert.Equal("120", pid)
         Dim sent As String()
         SyncLock DynoSaid
-            sent = DynoSaid.Skip(n).Where(Function(l) l.StartsWith("O") OrElse l.StartsWith("R") OrElse l.StartsWith("K") OrElse l.StartsWith("stopped")).ToArray()
+            sent = DynoSaid.Skip(n).Take(tests).Where(Function(l) l.StartsWith("O") OrElse l.StartsWith("R") OrElse l.StartsWith("K") OrElse l.StartsWith("stopped")).ToArray()
         End SyncLock
         Assert.Equal({"O 1023", "O 100", "K 30", "stopped at tooth 30", "O 100", "O 100", "K 30", "stopped at tooth 30",
                       "R 120", "O 100", "K 30", "stopped at tooth 30"}, sent)
