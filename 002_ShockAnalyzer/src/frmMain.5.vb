@@ -644,7 +644,7 @@ Partial Friend Class frmMain
             num_ensayo = num_ensayo + 1
         Loop
 
-        If modo = 5 And chkPFVAvg.Checked Then
+        If dibujar And modo = 5 And chkPFVAvg.Checked Then
             DrawPeakForceVelocityAverage(gr, True)
         End If
 
@@ -806,14 +806,15 @@ finish:
     End Sub
 
     Private Sub DrawPeakForceVelocityAverage(ByVal gr As Graphics, ByVal dibujar As Boolean)
-        Dim c As Short
+        Dim c As Integer
         resetDibuja = True
         drawPeakAverages = True
         For c = 1 To peakAveragesTen.Length - 1
-            ' Each average bucket is 1/400 of a speed unit wide.
+            ' Each average bucket is 1/400 of a speed unit wide; the line joins the buckets that
+            ' hold peaks.
             valorX = (c - 1) / 400
-            force = peakAveragesTen(c - 1) / peakAveragesTenCount(c)
-            dibuja_linea(gr, True)
+            force = peakAveragesTen(c - 1) / peakAveragesTenCount(c - 1)
+            If peakAveragesTenCount(c - 1) > 0 Then dibuja_linea(gr, True)
             valorX = (c) / 400
             force = peakAveragesTen(c) / peakAveragesTenCount(c)
         Next
@@ -822,8 +823,8 @@ finish:
         For c = 1 To peakAveragesCom.Length - 1
             valorX = (c - 1) / 400
             ' Compression averages are negated so they plot below the axis.
-            force = -peakAveragesCom(c - 1) / peakAveragesComCount(c)
-            dibuja_linea(gr, True)
+            force = -peakAveragesCom(c - 1) / peakAveragesComCount(c - 1)
+            If peakAveragesComCount(c - 1) > 0 Then dibuja_linea(gr, True)
             valorX = (c) / 400
             force = -peakAveragesCom(c) / peakAveragesComCount(c)
         Next

@@ -133,4 +133,24 @@ Public Class ViewTests
         f.optX_FP.PerformClick()
         f.Close()
     End Sub
+
+    <Fact>
+    Public Sub PeakForceVelocityAverages()
+        Dim f As frmMain = StartMain()
+        Record(f, "PFVAVG1", {90, 110, 130})
+        f.optX_PFV.PerformClick()
+        f.chkPFVAvg.Checked = True
+        Key(f, Keys.F9)
+        ' the averages in their colour over the peaks, which keep their test's colour
+        Assert.True(Count(f, Color.Azure) > 500)
+        Assert.True(Count(f, Force) > 1000)
+        ' the peaks of a faster test overlap the first's: each speed's average stays among them
+        Record(f, "PFVAVG2", {100, 120, 140})
+        Key(f, Keys.F9)
+        Dim top As Bitmap = New Bitmap(f.curva.Image).Clone(New Rectangle(0, 0, f.curva.Width, 10), Imaging.PixelFormat.Format32bppArgb)
+        Assert.Equal(0, CountColour(top, Color.Azure))
+        f.chkPFVAvg.Checked = False
+        f.optX_FP.PerformClick()
+        f.Close()
+    End Sub
 End Class
