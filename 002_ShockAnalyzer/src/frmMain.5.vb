@@ -209,7 +209,7 @@ Partial Friend Class frmMain
         Dim b2 As Integer
 
         Dim entrada() As Byte
-        Dim cadena As String
+        Static cadena As String
         Static leidos As Short
         Static reading As Boolean
 
@@ -248,7 +248,7 @@ Partial Friend Class frmMain
 
 
                     ' leidos is a three-byte frame state: 0 expects a channel or command byte, 1
-                    ' the low data byte, 2 the high data byte.
+                    ' the low data byte, 2 the high data byte; -2 reads a text line.
                     Select Case leidos
                         Case 0
                             'esperando lectura de canal o comando
@@ -270,22 +270,11 @@ Partial Friend Class frmMain
                                         BeginInvoke(New MethodInvoker(AddressOf BotonPulsado))
                                         Exit Sub
                                     ' A "#" starts a text line read byte by byte up to carriage
-                                    ' return (13); the whole line, including "#", goes to
-                                    ' ProcesaCadenas.
+                                    ' return (13), in this tick or later ones (state -2); the whole
+                                    ' line, including "#", goes to ProcesaCadenas.
                                     Case Asc("#")
-                                        leidos = -1
+                                        leidos = -3
                                         cadena = Chr(entrada(0))
-                                        Do
-                                            Do
-                                            Loop Until com.Read(1) <> -1
-                                            If UBound(entrada) < 0 Then
-                                                reading = False
-                                                Exit Sub
-                                            End If
-                                            entrada = com.InputStream
-                                            cadena = cadena & Chr(entrada(0))
-                                        Loop While entrada(0) <> 13
-                                        ProcesaCadenas(cadena)
                                     Case Else
                                         ' An unknown ASCII byte is dropped and the frame state
                                         ' stays at 0.
@@ -297,6 +286,14 @@ Partial Friend Class frmMain
                                 ch = entrada(0)
                             End If
 
+                        Case -2
+                            cadena = cadena & Chr(entrada(0))
+                            If entrada(0) = 13 Then
+                                ProcesaCadenas(cadena)
+                                leidos = -1
+                            Else
+                                leidos = -3
+                            End If
                         Case 1
                             b1 = entrada(0)
                         Case 2
