@@ -259,10 +259,9 @@ Partial Friend Class frmMain
                                     Case Asc("0") To Asc("2")
                                         ch = entrada(0) - Asc("0")
                                     Case Asc("@") 'comando "end"
-                                        ' Setting -1 means the increment at the bottom of the loop
-                                        ' brings leidos back to 0, so the command byte is not
-                                        ' counted as part of a data frame.
-                                        leidos = -1
+                                        ' The command byte is not counted as part of a data frame:
+                                        ' the next byte starts a new one.
+                                        leidos = 0
                                         reading = False
                                         ' Run after this tick: under Mono a timer does not tick
                                         ' again while its Tick runs, so the dialogs it opens
