@@ -95,7 +95,7 @@ Partial Friend Class frmMain
         End If
 
 
-        If escalaX = 0 Then Exit Sub
+        If escalaX = 0 Then Cursor = Cursors.Default : Exit Sub
         With pv
             .DashStyle = Drawing.Drawing2D.DashStyle.Dot
         End With
