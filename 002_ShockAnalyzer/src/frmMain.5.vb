@@ -37,7 +37,9 @@ Partial Friend Class frmMain
         If (curva.Width = 0) Or (curva.Height = 0) Then Exit Sub
 
         If im Is Nothing Then
+            Dim anterior As Image = curva.Image
             curva.Image = New System.Drawing.Bitmap(curva.Width, curva.Height)
+            If Not anterior Is Nothing Then anterior.Dispose()
             im = curva.Image
         End If
 
@@ -48,7 +50,7 @@ Partial Friend Class frmMain
 
         ' Nothing is drawn while cargando is set; the grid writes in RedibujarGraficas rely on
         ' this.
-        If cargando Then Exit Sub
+        If cargando Then gr.Dispose() : font.Dispose() : Exit Sub
 
         Cursor = Cursors.WaitCursor
 
@@ -95,7 +97,7 @@ Partial Friend Class frmMain
         End If
 
 
-        If escalaX = 0 Then Cursor = Cursors.Default : Exit Sub
+        If escalaX = 0 Then gr.Dispose() : font.Dispose() : Cursor = Cursors.Default : Exit Sub
         With pv
             .DashStyle = Drawing.Drawing2D.DashStyle.Dot
         End With
@@ -197,6 +199,7 @@ Partial Friend Class frmMain
         'dibuja la selección actual
         RedibujarGraficas(im, gr, dibujar, solo_ensayo_numero_)
         gr.Dispose()
+        font.Dispose()
 
         Cursor = Cursors.Default
 
