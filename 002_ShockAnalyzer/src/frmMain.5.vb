@@ -185,14 +185,14 @@ Partial Friend Class frmMain
                 steps = steps + salto_temp
             Next
             gr.DrawString(str_temp, font, b, im.Width - 40, oy - 7, format)
-
-            'dibuja la linea vertical de cero posiciones
-            pv.DashStyle = Drawing.Drawing2D.DashStyle.Solid
-            gr.DrawLine(pv, ox, 0, ox, im.Height)
-
-            'dibuja la linea horizontal
-            gr.DrawLine(pv, ml, oy, im.Width - ml, oy)
         End If
+
+        'dibuja la linea vertical de cero posiciones
+        pv.DashStyle = Drawing.Drawing2D.DashStyle.Solid
+        gr.DrawLine(pv, ox, 0, ox, im.Height)
+
+        'dibuja la linea horizontal
+        gr.DrawLine(pv, ml, oy, im.Width - ml, oy)
         '#####################################################################################################
 
 
