@@ -369,10 +369,10 @@ Partial Friend Class frmMain
                     'para hz = vel * 60 / vuelta_rad entonces la vel del motor serían los Rpms = vel*60
                     'lo siguiente es reducida por el final 1/R
                     aux = dato / 115200
+                    ' rpm_value = 60 / (dato / 115200) / gear_teeth. Example: dato 11520 gives aux
+                    ' 0.1; with gear_teeth 20, rpm_value is 30. A period of 0 keeps the last rpm.
+                    rpm_value = 60 / aux / gear_teeth
                 End If
-                ' rpm_value = 60 / (dato / 115200) / gear_teeth. Example: dato 11520 gives aux
-                ' 0.1; with gear_teeth 20, rpm_value is 30.
-                rpm_value = 60 / aux / gear_teeth
 
                 'buscar maximo
                 If rpm_value > last_ch0_max Then last_ch0_max = rpm_value
