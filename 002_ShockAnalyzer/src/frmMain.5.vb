@@ -354,12 +354,13 @@ Partial Friend Class frmMain
         End If
         ch_raw(ch) = dato
 
-        'hace la media móvil de 4 puntos del valor del canal de carga
+        ' Keeps the last samples of the load channel, the newest in the last slot, where
+        ' frmLoadCell reads it.
         If ch = 1 Then
-            load_cell_raw_filtered(0) = dato
             For inc = 1 To load_cell_raw_filtered.GetLength(0) - 1
-                load_cell_raw_filtered(inc) = load_cell_raw_filtered(inc - 1)
+                load_cell_raw_filtered(inc - 1) = load_cell_raw_filtered(inc)
             Next
+            load_cell_raw_filtered(UBound(load_cell_raw_filtered)) = dato
         End If
         '----------------------------------------
 
