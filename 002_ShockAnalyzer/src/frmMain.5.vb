@@ -37,7 +37,9 @@ Partial Friend Class frmMain
         If (curva.Width = 0) Or (curva.Height = 0) Then Exit Sub
 
         If im Is Nothing Then
+            Dim anterior As Image = curva.Image
             curva.Image = New System.Drawing.Bitmap(curva.Width, curva.Height)
+            If Not anterior Is Nothing Then anterior.Dispose()
             im = curva.Image
         End If
 
@@ -48,7 +50,7 @@ Partial Friend Class frmMain
 
         ' Nothing is drawn while cargando is set; the grid writes in RedibujarGraficas rely on
         ' this.
-        If cargando Then Exit Sub
+        If cargando Then gr.Dispose() : font.Dispose() : Exit Sub
 
         Cursor = Cursors.WaitCursor
 
@@ -95,7 +97,7 @@ Partial Friend Class frmMain
         End If
 
 
-        If escalaX = 0 Then Exit Sub
+        If escalaX = 0 Then gr.Dispose() : font.Dispose() : Cursor = Cursors.Default : Exit Sub
         With pv
             .DashStyle = Drawing.Drawing2D.DashStyle.Dot
         End With
@@ -183,20 +185,21 @@ Partial Friend Class frmMain
                 steps = steps + salto_temp
             Next
             gr.DrawString(str_temp, font, b, im.Width - 40, oy - 7, format)
-
-            'dibuja la linea vertical de cero posiciones
-            pv.DashStyle = Drawing.Drawing2D.DashStyle.Solid
-            gr.DrawLine(pv, ox, 0, ox, im.Height)
-
-            'dibuja la linea horizontal
-            gr.DrawLine(pv, ml, oy, im.Width - ml, oy)
         End If
+
+        'dibuja la linea vertical de cero posiciones
+        pv.DashStyle = Drawing.Drawing2D.DashStyle.Solid
+        gr.DrawLine(pv, ox, 0, ox, im.Height)
+
+        'dibuja la linea horizontal
+        gr.DrawLine(pv, ml, oy, im.Width - ml, oy)
         '#####################################################################################################
 
 
         'dibuja la selección actual
         RedibujarGraficas(im, gr, dibujar, solo_ensayo_numero_)
         gr.Dispose()
+        font.Dispose()
 
         Cursor = Cursors.Default
 
@@ -209,7 +212,7 @@ Partial Friend Class frmMain
         Dim b2 As Integer
 
         Dim entrada() As Byte
-        Dim cadena As String
+        Static cadena As String
         Static leidos As Short
         Static reading As Boolean
 
@@ -248,7 +251,7 @@ Partial Friend Class frmMain
 
 
                     ' leidos is a three-byte frame state: 0 expects a channel or command byte, 1
-                    ' the low data byte, 2 the high data byte.
+                    ' the low data byte, 2 the high data byte; -2 reads a text line.
                     Select Case leidos
                         Case 0
                             'esperando lectura de canal o comando
@@ -259,10 +262,9 @@ Partial Friend Class frmMain
                                     Case Asc("0") To Asc("2")
                                         ch = entrada(0) - Asc("0")
                                     Case Asc("@") 'comando "end"
-                                        ' Setting -1 means the increment at the bottom of the loop
-                                        ' brings leidos back to 0, so the command byte is not
-                                        ' counted as part of a data frame.
-                                        leidos = -1
+                                        ' The command byte is not counted as part of a data frame:
+                                        ' the next byte starts a new one.
+                                        leidos = 0
                                         reading = False
                                         ' Run after this tick: under Mono a timer does not tick
                                         ' again while its Tick runs, so the dialogs it opens
@@ -270,22 +272,11 @@ Partial Friend Class frmMain
                                         BeginInvoke(New MethodInvoker(AddressOf BotonPulsado))
                                         Exit Sub
                                     ' A "#" starts a text line read byte by byte up to carriage
-                                    ' return (13); the whole line, including "#", goes to
-                                    ' ProcesaCadenas.
+                                    ' return (13), in this tick or later ones (state -2); the whole
+                                    ' line, including "#", goes to ProcesaCadenas.
                                     Case Asc("#")
-                                        leidos = -1
+                                        leidos = -3
                                         cadena = Chr(entrada(0))
-                                        Do
-                                            Do
-                                            Loop Until com.Read(1) <> -1
-                                            If UBound(entrada) < 0 Then
-                                                reading = False
-                                                Exit Sub
-                                            End If
-                                            entrada = com.InputStream
-                                            cadena = cadena & Chr(entrada(0))
-                                        Loop While entrada(0) <> 13
-                                        ProcesaCadenas(cadena)
                                     Case Else
                                         ' An unknown ASCII byte is dropped and the frame state
                                         ' stays at 0.
@@ -297,6 +288,14 @@ Partial Friend Class frmMain
                                 ch = entrada(0)
                             End If
 
+                        Case -2
+                            cadena = cadena & Chr(entrada(0))
+                            If entrada(0) = 13 Then
+                                ProcesaCadenas(cadena)
+                                leidos = -1
+                            Else
+                                leidos = -3
+                            End If
                         Case 1
                             b1 = entrada(0)
                         Case 2
@@ -355,12 +354,13 @@ Partial Friend Class frmMain
         End If
         ch_raw(ch) = dato
 
-        'hace la media móvil de 4 puntos del valor del canal de carga
+        ' Keeps the last samples of the load channel, the newest in the last slot, where
+        ' frmLoadCell reads it.
         If ch = 1 Then
-            load_cell_raw_filtered(0) = dato
             For inc = 1 To load_cell_raw_filtered.GetLength(0) - 1
-                load_cell_raw_filtered(inc) = load_cell_raw_filtered(inc - 1)
+                load_cell_raw_filtered(inc - 1) = load_cell_raw_filtered(inc)
             Next
+            load_cell_raw_filtered(UBound(load_cell_raw_filtered)) = dato
         End If
         '----------------------------------------
 
@@ -370,10 +370,10 @@ Partial Friend Class frmMain
                     'para hz = vel * 60 / vuelta_rad entonces la vel del motor serían los Rpms = vel*60
                     'lo siguiente es reducida por el final 1/R
                     aux = dato / 115200
+                    ' rpm_value = 60 / (dato / 115200) / gear_teeth. Example: dato 11520 gives aux
+                    ' 0.1; with gear_teeth 20, rpm_value is 30. A period of 0 keeps the last rpm.
+                    rpm_value = 60 / aux / gear_teeth
                 End If
-                ' rpm_value = 60 / (dato / 115200) / gear_teeth. Example: dato 11520 gives aux
-                ' 0.1; with gear_teeth 20, rpm_value is 30.
-                rpm_value = 60 / aux / gear_teeth
 
                 'buscar maximo
                 If rpm_value > last_ch0_max Then last_ch0_max = rpm_value
@@ -644,7 +644,7 @@ Partial Friend Class frmMain
             num_ensayo = num_ensayo + 1
         Loop
 
-        If modo = 5 And chkPFVAvg.Checked Then
+        If dibujar And modo = 5 And chkPFVAvg.Checked Then
             DrawPeakForceVelocityAverage(gr, True)
         End If
 
@@ -806,14 +806,15 @@ finish:
     End Sub
 
     Private Sub DrawPeakForceVelocityAverage(ByVal gr As Graphics, ByVal dibujar As Boolean)
-        Dim c As Short
+        Dim c As Integer
         resetDibuja = True
         drawPeakAverages = True
         For c = 1 To peakAveragesTen.Length - 1
-            ' Each average bucket is 1/400 of a speed unit wide.
+            ' Each average bucket is 1/400 of a speed unit wide; the line joins the buckets that
+            ' hold peaks.
             valorX = (c - 1) / 400
-            force = peakAveragesTen(c - 1) / peakAveragesTenCount(c)
-            dibuja_linea(gr, True)
+            force = peakAveragesTen(c - 1) / peakAveragesTenCount(c - 1)
+            If peakAveragesTenCount(c - 1) > 0 Then dibuja_linea(gr, True)
             valorX = (c) / 400
             force = peakAveragesTen(c) / peakAveragesTenCount(c)
         Next
@@ -822,8 +823,8 @@ finish:
         For c = 1 To peakAveragesCom.Length - 1
             valorX = (c - 1) / 400
             ' Compression averages are negated so they plot below the axis.
-            force = -peakAveragesCom(c - 1) / peakAveragesComCount(c)
-            dibuja_linea(gr, True)
+            force = -peakAveragesCom(c - 1) / peakAveragesComCount(c - 1)
+            If peakAveragesComCount(c - 1) > 0 Then dibuja_linea(gr, True)
             valorX = (c) / 400
             force = -peakAveragesCom(c) / peakAveragesComCount(c)
         Next
