@@ -53,8 +53,30 @@ Public Class MachineTests
         Assert.True(Wait(Function() f.estado.Panels(3).Text = msg(61)))
         Dyno("off")
         Assert.True(Wait(Function() f.estado.Panels(3).Text = msg(62)))
+        ' on the machine's end of the link, a version line whose end comes 3 s after its start
+        Dim free As Boolean, read As Boolean
+        Using port As New FileStream(Path.Combine(DataFolder, "dyno"), FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
+            Dim send As Action(Of String) = Sub(s)
+                                                port.Write(Text.Encoding.ASCII.GetBytes(s), 0, s.Length)
+                                                port.Flush()
+                                            End Sub
+            send("#SHK 1")
+            Dim rest As New Threading.Thread(Sub()
+                                                 Threading.Thread.Sleep(3000)
+                                                 send(".5" & vbCr)
+                                             End Sub)
+            rest.Start()
+            Dim t As DateTime = Now
+            Wait(Function() Now > t.AddSeconds(1))
+            free = Now < t.AddSeconds(2)
+            rest.Join()
+            read = Wait(Function() version = 1.5F)
+        End Using
+        Assert.True(free)
+        Assert.True(read)
         Dyno("on")
         Assert.True(Wait(Function() f.estado.Panels(3).Text = msg(61)))
+        Assert.True(Wait(Function() version = 2.0F))
         f.Close()
     End Sub
 
@@ -396,37 +418,6 @@ Public Class MachineTests
         Assert.True(Wait(Function() SaidSince(n, "O 20") AndAlso SaidSince(n, "turning"), 3))
         f.chkMove.Checked = False
         Assert.True(Wait(Function() SaidSince(n, "O 0") AndAlso SaidSince(n, "stopped at tooth"), 5))
-        f.Close()
-    End Sub
-
-    <Fact>
-    Public Sub TextLineInTwoPartsLeavesTheWindowFree()
-        Dim f As frmMain = StartOnDyno()
-        Dyno("off")
-        Wait(Function() False, 1)
-        ' on the machine's end of the link, a version line whose end comes 3 s after its start
-        Dim free As Boolean, read As Boolean
-        Using port As New FileStream(Path.Combine(DataFolder, "dyno"), FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
-            Dim send As Action(Of String) = Sub(s)
-                                                port.Write(Text.Encoding.ASCII.GetBytes(s), 0, s.Length)
-                                                port.Flush()
-                                            End Sub
-            send("#SHK 1")
-            Dim rest As New Threading.Thread(Sub()
-                                                 Threading.Thread.Sleep(3000)
-                                                 send(".5" & vbCr)
-                                             End Sub)
-            rest.Start()
-            Dim t As DateTime = Now
-            Wait(Function() Now > t.AddSeconds(1))
-            free = Now < t.AddSeconds(2)
-            rest.Join()
-            read = Wait(Function() version = 1.5F)
-        End Using
-        Dyno("on")
-        Assert.True(free)
-        Assert.True(read)
-        Assert.True(Wait(Function() version = 2.0F))
         f.Close()
     End Sub
 End Class
