@@ -95,7 +95,7 @@ Public Class frmLoadCell
 	
 	Private Sub lblZero_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblZero.Validated
         loadcell_zero = Val(lblZero.Text)
-        enviar("Z", 65535 - loadcell_zero)
+        enviar("Z", loadcell_zero)
 	End Sub
 	
 	Private Sub lblFactor_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblFactor.Validated

@@ -212,6 +212,7 @@ Public Class MachineTests
     <Fact>
     Public Sub LoadCellZeroAndCalibrationGiveTheWeightPut()
         Dim f As frmMain = StartOnDyno()
+        Dim zeroTyped As Boolean
         Dim shown As Func(Of Boolean) = WhenShown(Of frmLoadCell)(Sub(l)
                                                                       Dyno("load 6") ' a load that keeps the zero count positive
                                                                       Wait(Function() Said("stopped at tooth " & 0) OrElse ch_value(0) = 0, 5)
@@ -224,6 +225,11 @@ Public Class MachineTests
                                                                       l.btnCalibrate.PerformClick()
                                                                       Wait(Function() l.lblLoadCell.Text = "10.0", 2)
                                                                       Assert.Equal("10.0", l.lblLoadCell.Text)
+                                                                      ' the zero typed in its box goes to the controller as it is
+                                                                      Dim n As Integer = DynoSaid.Count
+                                                                      l.lblZero.Text = CStr(loadcell_zero)
+                                                                      Priv(l.lblZero, "OnValidated", EventArgs.Empty)
+                                                                      zeroTyped = Wait(Function() SaidSince(n, "Z " & loadcell_zero), 3)
                                                                       l.txtVFD.Text = "100"
                                                                       Priv(l.txtVFD, "OnValidated", EventArgs.Empty)
                                                                       Assert.True(Wait(Function() Said("turning"), 3))
@@ -231,6 +237,7 @@ Public Class MachineTests
                                                                   End Sub)
         f.cmdLoadCell.PerformClick()
         Assert.True(shown())
+        Assert.True(zeroTyped)
         Assert.Equal(0.01, Val(GetSetting("ShockAnalyzer", "channels", "ch01_scale")))
         Assert.True(Wait(Function() Said("stopped at tooth " & 0) OrElse DynoSaid.Any(Function(s) s.StartsWith("stopped")), 5))
         Dim dRaw As Long = ch_raw(1) - loadcell_zero
