@@ -305,7 +305,11 @@ Friend Class frmConfiguracion
                 cmbKi.SelectedIndex = dato
                 cmbKi.Enabled = True
             Case "T"
-                cmbOffset.SelectedItem = dato
+                ' The offset comes back as it is sent, a signed byte (-3 is 253); the list holds
+                ' Integers -5 to 5.
+                dato = dato And 255
+                If dato > 127 Then dato = dato - 256
+                cmbOffset.SelectedItem = CInt(dato)
                 cmbOffset.Enabled = True
             Case "X"
                 txtDientes.Text = dato

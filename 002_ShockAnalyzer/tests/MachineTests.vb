@@ -256,11 +256,13 @@ Public Class MachineTests
     Public Sub ConfigurationReadsBackAndWritesTheController()
         Dim f As frmMain = StartOnDyno()
         Dim n As Integer = DynoSaid.Count
-        Dim kp As Integer = -1, teeth As String = ""
+        Dim kp As Integer = -1, teeth As String = "", offset As Object = Nothing
         WhenShown(Of frmConfiguracion)(Sub(c)
                                            Wait(Function() c.cmbKp.SelectedIndex = 3, 3) ' the stand-in's Kp index; the settings hold 1
                                            kp = c.cmbKp.SelectedIndex
                                            teeth = c.txtDientes.Text
+                                           Wait(Function() c.cmbOffset.Enabled, 3)
+                                           offset = c.cmbOffset.SelectedItem
                                            c.cmbKi.SelectedIndex = 2
                                            Priv(c.txtDientes, "OnValidated", EventArgs.Empty)
                                            Wait(Function() SaidSince(n, "I 2") AndAlso SaidSince(n, "teeth 120"), 3)
@@ -269,6 +271,8 @@ Public Class MachineTests
         f.mnConfiguracion.PerformClick()
         Assert.Equal(3, kp)
         Assert.Equal("120", teeth.Trim())
+        ' the stand-in's offset adjust, 0
+        Assert.Equal(CObj(0), offset)
         Assert.True(SaidSince(n, "I 2") And SaidSince(n, "teeth 120"))
         f.Close()
     End Sub
