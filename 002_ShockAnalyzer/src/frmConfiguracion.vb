@@ -322,7 +322,7 @@ Friend Class frmConfiguracion
         If Val(txtThickness.Text) < 1 Then txtThickness.Text = 1
     End Sub
 
-    Private Sub cmbOffset_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbOffset_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOffset.SelectedIndexChanged
 
         If cargando Then Exit Sub
         Dim temp As Int64

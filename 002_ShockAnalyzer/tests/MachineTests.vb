@@ -264,8 +264,9 @@ Public Class MachineTests
                                            Wait(Function() c.cmbOffset.Enabled, 3)
                                            offset = c.cmbOffset.SelectedItem
                                            c.cmbKi.SelectedIndex = 2
+                                           c.cmbOffset.SelectedItem = -3
                                            Priv(c.txtDientes, "OnValidated", EventArgs.Empty)
-                                           Wait(Function() SaidSince(n, "I 2") AndAlso SaidSince(n, "teeth 120"), 3)
+                                           Wait(Function() SaidSince(n, "I 2") AndAlso SaidSince(n, "teeth 120") AndAlso SaidSince(n, "T 253"), 3)
                                            c.Close()
                                        End Sub)
         f.mnConfiguracion.PerformClick()
@@ -273,7 +274,16 @@ Public Class MachineTests
         Assert.Equal("120", teeth.Trim())
         ' the stand-in's offset adjust, 0
         Assert.Equal(CObj(0), offset)
-        Assert.True(SaidSince(n, "I 2") And SaidSince(n, "teeth 120"))
+        ' the offset chosen, -3, went as a byte and comes back the next time
+        Assert.True(SaidSince(n, "I 2") And SaidSince(n, "teeth 120") And SaidSince(n, "T 253"))
+        WhenShown(Of frmConfiguracion)(Sub(c)
+                                           Wait(Function() c.cmbOffset.Enabled, 3)
+                                           offset = c.cmbOffset.SelectedItem
+                                           c.cmbOffset.SelectedItem = 0
+                                           c.Close()
+                                       End Sub)
+        f.mnConfiguracion.PerformClick()
+        Assert.Equal(CObj(-3), offset)
         f.Close()
     End Sub
 
