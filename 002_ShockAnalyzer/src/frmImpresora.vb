@@ -275,7 +275,7 @@ Partial Friend Class frmImpresora
             sizef = gr.MeasureString(tempstr, fnt)
         Loop While str <> "" And sizef.Width < max_width
 
-        If prev_tempstr <> "" And prev_str <> "" Then
+        If prev_tempstr <> "" And sizef.Width >= max_width Then
             prev_tempstr = prev_tempstr & vbCrLf & prev_str
             incY = CInt(INC_Y * 2)
         Else

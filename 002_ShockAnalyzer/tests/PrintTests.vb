@@ -44,7 +44,25 @@ Public Class PrintTests
         report_type = 1 : tabla = 0
         Assert.Equal(1, pages.Count)
         Assert.True(pages(0).Landscape)
+        ' printed, a test's forces at two speeds, which fit, stay on one line
+        Record(f, "SCR3", {120, 60})
+        Dim ften As String() = Split(f.grd.Rows(2).Cells("Ften").Value, " ")
+        report_type = 0
+        Dim printed As FileInfo() = PrintedPdfs(Sub() f.cmdMenu_6.PerformClick())
+        report_type = 1
         f.Close()
+        ' each printed word and its top, in the page's units (a row is 14)
+        Dim words As New List(Of KeyValuePair(Of String, Double))
+        For Each pdf As FileInfo In printed
+            For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(Run("pdftotext", "-bbox """ & pdf.FullName & """ -"), "yMin=""([\d.]+)""[^>]*>([^<]*)</word>")
+                words.Add(New KeyValuePair(Of String, Double)(m.Groups(2).Value, Val(m.Groups(1).Value)))
+            Next
+        Next
+        Dim top As Func(Of String, Double) = Function(w) words.First(Function(x) x.Key = w).Value
+        Assert.Equal(2, ften.Length)
+        For Each w As String In ften
+            Assert.True(words.Any(Function(x) x.Key = w AndAlso Math.Abs(x.Value - top("SCR3")) < 1))
+        Next
     End Sub
 
     <Fact>
