@@ -335,15 +335,15 @@ Partial Friend Class frmImpresora
             If grid.Rows(fila).Cells("View").Value = True Then
                 gr.DrawLine(lapiz, LeftCol1, currentY, LeftCol1 + 1055, currentY)
                 With grid.Rows(fila)
+                    ' Row height starts at one row; the name or any value column below can raise
+                    ' it to two rows.
+                    inc_fila = INC_Y
                     nombre = .Cells("name").Value
                     gr.DrawString(print_multiline(nombre, fnt_small, 240, inc_fila, " "), fnt_small, Brushes.Black, LeftCol1, currentY)
                     If print_temperature Then
                         gr.DrawString(.Cells("Tmax").Value, fnt_small, Brushes.Black, LeftCol1 + 300 - 20, currentY, formato)
                     End If
 
-                    ' Row height is set by the value columns below; any of them can raise it to
-                    ' two rows.
-                    inc_fila = INC_Y
                     print_str = .Cells("Ften").Value
                     gr.DrawString(print_multiline(print_str, fnt_small, 200, inc_fila), fnt_small, Brushes.Black, LeftCol1 + 510, currentY, formato)
                     print_str = .Cells("Fcom").Value

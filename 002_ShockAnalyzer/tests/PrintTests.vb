@@ -44,8 +44,10 @@ Public Class PrintTests
         report_type = 1 : tabla = 0
         Assert.Equal(1, pages.Count)
         Assert.True(pages(0).Landscape)
-        ' printed, a test's forces at two speeds, which fit, stay on one line
-        Record(f, "SCR3", {120, 60})
+        ' printed, a name too wide for its column takes two lines and the next row starts below
+        ' them; a test's forces at two speeds, which fit, stay on one line
+        Record(f, "SCR3 HAS A NAME THAT IS MUCH TOO WIDE FOR THE NAME COLUMN OF THE PRINTED TABLE", {120, 60})
+        Record(f, "SCR4", {120})
         Dim ften As String() = Split(f.grd.Rows(2).Cells("Ften").Value, " ")
         report_type = 0
         Dim printed As FileInfo() = PrintedPdfs(Sub() f.cmdMenu_6.PerformClick())
@@ -59,6 +61,7 @@ Public Class PrintTests
             Next
         Next
         Dim top As Func(Of String, Double) = Function(w) words.First(Function(x) x.Key = w).Value
+        Assert.Equal(28.0, Math.Round(top("SCR4") - top("SCR3")))
         Assert.Equal(2, ften.Length)
         For Each w As String In ften
             Assert.True(words.Any(Function(x) x.Key = w AndAlso Math.Abs(x.Value - top("SCR3")) < 1))
