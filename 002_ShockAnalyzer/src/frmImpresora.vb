@@ -578,14 +578,18 @@ Partial Friend Class frmImpresora
     End Sub
 
     Private Sub ppv_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ppv.KeyPress
-        Teclas(Asc(e.KeyChar))
+        ' A typed + or - stands for the keypad key Teclas takes (its codes 107 and 109 are the
+        ' characters k and m).
+        If e.KeyChar = "+" Then Teclas(Keys.Add)
+        If e.KeyChar = "-" Then Teclas(Keys.Subtract)
+        If e.KeyChar = Chr(27) Then Teclas(Keys.Escape)
     End Sub
 
     Private Sub Teclas(ByVal keycode As Integer)
 
         Select Case keycode
-            ' From KeyDown these are the numeric keypad Add and Subtract keys. From KeyPress the
-            ' character code is passed, and 27 is Esc both ways.
+            ' These are the numeric keypad Add and Subtract keys and Esc; KeyPress passes + and -
+            ' typed as the first two.
             Case 107 ' +
                 ActualizaZoom(2)
             Case 109 ' -
