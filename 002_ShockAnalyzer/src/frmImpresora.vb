@@ -136,6 +136,7 @@ Partial Friend Class frmImpresora
 
             If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
             gr.DrawImage(img1, 0, 0)
+            img1.Dispose()
 
             On Error GoTo 0
         End If
@@ -183,6 +184,7 @@ Partial Friend Class frmImpresora
             img2 = Bitmap.FromFile(IO.Path.Combine(appdir, "logo.gif"))
             If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
             gr.DrawImage(img2, 0, 0)
+            img2.Dispose()
             On Error GoTo 0
         End If
 
