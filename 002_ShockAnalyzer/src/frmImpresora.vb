@@ -159,6 +159,7 @@ Partial Friend Class frmImpresora
         frmMain.DefInstance.DibujaCuadricula(img, True, -1)
         ' currentY is left by TablaValores_Screenshot one row below the table.
         gr.DrawImage(img, LeftCol1, currentY)
+        img.Dispose()
 
     End Sub
 
@@ -244,6 +245,8 @@ Partial Friend Class frmImpresora
         formato.Alignment = StringAlignment.Center
         gr.DrawString("[" & str_pos & "/s]", fondo, Brushes.Black, LeftCol1 + img.Width / 2, currentY, formato)
         currentY += str_inc_y
+        img.Dispose()
+        fondo.Dispose()
 
 
         ' With 3 rows, pages 1 and 2 ask for another page and page 3 ends the job.
@@ -374,6 +377,9 @@ Partial Friend Class frmImpresora
 
         ' Leaves one blank row before the picture.
         currentY += inc_fila
+        lapiz.Dispose()
+        fnt_small.Dispose()
+        fnt_bold.Dispose()
     End Sub
 
     Private Sub TablaValores_Detail(ByVal i As Integer)
@@ -494,6 +500,9 @@ Partial Friend Class frmImpresora
         Else
             pos_y_orig = currentY
         End If
+        lapiz.Dispose()
+        fnt_small.Dispose()
+        fnt_bold.Dispose()
 
     End Sub
 
