@@ -182,8 +182,8 @@ Friend Class frmConfiguracion
 	End Sub
 	Private Sub pestaña_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pestaña.SelectedIndexChanged
         Static index As Short = pestaña.SelectedIndex
-		' Load sets SelectedIndex to 0 while the form is still hidden (the designer leaves it at
-		' 1). The grid is therefore built on the first tab change after the form is shown.
+		' Load sets SelectedIndex to 0 (the designer leaves it at 1) once the form is Visible, so
+		' the grid is built there, before Load selects the language (IdiomaGrid names its columns).
 		If Not Me.Visible Then Exit Sub
         'Grid con los colores de cada canal
         If grd.Columns.Count = 0 Then
