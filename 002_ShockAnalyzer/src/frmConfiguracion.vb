@@ -182,8 +182,8 @@ Friend Class frmConfiguracion
 	End Sub
 	Private Sub pestaña_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pestaña.SelectedIndexChanged
         Static index As Short = pestaña.SelectedIndex
-		' Load sets SelectedIndex to 0 while the form is still hidden (the designer leaves it at
-		' 1). The grid is therefore built on the first tab change after the form is shown.
+		' Load sets SelectedIndex to 0 (the designer leaves it at 1) once the form is Visible, so
+		' the grid is built there, before Load selects the language (IdiomaGrid names its columns).
 		If Not Me.Visible Then Exit Sub
         'Grid con los colores de cada canal
         If grd.Columns.Count = 0 Then
@@ -305,7 +305,11 @@ Friend Class frmConfiguracion
                 cmbKi.SelectedIndex = dato
                 cmbKi.Enabled = True
             Case "T"
-                cmbOffset.SelectedItem = dato
+                ' The offset comes back as it is sent, a signed byte (-3 is 253); the list holds
+                ' Integers -5 to 5.
+                dato = dato And 255
+                If dato > 127 Then dato = dato - 256
+                cmbOffset.SelectedItem = CInt(dato)
                 cmbOffset.Enabled = True
             Case "X"
                 txtDientes.Text = dato
@@ -318,7 +322,7 @@ Friend Class frmConfiguracion
         If Val(txtThickness.Text) < 1 Then txtThickness.Text = 1
     End Sub
 
-    Private Sub cmbOffset_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbOffset_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOffset.SelectedIndexChanged
 
         If cargando Then Exit Sub
         Dim temp As Int64

@@ -136,6 +136,7 @@ Partial Friend Class frmImpresora
 
             If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
             gr.DrawImage(img1, 0, 0)
+            img1.Dispose()
 
             On Error GoTo 0
         End If
@@ -158,6 +159,7 @@ Partial Friend Class frmImpresora
         frmMain.DefInstance.DibujaCuadricula(img, True, -1)
         ' currentY is left by TablaValores_Screenshot one row below the table.
         gr.DrawImage(img, LeftCol1, currentY)
+        img.Dispose()
 
     End Sub
 
@@ -183,6 +185,7 @@ Partial Friend Class frmImpresora
             img2 = Bitmap.FromFile(IO.Path.Combine(appdir, "logo.gif"))
             If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
             gr.DrawImage(img2, 0, 0)
+            img2.Dispose()
             On Error GoTo 0
         End If
 
@@ -242,6 +245,8 @@ Partial Friend Class frmImpresora
         formato.Alignment = StringAlignment.Center
         gr.DrawString("[" & str_pos & "/s]", fondo, Brushes.Black, LeftCol1 + img.Width / 2, currentY, formato)
         currentY += str_inc_y
+        img.Dispose()
+        fondo.Dispose()
 
 
         ' With 3 rows, pages 1 and 2 ask for another page and page 3 ends the job.
@@ -275,7 +280,7 @@ Partial Friend Class frmImpresora
             sizef = gr.MeasureString(tempstr, fnt)
         Loop While str <> "" And sizef.Width < max_width
 
-        If prev_tempstr <> "" And prev_str <> "" Then
+        If prev_tempstr <> "" And sizef.Width >= max_width Then
             prev_tempstr = prev_tempstr & vbCrLf & prev_str
             incY = CInt(INC_Y * 2)
         Else
@@ -335,15 +340,15 @@ Partial Friend Class frmImpresora
             If grid.Rows(fila).Cells("View").Value = True Then
                 gr.DrawLine(lapiz, LeftCol1, currentY, LeftCol1 + 1055, currentY)
                 With grid.Rows(fila)
+                    ' Row height starts at one row; the name or any value column below can raise
+                    ' it to two rows.
+                    inc_fila = INC_Y
                     nombre = .Cells("name").Value
                     gr.DrawString(print_multiline(nombre, fnt_small, 240, inc_fila, " "), fnt_small, Brushes.Black, LeftCol1, currentY)
                     If print_temperature Then
                         gr.DrawString(.Cells("Tmax").Value, fnt_small, Brushes.Black, LeftCol1 + 300 - 20, currentY, formato)
                     End If
 
-                    ' Row height is set by the value columns below; any of them can raise it to
-                    ' two rows.
-                    inc_fila = INC_Y
                     print_str = .Cells("Ften").Value
                     gr.DrawString(print_multiline(print_str, fnt_small, 200, inc_fila), fnt_small, Brushes.Black, LeftCol1 + 510, currentY, formato)
                     print_str = .Cells("Fcom").Value
@@ -372,6 +377,9 @@ Partial Friend Class frmImpresora
 
         ' Leaves one blank row before the picture.
         currentY += inc_fila
+        lapiz.Dispose()
+        fnt_small.Dispose()
+        fnt_bold.Dispose()
     End Sub
 
     Private Sub TablaValores_Detail(ByVal i As Integer)
@@ -492,6 +500,9 @@ Partial Friend Class frmImpresora
         Else
             pos_y_orig = currentY
         End If
+        lapiz.Dispose()
+        fnt_small.Dispose()
+        fnt_bold.Dispose()
 
     End Sub
 
@@ -578,14 +589,18 @@ Partial Friend Class frmImpresora
     End Sub
 
     Private Sub ppv_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ppv.KeyPress
-        Teclas(Asc(e.KeyChar))
+        ' A typed + or - stands for the keypad key Teclas takes (its codes 107 and 109 are the
+        ' characters k and m).
+        If e.KeyChar = "+" Then Teclas(Keys.Add)
+        If e.KeyChar = "-" Then Teclas(Keys.Subtract)
+        If e.KeyChar = Chr(27) Then Teclas(Keys.Escape)
     End Sub
 
     Private Sub Teclas(ByVal keycode As Integer)
 
         Select Case keycode
-            ' From KeyDown these are the numeric keypad Add and Subtract keys. From KeyPress the
-            ' character code is passed, and 27 is Esc both ways.
+            ' These are the numeric keypad Add and Subtract keys and Esc; KeyPress passes + and -
+            ' typed as the first two.
             Case 107 ' +
                 ActualizaZoom(2)
             Case 109 ' -

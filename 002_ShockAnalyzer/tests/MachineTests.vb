@@ -254,6 +254,7 @@ Public Class MachineTests
     <Fact>
     Public Sub LoadCellZeroAndCalibrationGiveTheWeightPut()
         Dim f As frmMain = StartOnDyno()
+        Dim zeroTyped As Boolean
         Dim shown As Func(Of Boolean) = WhenShown(Of frmLoadCell)(Sub(l)
                                                                       Dyno("load 6") ' a load that keeps the zero count positive
                                                                       Wait(Function() Said("stopped at tooth " & 0) OrElse ch_value(0) = 0, 5)
@@ -266,6 +267,11 @@ Public Class MachineTests
                                                                       l.btnCalibrate.PerformClick()
                                                                       Wait(Function() l.lblLoadCell.Text = "10.0", 2)
                                                                       Assert.Equal("10.0", l.lblLoadCell.Text)
+                                                                      ' the zero typed in its box goes to the controller as it is
+                                                                      Dim n As Integer = DynoSaid.Count
+                                                                      l.lblZero.Text = CStr(loadcell_zero)
+                                                                      Priv(l.lblZero, "OnValidated", EventArgs.Empty)
+                                                                      zeroTyped = Wait(Function() SaidSince(n, "Z " & loadcell_zero), 3)
                                                                       l.txtVFD.Text = "100"
                                                                       Priv(l.txtVFD, "OnValidated", EventArgs.Empty)
                                                                       Assert.True(Wait(Function() Said("turning"), 3))
@@ -273,6 +279,7 @@ Public Class MachineTests
                                                                   End Sub)
         f.cmdLoadCell.PerformClick()
         Assert.True(shown())
+        Assert.True(zeroTyped)
         Assert.Equal(0.01, Val(GetSetting("ShockAnalyzer", "channels", "ch01_scale")))
         Assert.True(Wait(Function() Said("stopped at tooth " & 0) OrElse DynoSaid.Any(Function(s) s.StartsWith("stopped")), 5))
         Dim dRaw As Long = ch_raw(1) - loadcell_zero
@@ -291,20 +298,34 @@ Public Class MachineTests
     Public Sub ConfigurationReadsBackAndWritesTheController()
         Dim f As frmMain = StartOnDyno()
         Dim n As Integer = DynoSaid.Count
-        Dim kp As Integer = -1, teeth As String = ""
+        Dim kp As Integer = -1, teeth As String = "", offset As Object = Nothing
         WhenShown(Of frmConfiguracion)(Sub(c)
                                            Wait(Function() c.cmbKp.SelectedIndex = 3, 3) ' the stand-in's Kp index; the settings hold 1
                                            kp = c.cmbKp.SelectedIndex
                                            teeth = c.txtDientes.Text
+                                           Wait(Function() c.cmbOffset.Enabled, 3)
+                                           offset = c.cmbOffset.SelectedItem
                                            c.cmbKi.SelectedIndex = 2
+                                           c.cmbOffset.SelectedItem = -3
                                            Priv(c.txtDientes, "OnValidated", EventArgs.Empty)
-                                           Wait(Function() SaidSince(n, "I 2") AndAlso SaidSince(n, "teeth 120"), 3)
+                                           Wait(Function() SaidSince(n, "I 2") AndAlso SaidSince(n, "teeth 120") AndAlso SaidSince(n, "T 253"), 3)
                                            c.Close()
                                        End Sub)
         f.mnConfiguracion.PerformClick()
         Assert.Equal(3, kp)
         Assert.Equal("120", teeth.Trim())
-        Assert.True(SaidSince(n, "I 2") And SaidSince(n, "teeth 120"))
+        ' the stand-in's offset adjust, 0
+        Assert.Equal(CObj(0), offset)
+        ' the offset chosen, -3, went as a byte and comes back the next time
+        Assert.True(SaidSince(n, "I 2") And SaidSince(n, "teeth 120") And SaidSince(n, "T 253"))
+        WhenShown(Of frmConfiguracion)(Sub(c)
+                                           Wait(Function() c.cmbOffset.Enabled, 3)
+                                           offset = c.cmbOffset.SelectedItem
+                                           c.cmbOffset.SelectedItem = 0
+                                           c.Close()
+                                       End Sub)
+        f.mnConfiguracion.PerformClick()
+        Assert.Equal(CObj(-3), offset)
         f.Close()
     End Sub
 
