@@ -589,18 +589,14 @@ Partial Friend Class frmImpresora
     End Sub
 
     Private Sub ppv_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ppv.KeyPress
-        ' A typed + or - stands for the keypad key Teclas takes (its codes 107 and 109 are the
-        ' characters k and m).
-        If e.KeyChar = "+" Then Teclas(Keys.Add)
-        If e.KeyChar = "-" Then Teclas(Keys.Subtract)
-        If e.KeyChar = Chr(27) Then Teclas(Keys.Escape)
+        Teclas(Asc(e.KeyChar))
     End Sub
 
     Private Sub Teclas(ByVal keycode As Integer)
 
         Select Case keycode
-            ' These are the numeric keypad Add and Subtract keys and Esc; KeyPress passes + and -
-            ' typed as the first two.
+            ' From KeyDown these are the numeric keypad Add and Subtract keys. From KeyPress the
+            ' character code is passed, and 27 is Esc both ways.
             Case 107 ' +
                 ActualizaZoom(2)
             Case 109 ' -
