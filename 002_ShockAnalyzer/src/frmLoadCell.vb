@@ -10,8 +10,9 @@ Public Class frmLoadCell
             com.Write("R")
         End If
 		
-		lblZero.Text = Val(GetSetting("ShockAnalyzer", "channels", "ch01_zero", "32600"))
-		lblFactor.Text = GetSetting("ShockAnalyzer", "channels", "ch01_scale", "1")
+		' The program's own defaults (frmMain_Load), as leaving these boxes applies what they show
+		lblZero.Text = Val(GetSetting("ShockAnalyzer", "channels", "ch01_zero", "1"))
+		lblFactor.Text = GetSetting("ShockAnalyzer", "channels", "ch01_scale", "0.01")
 		txtWeight.Text = Val(GetSetting("ShockAnalyzer", "channels", "ch01_ref_weight", "10"))
 		txtVFD.Text = Val(GetSetting("ShockAnalyzer", "dyno", "min_vfd", "10"))
 	End Sub

@@ -253,7 +253,14 @@ Public Class MachineTests
 
     <Fact>
     Public Sub LoadCellZeroAndCalibrationGiveTheWeightPut()
+        ' before a zero and a factor are kept, the wizard opened and closed leaves those in use
+        For Each k As String In {"ch01_zero", "ch01_scale"}
+            If GetSetting("ShockAnalyzer", "channels", k) <> "" Then DeleteSetting("ShockAnalyzer", "channels", k)
+        Next
         Dim f As frmMain = StartOnDyno()
+        WhenShown(Of frmLoadCell)(Sub(l) l.Close())
+        f.cmdLoadCell.PerformClick()
+        Assert.Equal("1 0.01", loadcell_zero & " " & ch_scale(1))
         Dim zeroTyped As Boolean
         Dim shown As Func(Of Boolean) = WhenShown(Of frmLoadCell)(Sub(l)
                                                                       Dyno("load 6") ' a load that keeps the zero count positive
