@@ -258,10 +258,10 @@ Partial Friend Class frmMain
 		If ensayos.Count = 0 Then Exit Sub
 
         Dim i As Short
-        Dim CMDialog1_Renamed As New System.Windows.Forms.SaveFileDialog
+        Dim cdlg As New System.Windows.Forms.SaveFileDialog
         Dim ret_str As String 'nombre del archivo
 
-        With CMDialog1_Renamed
+        With cdlg
             num_ensayo = CShort(grd.CurrentRow.Index)
             .FileName = grd.CurrentRow.Cells("name").Value
             .DefaultExt = "*.shk"
@@ -526,9 +526,9 @@ Partial Friend Class frmMain
 	End Sub
 
     Public Sub mnImprimir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnImprimir.Click
-        Dim frImpresora_Renamed As New frmImpresora()
-        frImpresora_Renamed.imprimir()
-        frImpresora_Renamed = Nothing
+        Dim frImpresora As New frmImpresora()
+        frImpresora.imprimir()
+        frImpresora = Nothing
         redibujar()
     End Sub
 
@@ -571,13 +571,13 @@ nosedeja:
 	End Sub
 	
 	Public Sub mnPreview_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnPreview.Click
-		Dim frImpresora_Renamed As frmImpresora
+		Dim frImpresora As frmImpresora
 		
 		' Preview errors are shown, and the chart is redrawn in either case.
 		Try
-			frImpresora_Renamed = New frmImpresora
-			frImpresora_Renamed.ShowDialog()
-			frImpresora_Renamed = Nothing
+			frImpresora = New frmImpresora
+			frImpresora.ShowDialog()
+			frImpresora = Nothing
 		Catch exc As System.Exception
 			MsgBox(exc.ToString, MsgBoxStyle.Exclamation)
 		End Try
