@@ -245,7 +245,7 @@ Partial Friend Class frmMain
 
         ' The name is relative, so it resolves against the current directory; any Kill error is
         ' ignored and the test is still removed from the list below.
-        num_ensayo = CShort(grd.CurrentRow.Index)
+        num_ensayo = grd.CurrentRow.Index
         Kill(grd.Item("name", num_ensayo).Value & ".shk")
 
         On Error GoTo 0
@@ -262,7 +262,7 @@ Partial Friend Class frmMain
         Dim ret_str As String 'nombre del archivo
 
         With cdlg
-            num_ensayo = CShort(grd.CurrentRow.Index)
+            num_ensayo = grd.CurrentRow.Index
             .FileName = grd.CurrentRow.Cells("name").Value
             .DefaultExt = "*.shk"
             .Title = msg(26)
@@ -300,7 +300,7 @@ Partial Friend Class frmMain
         ElseIf total_ensayos = 1 Then
             mnNuevo_Click(mnNuevo, New System.EventArgs())
         Else
-            num_ensayo = CShort(grd.CurrentRow.Index)
+            num_ensayo = grd.CurrentRow.Index
             Quitar_Ensayo()
         End If
 	End Sub
