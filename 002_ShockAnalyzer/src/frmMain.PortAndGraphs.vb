@@ -369,7 +369,7 @@ Partial Friend Class frmMain
                 If dato > 0 Then
                     'para hz = vel * 60 / vuelta_rad entonces la vel del motor serían los Rpms = vel*60
                     'lo siguiente es reducida por el final 1/R
-                    aux = dato / 115200
+                    aux = dato / pic_clk
                     ' rpm_value = 60 / (dato / 115200) / gear_teeth. Example: dato 11520 gives aux
                     ' 0.1; with gear_teeth 20, rpm_value is 30. A period of 0 keeps the last rpm.
                     rpm_value = 60 / aux / gear_teeth
@@ -812,20 +812,20 @@ finish:
         For c = 1 To peakAveragesTen.Length - 1
             ' Each average bucket is 1/400 of a speed unit wide; the line joins the buckets that
             ' hold peaks.
-            valorX = (c - 1) / 400
+            valorX = (c - 1) / DIVISIONS_PER_MS
             force = peakAveragesTen(c - 1) / peakAveragesTenCount(c - 1)
             If peakAveragesTenCount(c - 1) > 0 Then dibuja_linea(gr, True)
-            valorX = (c) / 400
+            valorX = (c) / DIVISIONS_PER_MS
             force = peakAveragesTen(c) / peakAveragesTenCount(c)
         Next
 
         resetDibuja = True
         For c = 1 To peakAveragesCom.Length - 1
-            valorX = (c - 1) / 400
+            valorX = (c - 1) / DIVISIONS_PER_MS
             ' Compression averages are negated so they plot below the axis.
             force = -peakAveragesCom(c - 1) / peakAveragesComCount(c - 1)
             If peakAveragesComCount(c - 1) > 0 Then dibuja_linea(gr, True)
-            valorX = (c) / 400
+            valorX = (c) / DIVISIONS_PER_MS
             force = -peakAveragesCom(c) / peakAveragesComCount(c)
         Next
 
