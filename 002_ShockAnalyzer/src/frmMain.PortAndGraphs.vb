@@ -656,7 +656,7 @@ end_drawing:
     End Sub
 
     Private Sub DibujarMedias(ByVal gr As Graphics, ByVal dibujar As Boolean)
-        Dim length As Integer
+        Dim diente As Integer
         Dim data As Boolean 'variable temporal que indicará si había o no dato en ese punto
 
         primero = True
@@ -664,20 +664,20 @@ end_drawing:
 
         For pos = 0 To test_teeth - 1
 
-            length = pos
+            diente = pos
             ' Indices wrap into 1..test_teeth - 1, so index 0 is never read. Example: with 100
             ' teeth, pos 0 maps to 99.
-            If length < 1 Then length = length + (test_teeth - 1)
-            If length > (test_teeth - 1) Then length = length - (test_teeth - 1)
+            If diente < 1 Then diente = diente + (test_teeth - 1)
+            If diente > (test_teeth - 1) Then diente = diente - (test_teeth - 1)
 
-            data = zonas(length)
+            data = zonas(diente)
 
             If data Then
 
-                Get_Averaged_Data(length)
+                Get_Averaged_Data(diente)
                 comprobar_limites(primero)
 
-                If dibujar And vueltas_pos(length) > 0 And (current_speed - 1 = test_view_speed Or test_view_speed = 0) Then
+                If dibujar And vueltas_pos(diente) > 0 And (current_speed - 1 = test_view_speed Or test_view_speed = 0) Then
                     dibuja_linea(gr, data)
                 End If
 
@@ -694,7 +694,7 @@ end_drawing:
     End Sub
 
     Private Sub DibujarMediasLoops(ByVal gr As Graphics, ByVal max_min As Boolean)
-        Dim length As Integer
+        Dim diente As Integer
         Dim data As Boolean 'variable temporal que indicará si había o no dato en ese punto
 
         primero = True
@@ -705,25 +705,25 @@ end_drawing:
         For pos = 0 To (test_teeth / 4) - 2
 
             ' Example: peak tooth 10 and pos 0 average teeth 11 and 10.
-            length = IIf(max_min, pos_max_speed, pos_min_speed) + pos + 1
-            If length < 1 Then length = length + (test_teeth - 1)
-            If length > (test_teeth - 1) Then length = length - (test_teeth - 1)
+            diente = IIf(max_min, pos_max_speed, pos_min_speed) + pos + 1
+            If diente < 1 Then diente = diente + (test_teeth - 1)
+            If diente > (test_teeth - 1) Then diente = diente - (test_teeth - 1)
 
-            data = zonas(length)
+            data = zonas(diente)
 
             If data Then
 
-                Get_Averaged_Data(length)
+                Get_Averaged_Data(diente)
                 Dim force1, force2 As Single
                 Dim ventaja1, ventaja2 As Single
 
                 force1 = force
                 ventaja1 = valorX
 
-                length = IIf(max_min, pos_max_speed, pos_min_speed) - pos
-                If length < 1 Then length = length + (test_teeth - 1)
-                If length > (test_teeth - 1) Then length = length - (test_teeth - 1)
-                Get_Averaged_Data(length)
+                diente = IIf(max_min, pos_max_speed, pos_min_speed) - pos
+                If diente < 1 Then diente = diente + (test_teeth - 1)
+                If diente > (test_teeth - 1) Then diente = diente - (test_teeth - 1)
+                Get_Averaged_Data(diente)
 
                 force2 = force
                 ventaja2 = valorX
@@ -745,8 +745,8 @@ end_drawing:
                     valorX = 0
                 End If
 
-                If vueltas_pos(length) > 0 And (current_speed - 1 = test_view_speed Or test_view_speed = 0) Then
-                    dibuja_linea(gr, zonas(length))
+                If vueltas_pos(diente) > 0 And (current_speed - 1 = test_view_speed Or test_view_speed = 0) Then
+                    dibuja_linea(gr, zonas(diente))
                 End If
 
                 primero = False
@@ -761,7 +761,7 @@ end_drawing:
         force = 0
         valorX = 0
 
-        dibuja_linea(gr, zonas(length))
+        dibuja_linea(gr, zonas(diente))
 
     End Sub
 
