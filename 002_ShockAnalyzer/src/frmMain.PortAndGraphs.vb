@@ -530,16 +530,16 @@ Partial Friend Class frmMain
         ReDim peakAveragesTen(0)
         ReDim peakAveragesTenCount(0)
         'unir los puntos
-        Dim i As Boolean
-        ' i keeps the caller's dibujar; it is restored before every viewed test.
-        i = dibujar
+        Dim dibujar_original As Boolean
+        ' dibujar_original keeps the caller's dibujar; it is restored before every viewed test.
+        dibujar_original = dibujar
         Do Until num_ensayo >= total_ensayos
 
             If grd.Item("View", num_ensayo).Value Then
 
                 InicioProceso(dibujar)
                 Dim first_p As Boolean = True 'para repartir la compensación de muelle
-                dibujar = i
+                dibujar = dibujar_original
                 While contador < test_length
                     primero = True 'primer punto con la primera vuelta
                     segundo = True 'primer punto de cada vuelta, para calcular las escalas
