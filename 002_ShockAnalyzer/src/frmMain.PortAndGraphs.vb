@@ -715,10 +715,10 @@ end_drawing:
 
                 Get_Averaged_Data(diente)
                 Dim force1, force2 As Single
-                Dim ventaja1, ventaja2 As Single
+                Dim valorX1, valorX2 As Single
 
                 force1 = force
-                ventaja1 = valorX
+                valorX1 = valorX
 
                 diente = IIf(max_min, pos_max_speed, pos_min_speed) - pos
                 If diente < 1 Then diente = diente + (test_teeth - 1)
@@ -726,18 +726,18 @@ end_drawing:
                 Get_Averaged_Data(diente)
 
                 force2 = force
-                ventaja2 = valorX
+                valorX2 = valorX
 
                 force = (force1 + force2) / 2
-                valorX = (ventaja1 + ventaja2) / 2
+                valorX = (valorX1 + valorX2) / 2
 
-                Dim last_ventaja As Single
-                ' last_ventaja has no initializer, so it keeps its value between iterations. The
+                Dim last_valorX As Single
+                ' last_valorX has no initializer, so it keeps its value between iterations. The
                 ' walk stops past a fifth of the teeth once x starts growing again.
-                If pos > (test_teeth / 5) And valorX > last_ventaja Then
+                If pos > (test_teeth / 5) And valorX > last_valorX Then
                     Exit For
                 End If
-                last_ventaja = valorX
+                last_valorX = valorX
 
                 'a traición por aquí, lo calculo todo desde el final, para lograr sacar el pico máximo del vel-pos
                 If pos >= test_teeth / 4 Then
