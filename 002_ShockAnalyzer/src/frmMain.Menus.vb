@@ -415,7 +415,6 @@ Partial Friend Class frmMain
 		' Static, so the "not connected" question is asked at most once per run of the program;
 		' later presses go straight on, even if the first answer was No.
 		Static w As Boolean
-		Dim fr As Form
 		
 		' Timer counts seconds since midnight. Presses within 0.4 s of the last accepted one are
 		' dropped; because Load sets ultimo_ensayo to Timer + 1, presses in the first 1.4 s after
@@ -441,7 +440,6 @@ Partial Friend Class frmMain
                 Else
                     .ShowDialog()
                     If .abortar Then Exit Sub
-                    fr = Nothing
                     running = True
                     If single_test Then
                         total_ensayos = 0

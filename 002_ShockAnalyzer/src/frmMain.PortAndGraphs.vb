@@ -502,8 +502,6 @@ Partial Friend Class frmMain
         Dim y1 As Integer
         Dim y2 As Integer
 
-        Dim t As Double = VB.DateAndTime.Timer
-
         'Respetuoso, no hacer nada si no hay nada para dibujar
         'hay que poner el cursor de la gráfica oculto
 
