@@ -211,14 +211,8 @@ Partial Friend Class frmMain
     End Sub
 	
 	Private Sub frmMain_Closing(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-		' Cancel is read and written back unchanged, so closing goes on unless a handler before
-		' this one cancelled it.
-		Dim Cancel As Short = eventArgs.Cancel
-		
         SaveWindow(Me)
         GuardarINI()
-
-		eventArgs.Cancel = Cancel
 	End Sub
 	
 	Private Sub frmMain_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
