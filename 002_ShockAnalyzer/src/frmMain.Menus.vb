@@ -408,7 +408,7 @@ Partial Friend Class frmMain
 	Public Sub BotonPulsado()
 		' Static, so the "not connected" question is asked at most once per run of the program;
 		' later presses go straight on, even if the first answer was No.
-		Static w As Boolean
+		Static avisado As Boolean
 		
 		' Timer counts seconds since midnight. Presses within 0.4 s of the last accepted one are
 		' dropped; because Load sets ultimo_ensayo to Timer + 1, presses in the first 1.4 s after
@@ -420,8 +420,8 @@ Partial Friend Class frmMain
 		End If
 		ultimo_ensayo = DateAndTime.Timer
 		
-		If Not (conectado) And Not w Then
-			w = True
+		If Not (conectado) And Not avisado Then
+			avisado = True
             If MsgBox(msg(43), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.Critical) = MsgBoxResult.No Then Exit Sub
 		End If
 		
