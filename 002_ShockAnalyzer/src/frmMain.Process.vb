@@ -102,33 +102,33 @@ e1:
     ''' needed. The argument is ByRef, so the caller's variable ends up holding the folder used, or
     ''' "" if both attempts fail.
     ''' </summary>
-    Private Sub Cambiar_dir(ByRef dir_Renamed As String)
+    Private Sub Cambiar_dir(ByRef directorio As String)
         Dim i As Short
         For i = 1 To 2
-            If dir_Renamed = "" Then                                'Si hace mas de una vez, dir_renamed viene con el directorio anterior
-                dir_Renamed = "C:\TMP\"
+            If directorio = "" Then                                'Si hace mas de una vez, directorio viene con el directorio anterior
+                directorio = "C:\TMP\"
                 On Error Resume Next                    'MKDIR gives error if directory exists
-                MkDir(dir_Renamed)
+                MkDir(directorio)
                 ' Resetting also clears Err, so the expected MkDir error for an existing folder is
                 ' not read below as a ChDir failure.
                 On Error GoTo 0
             End If
 
-            On Error Resume Next                        'CHDIR may return error if invalid path in dir_renamed
-            ChDir(dir_Renamed)
+            On Error Resume Next                        'CHDIR may return error if invalid path in directorio
+            ChDir(directorio)
 
             If Err.Number Then
                 MsgBox(Err.Description, MsgBoxStyle.Information)
-                dir_Renamed = ""
+                directorio = ""
             Else
                 Exit For
             End If
             On Error GoTo 0
         Next i
 
-        ruta = dir_Renamed
+        ruta = directorio
 
-        Me.Text = "ShockAnalyzer. V1.7.20  " & dir_Renamed
+        Me.Text = "ShockAnalyzer. V1.7.20  " & directorio
 
     End Sub
 
