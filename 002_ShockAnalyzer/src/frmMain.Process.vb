@@ -178,12 +178,12 @@ e1:
     End Sub
 
 
-    Private Sub cmdMenu_7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdConf.Click
+    Private Sub cmdConf_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdConf.Click
 		mnConfiguracion_Click(mnConfiguracion, New System.EventArgs())
 	End Sub
 	
 	
-    Private Sub cmdMenu_8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoadCell.Click
+    Private Sub cmdLoadCell_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoadCell.Click
         Dim f As New frmLoadCell()
         f.ShowDialog()
     End Sub
