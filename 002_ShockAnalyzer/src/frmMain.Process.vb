@@ -814,10 +814,10 @@ e1:
     Private Sub ComboBox_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs)
         Dim b As ComboBox
         b = CType(sender, ComboBox)
-        Dim speed As String
-        speed = b.SelectedItem
+        Dim seleccion As String
+        seleccion = b.SelectedItem
         ' Val gives 0 for text without a leading number, which selects every speed step.
-        test_view_speed = Val(parse(speed, ":"))
+        test_view_speed = Val(parse(seleccion, ":"))
         redibujar()
     End Sub
 
