@@ -71,9 +71,9 @@ Partial Friend Class frmMain
         ' Muestra el cuadro de dialogo y guarda el resultado
         If ensayos.Count = 0 Or num_ensayo = -1 Then Exit Sub
 
-        Dim OpenDialog As New System.Windows.Forms.SaveFileDialog()
+        Dim SaveDialog As New System.Windows.Forms.SaveFileDialog()
 
-        With OpenDialog
+        With SaveDialog
             ' The export always uses the grid's current row, replacing any earlier selection.
             num_ensayo = CShort(grd.CurrentRow.Index)
             .FileName = CStr(grd.CurrentRow.Cells("name").Value)
@@ -169,9 +169,9 @@ Partial Friend Class frmMain
         ' Muestra el cuadro de dialogo y guarda el resultado
         If ensayos.Count = 0 Or num_ensayo = -1 Then Exit Sub
 
-        Dim OpenDialog As New System.Windows.Forms.SaveFileDialog()
+        Dim SaveDialog As New System.Windows.Forms.SaveFileDialog()
 
-        With OpenDialog
+        With SaveDialog
             num_ensayo = CShort(grd.CurrentRow.Index)
             .FileName = CStr(grd.CurrentRow.Cells("name").Value)
             .DefaultExt = "*.txt"
