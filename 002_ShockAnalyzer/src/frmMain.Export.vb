@@ -185,14 +185,14 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub GuardarSpeed(ByVal fichero As String)
-        Dim v_velocidadvp As Integer
-        Dim v_changed, v_selected As Boolean
-        Dim v_angulo, v_fuerza, v_fuerzavp, v_mforce(), v_mspeed(), v_x As Single
+        Dim v_modo As Integer
+        Dim v_ajustar, v_average As Boolean
+        Dim v_fraccion, v_fuerza, v_fuerza_ant, v_mforce(), v_mspeed(), v_velocidad_ant As Single
         Dim ang As Integer
         Dim n, j As Integer
-        v_velocidadvp = modo
-        v_selected = Average
-        v_changed = ajustar
+        v_modo = modo
+        v_average = Average
+        v_ajustar = ajustar
         ' The redraw runs in the force-speed view with Average and ajustar forced on. The caller's
         ' settings are restored once the per-tooth arrays have been read.
         modo = 2
@@ -216,17 +216,17 @@ Partial Friend Class frmMain
         End Try
         ' Averages each tooth as its total divided by its pass count. For example, 300 over 3
         ' passes gives 100. Teeth with no passes stay at 0, and index 0 is never filled. Speeds go
-        ' back to the units of speed_data; v_x ends on the last tooth's, the one before tooth 1.
+        ' back to the units of speed_data; v_velocidad_ant ends on the last tooth's, the one before tooth 1.
         For ang = 1 To test_teeth
             If vueltas_pos(ang) > 0 Then
                 v_mspeed(ang) = ToSystemUnits(CSng(mSpeed(ang) / vueltas_pos(ang)), UT.VEL)
                 v_mforce(ang) = CSng(mForce(ang) / vueltas_pos(ang))
-                v_x = v_mspeed(ang)
+                v_velocidad_ant = v_mspeed(ang)
             End If
         Next
-        modo = v_velocidadvp
-        Average = v_selected
-        ajustar = v_changed
+        modo = v_modo
+        Average = v_average
+        ajustar = v_ajustar
         For n = 1 To 2
             ang = 1
             If n = 1 Then
@@ -234,9 +234,9 @@ Partial Friend Class frmMain
                 FilePut(1, str_speed & vbTab & str_force & " (" & msg(143) & ")" & vbNewLine)
                 ' Advance to the first tooth where speed turns from zero or negative to positive,
                 ' which is the start of the first stroke, or to the last tooth when none does.
-                Do While Not (v_x <= 0 And v_mspeed(ang) > 0) And ang < test_teeth
-                    v_x = v_mspeed(ang)
-                    v_fuerzavp = v_mforce(ang)
+                Do While Not (v_velocidad_ant <= 0 And v_mspeed(ang) > 0) And ang < test_teeth
+                    v_velocidad_ant = v_mspeed(ang)
+                    v_fuerza_ant = v_mforce(ang)
                     ang = ang + 1
                 Loop
             Else
@@ -244,17 +244,17 @@ Partial Friend Class frmMain
                 FilePut(1, str_speed & vbTab & str_force & " (" & msg(144) & ")" & vbNewLine)
                 ' Advance to the first tooth where speed turns from positive to zero or negative,
                 ' which is the start of the second stroke, or to the last tooth when none does.
-                Do While Not (v_x > 0 And v_mspeed(ang) <= 0) And ang < test_teeth
-                    v_x = v_mspeed(ang)
-                    v_fuerzavp = v_mforce(ang)
+                Do While Not (v_velocidad_ant > 0 And v_mspeed(ang) <= 0) And ang < test_teeth
+                    v_velocidad_ant = v_mspeed(ang)
+                    v_fuerza_ant = v_mforce(ang)
                     ang = ang + 1
                 Loop
             End If
 
             j = 0
             vueltas = 0
-            v_fuerzavp = 0
-            v_x = 0
+            v_fuerza_ant = 0
+            v_velocidad_ant = 0
             ' Targets are taken in order and stop at the first non-positive entry or at the end of
             ' speed_data.
             Do While j < speed_data.GetLength(0) AndAlso speed_data(j) > 0
@@ -262,8 +262,8 @@ Partial Friend Class frmMain
                 ' target. Two full turns without reaching it ends the stroke, so targets above the
                 ' peak are never written.
                 Do While (IIf(n = 1, v_mspeed(ang), -v_mspeed(ang)) < speed_data(j)) And (vueltas < 2)
-                    v_x = v_mspeed(ang)
-                    v_fuerzavp = v_mforce(ang)
+                    v_velocidad_ant = v_mspeed(ang)
+                    v_fuerza_ant = v_mforce(ang)
                     ang = ang + 1
                     If ang > test_teeth Then
                         ang = 1
@@ -275,8 +275,8 @@ Partial Friend Class frmMain
                 ' Linear interpolation between the previous tooth and the current one. For
                 ' example, a previous point of 0.8 at 100 and a current point of 1.2 at 140 with a
                 ' target of 1.0 give a fraction of 0.5 and a force of 120.
-                v_angulo = (speed_data(j) - Math.Abs(v_x)) / Math.Abs(v_mspeed(ang) - v_x)
-                v_fuerza = (v_mforce(ang) - v_fuerzavp) * v_angulo + v_fuerzavp
+                v_fraccion = (speed_data(j) - Math.Abs(v_velocidad_ant)) / Math.Abs(v_mspeed(ang) - v_velocidad_ant)
+                v_fuerza = (v_mforce(ang) - v_fuerza_ant) * v_fraccion + v_fuerza_ant
                 FilePut(1, CStr(ToUserUnits(speed_data(j), UT.VEL)) & vbTab & CStr(v_fuerza) & vbTab)
                 FilePut(1, vbNewLine)
                 j = j + 1
