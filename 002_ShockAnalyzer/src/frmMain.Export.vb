@@ -198,7 +198,7 @@ Partial Friend Class frmMain
         modo = 2
         Average = True
         ajustar = True
-        RedibujarGraficas(Nothing, Nothing, False, CShort(num_ensayo))
+        RedibujarGraficas(Nothing, Nothing, False, num_ensayo)
         ReDim v_mspeed(test_teeth)
         ReDim v_mforce(test_teeth)
 
@@ -219,8 +219,8 @@ Partial Friend Class frmMain
         ' back to the units of speed_data; v_velocidad_ant ends on the last tooth's, the one before tooth 1.
         For ang = 1 To test_teeth
             If vueltas_pos(ang) > 0 Then
-                v_mspeed(ang) = ToSystemUnits(CSng(mSpeed(ang) / vueltas_pos(ang)), UT.VEL)
-                v_mforce(ang) = CSng(mForce(ang) / vueltas_pos(ang))
+                v_mspeed(ang) = ToSystemUnits(mSpeed(ang) / vueltas_pos(ang), UT.VEL)
+                v_mforce(ang) = mForce(ang) / vueltas_pos(ang)
                 v_velocidad_ant = v_mspeed(ang)
             End If
         Next

@@ -9,7 +9,7 @@ Partial Friend Class frmMain
         Static biggestSpeedMin As Single = 0
         Static speedCount As Short = 0
 
-        speedCount = CShort(speedCount + 1)
+        speedCount = speedCount + 1
         If System.Math.Abs(pfv_speed_max(current_speed - 1)) > biggestSpeedMax Then biggestSpeedMax = System.Math.Abs(pfv_speed_max(current_speed - 1))
         If System.Math.Abs(pfv_speed_min(current_speed - 1)) > biggestSpeedMin Then biggestSpeedMin = System.Math.Abs(pfv_speed_min(current_speed - 1))
 
@@ -181,7 +181,7 @@ Partial Friend Class frmMain
                             rellenar_multiplicador.Items.Add("All")
                             ' The loop ends only when parse has consumed every ';' field of valor.
                             Do While valor <> ""
-                                cuenta = CShort(cuenta + 1)
+                                cuenta = cuenta + 1
                                 rellenar_multiplicador.Items.Add(CStr(cuenta) & " (" & parse(valor, ";") & " t)")
                             Loop
                             If rellenar_multiplicador.Items.Count > 0 Then
@@ -315,7 +315,7 @@ Partial Friend Class frmMain
                 For indice = 0 To test_length - 1
                     FilePut(1, canal(indice, j))
                 Next
-                j = CShort(j + 1)
+                j = j + 1
             Next
         Next
 
@@ -337,7 +337,7 @@ error_kill:
 
         If total_ensayos = 0 Then Exit Sub
         ' Keeps the index on an existing row.
-        If num_ensayo >= total_ensayos Then num_ensayo = CShort(total_ensayos - 1)
+        If num_ensayo >= total_ensayos Then num_ensayo = total_ensayos - 1
         'guarda el ensayo actual
 
         ' Apunta el elemento actual del array en el que están los datos de puesta en escena con el ensayo actual.
@@ -373,7 +373,7 @@ error_kill:
             For indice = 0 To test_length - 1
                 FilePut(1, canal(indice, j))
             Next
-            j = CShort(j + 1)
+            j = j + 1
         Next
         ' The changed mark is cleared only after the data are written.
         fila.Cells("changed").Value = ""
@@ -392,8 +392,8 @@ kill_error:
     ''' </summary>
     Private Function añadirEnsayo(ByRef nombre As String) As DataGridViewRow
         'Añade el ensayo como una nueva fila de la tabla
-        total_ensayos = CShort(total_ensayos + 1)
-        num_ensayo = CShort(total_ensayos - 1)
+        total_ensayos = total_ensayos + 1
+        num_ensayo = total_ensayos - 1
 
         Dim view_speed As DataGridViewComboBoxCell
         Dim multi As String
@@ -435,7 +435,7 @@ kill_error:
         If view_speed.Items.Count = 0 Then
             view_speed.Items.Add("All")
             Do While multi <> ""
-                cuenta = CShort(cuenta + 1)
+                cuenta = cuenta + 1
                 view_speed.Items.Add(CStr(cuenta) & ": " & parse(multi, ";"))
             Loop
         End If
