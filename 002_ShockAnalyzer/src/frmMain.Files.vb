@@ -84,7 +84,7 @@ Partial Friend Class frmMain
         Dim ultimo_ensayo As DataGridViewRow
         Dim rellenar_multiplicador As DataGridViewComboBoxCell
         Dim nombre_parcial As String
-        Dim qqq, path As String
+        Dim path As String
 
         parametro = ""
         valor = ""
@@ -133,8 +133,7 @@ Partial Friend Class frmMain
             If Not (caracter = 10 Or caracter = 13) Then
                 parametro = parametro & Chr(caracter)
             Else ' Salto de linea
-                qqq = "="
-                parse(parametro, valor, qqq)
+                parse(parametro, valor, "=")
 
                 parametro = LCase(parametro)
                 If parametro <> "" Then

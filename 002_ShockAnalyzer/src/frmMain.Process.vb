@@ -607,8 +607,7 @@ e1:
     End Sub
 
     Private Sub grd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grd.KeyDown
-        Dim KeyCode As Keys = e.KeyCode
-        Select Case KeyCode
+        Select Case e.KeyCode
             Case Keys.Delete
                 mnBorrar_Click(mnBorrar, New System.EventArgs())
 
