@@ -14,15 +14,15 @@ Partial Friend Class frmMain
         If System.Math.Abs(pfv_speed_min(current_speed - 1)) > biggestSpeedMin Then biggestSpeedMin = System.Math.Abs(pfv_speed_min(current_speed - 1))
 
         'Redimensionar arrays para alojar nueva información de picos y hacer scroll sin escollos.
-        ReDim Preserve peakAveragesTen(CInt(biggestSpeedMax * 400))
-        ReDim Preserve peakAveragesTenCount(CInt(biggestSpeedMax * 400))
-        ReDim Preserve peakAveragesCom(CInt(biggestSpeedMin * 400))
-        ReDim Preserve peakAveragesComCount(CInt(biggestSpeedMin * 400))
+        ReDim Preserve peakAveragesTen(CInt(biggestSpeedMax * DIVISIONS_PER_MS))
+        ReDim Preserve peakAveragesTenCount(CInt(biggestSpeedMax * DIVISIONS_PER_MS))
+        ReDim Preserve peakAveragesCom(CInt(biggestSpeedMin * DIVISIONS_PER_MS))
+        ReDim Preserve peakAveragesComCount(CInt(biggestSpeedMin * DIVISIONS_PER_MS))
 
         'Recomputar promedio de picos para la informacion introducida hoy.
         'Ten
-        Dim last As Integer = CInt(System.Math.Abs(pfv_speed_max(current_speed - 2)) * 400)
-        Dim current As Integer = CInt(System.Math.Abs(pfv_speed_max(current_speed - 1)) * 400)
+        Dim last As Integer = CInt(System.Math.Abs(pfv_speed_max(current_speed - 2)) * DIVISIONS_PER_MS)
+        Dim current As Integer = CInt(System.Math.Abs(pfv_speed_max(current_speed - 1)) * DIVISIONS_PER_MS)
         Dim progressInLine As Single
         Dim i As Integer
         For i = last + 1 To current
@@ -34,8 +34,8 @@ Partial Friend Class frmMain
             peakAveragesTenCount(i) = peakAveragesTenCount(i) + 1
         Next
         'Com
-        last = CInt(System.Math.Abs(pfv_speed_min(current_speed - 2)) * 400)
-        current = CInt(System.Math.Abs(pfv_speed_min(current_speed - 1)) * 400)
+        last = CInt(System.Math.Abs(pfv_speed_min(current_speed - 2)) * DIVISIONS_PER_MS)
+        current = CInt(System.Math.Abs(pfv_speed_min(current_speed - 1)) * DIVISIONS_PER_MS)
         Dim k As Integer
         For k = last + 1 To current
             'Averiguar proporción de linea para esta fuerza
