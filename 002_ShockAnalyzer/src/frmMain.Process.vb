@@ -102,33 +102,33 @@ e1:
     ''' needed. The argument is ByRef, so the caller's variable ends up holding the folder used, or
     ''' "" if both attempts fail.
     ''' </summary>
-    Private Sub Cambiar_dir(ByRef dir_Renamed As String)
+    Private Sub Cambiar_dir(ByRef directorio As String)
         Dim i As Short
         For i = 1 To 2
-            If dir_Renamed = "" Then                                'Si hace mas de una vez, dir_renamed viene con el directorio anterior
-                dir_Renamed = "C:\TMP\"
+            If directorio = "" Then                                'Si hace mas de una vez, directorio viene con el directorio anterior
+                directorio = "C:\TMP\"
                 On Error Resume Next                    'MKDIR gives error if directory exists
-                MkDir(dir_Renamed)
+                MkDir(directorio)
                 ' Resetting also clears Err, so the expected MkDir error for an existing folder is
                 ' not read below as a ChDir failure.
                 On Error GoTo 0
             End If
 
-            On Error Resume Next                        'CHDIR may return error if invalid path in dir_renamed
-            ChDir(dir_Renamed)
+            On Error Resume Next                        'CHDIR may return error if invalid path in directorio
+            ChDir(directorio)
 
             If Err.Number Then
                 MsgBox(Err.Description, MsgBoxStyle.Information)
-                dir_Renamed = ""
+                directorio = ""
             Else
                 Exit For
             End If
             On Error GoTo 0
         Next i
 
-        ruta = dir_Renamed
+        ruta = directorio
 
-        Me.Text = "ShockAnalyzer. V1.7.20  " & dir_Renamed
+        Me.Text = "ShockAnalyzer. V1.7.20  " & directorio
 
     End Sub
 
@@ -178,12 +178,12 @@ e1:
     End Sub
 
 
-    Private Sub cmdMenu_7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdConf.Click
+    Private Sub cmdConf_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdConf.Click
 		mnConfiguracion_Click(mnConfiguracion, New System.EventArgs())
 	End Sub
 	
 	
-    Private Sub cmdMenu_8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoadCell.Click
+    Private Sub cmdLoadCell_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoadCell.Click
         Dim f As New frmLoadCell()
         f.ShowDialog()
     End Sub
@@ -607,8 +607,7 @@ e1:
     End Sub
 
     Private Sub grd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grd.KeyDown
-        Dim KeyCode As Keys = e.KeyCode
-        Select Case KeyCode
+        Select Case e.KeyCode
             Case Keys.Delete
                 mnBorrar_Click(mnBorrar, New System.EventArgs())
 
@@ -814,10 +813,10 @@ e1:
     Private Sub ComboBox_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs)
         Dim b As ComboBox
         b = CType(sender, ComboBox)
-        Dim speed As String
-        speed = b.SelectedItem
+        Dim seleccion As String
+        seleccion = b.SelectedItem
         ' Val gives 0 for text without a leading number, which selects every speed step.
-        test_view_speed = Val(parse(speed, ":"))
+        test_view_speed = Val(parse(seleccion, ":"))
         redibujar()
     End Sub
 
