@@ -221,8 +221,7 @@ Module modulo
         redondeo = Replace(Format(numero, c), ",", ".")
     End Function
     ''' <summary>
-    ''' Later tests win, so the smallest threshold not below numero sets the step: 300 gives 50. The
-    ''' 20 threshold is MAX_SPEEDS, so changing that constant changes the steps.
+    ''' Later tests win, so the smallest threshold not below numero sets the step: 300 gives 50.
     ''' </summary>
     Public Function calcularSalto(ByRef numero As Object) As Single
         Dim s As Single
@@ -238,7 +237,7 @@ Module modulo
         If numero <= 150 Then s = 15
         If numero <= 100 Then s = 10
         If numero <= 50 Then s = 5
-        If numero <= MAX_SPEEDS Then s = 2
+        If numero <= 20 Then s = 2
         If numero <= 10 Then s = 1
         If numero <= 5 Then s = 0.5
         If numero <= 2 Then s = 0.2
