@@ -265,38 +265,38 @@ Module modulo
     End Sub
     ''' <summary>
     ''' Force is stored in Kg and lengths in mm; these coefficients multiply stored values into the
-    ''' chosen units. The selectors reuse UT members as the values 0, 1 and 2.
+    ''' chosen units.
     ''' </summary>
     Public Sub ConstantesEscalas()
         coef_temp = 1
         Select Case unitsForce
-            Case UT.FORCE 'N
+            Case 0 'N
                 coef_force = 9.8
                 str_force = "N"
                 dec_force = 0
                 dec_spring = 3
-            Case UT.POS 'Kg
+            Case 1 'Kg
                 coef_force = 1
                 str_force = "Kg"
                 dec_force = 1
                 dec_spring = 5
-            Case UT.VEL 'Lbs
+            Case 2 'Lbs
                 coef_force = 2.2272756
                 str_force = "Lbs"
                 dec_spring = 4
         End Select
         Select Case unitsVel
-            Case UT.FORCE 'mtr
+            Case 0 'mtr
                 coef_speed = 0.001
                 str_pos = "m"
                 str_speed = "m/s"
                 dec_speed = 3
-            Case UT.POS 'mm
+            Case 1 'mm
                 coef_speed = 1
                 str_pos = "mm"
                 str_speed = "mm/s"
                 dec_speed = 1
-            Case UT.VEL 'inch
+            Case 2 'inch
                 coef_speed = 0.03937008
                 str_pos = "in"
                 str_speed = "in/s"
@@ -304,11 +304,11 @@ Module modulo
         End Select
         str_spring = str_force & "/" & str_pos
         Select Case unitsTemp
-            Case UT.FORCE 'ºC
+            Case 0 'ºC
                 str_temp = "ºC"
                 coef_temp = 1
                 offset_temp = 0
-            Case UT.POS 'ºF
+            Case 1 'ºF
                 str_temp = "ºF"
                 coef_temp = 9 / 5
                 offset_temp = 32
