@@ -322,12 +322,12 @@ Module modulo
     Public Sub CambiarIdioma(ByRef f As Form)
         Dim aux As String
         Dim c As New Collection
-        Dim hijo, child As Control
+        Dim hijo, padre As Control
         If f.Tag <> "" Then f.Text = msg(f.Tag)
         c.Add(f)
         Do While c.Count > 0
-            child = c(1)
-            For Each hijo In child.Controls
+            padre = c(1)
+            For Each hijo In padre.Controls
                 aux = hijo.Tag
                 If aux <> "" Then
                     aux = msg(aux)
