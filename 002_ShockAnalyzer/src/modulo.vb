@@ -559,18 +559,18 @@ errores:
     ''' Position from the previous CalculaVelocidad call. It starts at 0, so the first cam reading
     ''' is measured against 0.
     ''' </summary>
-    Private at As Double 'angulo
+    Private posicion_ant As Double
     Public Function CalculaVelocidad(ByVal rpm As Single, ByVal angulo As Single) As Single
-        Dim qp As Double
+        Dim posicion As Double
         ' This writes the shared test_stroke.
         If test_stroke < 1 Then test_stroke = 1
         ' For the cam, speed is the position change since the last call divided by the time of one
         ' tooth, 60 / rpm / test_teeth seconds, so this must run once per tooth. Example: 60 rpm
         ' and 100 teeth give 0.01 s, and a 0.5 mm change gives 50.
         If test_gear_type = 0 Then
-            qp = CalcularPosicion(angulo, modulo.position)
-            CalculaVelocidad = System.Math.Abs((at - qp) / (60 / rpm / test_teeth))
-            at = qp
+            posicion = CalcularPosicion(angulo, modulo.position)
+            CalculaVelocidad = System.Math.Abs((posicion_ant - posicion) / (60 / rpm / test_teeth))
+            posicion_ant = posicion
         Else
             CalculaVelocidad = rpm / 60 * (test_stroke * modulo.pi)
         End If
