@@ -352,7 +352,7 @@ Friend Class frmConfiguracion
         If cmdTestMax.Text = msg(146) Then
             'Queremos testear la maquina
             ActualizarRPMbox(True)
-            enviar("O", 1023)
+            enviar("O", MAX_PWM)
             cmdTestMax.Text = msg(147)
             cmdTestMax.BackColor = Color.Red
         Else
