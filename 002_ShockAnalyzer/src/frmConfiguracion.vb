@@ -137,9 +137,9 @@ Friend Class frmConfiguracion
 		gear_conrod = CType(txtConRod.Text, Single)
         gear_type = CType(IIf(_optType_0.Checked, 0, 1), Short)
 		idioma = Me.cmbIdioma.Text
-        unitsForce = CType(cmbForce.SelectedIndex, Short)
-        unitsVel = CType(cmbVel.SelectedIndex, Short)
-        unitsTemp = CType(cmbTemp.SelectedIndex, Short)
+        unitsForce = cmbForce.SelectedIndex
+        unitsVel = cmbVel.SelectedIndex
+        unitsTemp = cmbTemp.SelectedIndex
         ' If neither option is checked, peak_max keeps its previous value.
         If optMaximum.Checked Then peak_max = 1
         If optEvery.Checked Then peak_max = 0
