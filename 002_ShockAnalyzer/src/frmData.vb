@@ -204,7 +204,6 @@ Friend Class frmData
 
     Private Sub frmData_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         'Si se pulsa Esc, se cierra el formulario
         If KeyCode = System.Windows.Forms.Keys.Escape Then
             Me.Close()
