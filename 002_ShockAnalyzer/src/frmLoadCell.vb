@@ -104,10 +104,10 @@ Public Class frmLoadCell
 	End Sub
 	
 	Private Sub txtVFD_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtVFD.Validated
-		Dim Val_temp As Long
-		Val_temp = Val(txtVFD.Text)
-        enviar("O", Val_temp)
-		SaveSetting("ShockAnalyzer", "dyno", "min_vfd", Str(Val_temp))
+		Dim min_vfd As Long
+		min_vfd = Val(txtVFD.Text)
+        enviar("O", min_vfd)
+		SaveSetting("ShockAnalyzer", "dyno", "min_vfd", Str(min_vfd))
 	End Sub
 	
 	Private Sub frmLoadCell_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
