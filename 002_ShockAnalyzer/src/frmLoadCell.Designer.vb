@@ -20,7 +20,7 @@ Partial Class frmLoadCell
 	Private components As System.ComponentModel.IContainer
 	Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
 	Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
-	Friend WithEvents lblZero As System.Windows.Forms.TextBox
+	Friend WithEvents txtZero As System.Windows.Forms.TextBox
 	Friend WithEvents btnZero As System.Windows.Forms.Button
 	Friend WithEvents step1 As System.Windows.Forms.TabPage
 	Friend WithEvents step2 As System.Windows.Forms.TabPage
@@ -33,7 +33,7 @@ Partial Class frmLoadCell
 	Public WithEvents Label3 As System.Windows.Forms.Label
 	Public WithEvents Label4 As System.Windows.Forms.Label
 	Public WithEvents Label5 As System.Windows.Forms.Label
-	Friend WithEvents lblFactor As System.Windows.Forms.TextBox
+	Friend WithEvents txtFactor As System.Windows.Forms.TextBox
 	Friend WithEvents Timer1 As System.Windows.Forms.Timer
 	Friend WithEvents lblLoadCell As System.Windows.Forms.Label
 	Friend WithEvents btnCalibrate As System.Windows.Forms.Button
@@ -57,7 +57,7 @@ Partial Class frmLoadCell
 		Me.lbltext_step2 = New System.Windows.Forms.Label
 		Me.PictureBox1 = New System.Windows.Forms.PictureBox
 		Me.PictureBox2 = New System.Windows.Forms.PictureBox
-		Me.lblZero = New System.Windows.Forms.TextBox
+		Me.txtZero = New System.Windows.Forms.TextBox
 		Me.btnZero = New System.Windows.Forms.Button
 		Me.tab = New System.Windows.Forms.TabControl
 		Me.step1 = New System.Windows.Forms.TabPage
@@ -66,7 +66,7 @@ Partial Class frmLoadCell
 		Me.step2 = New System.Windows.Forms.TabPage
 		Me.btnOK = New System.Windows.Forms.Button
 		Me.Label5 = New System.Windows.Forms.Label
-		Me.lblFactor = New System.Windows.Forms.TextBox
+		Me.txtFactor = New System.Windows.Forms.TextBox
 		Me.btnCalibrate = New System.Windows.Forms.Button
 		Me.Label3 = New System.Windows.Forms.Label
 		Me.txtWeight = New System.Windows.Forms.TextBox
@@ -163,15 +163,15 @@ Partial Class frmLoadCell
 		Me.PictureBox2.TabIndex = 13
 		Me.PictureBox2.TabStop = False
 		'
-		'lblZero
+		'txtZero
 		'
-		Me.lblZero.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-		Me.lblZero.Location = New System.Drawing.Point(314, 156)
-		Me.lblZero.Name = "lblZero"
-		Me.lblZero.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-		Me.lblZero.Size = New System.Drawing.Size(66, 20)
-		Me.lblZero.TabIndex = 14
-		Me.lblZero.Text = "0"
+		Me.txtZero.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txtZero.Location = New System.Drawing.Point(314, 156)
+		Me.txtZero.Name = "txtZero"
+		Me.txtZero.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+		Me.txtZero.Size = New System.Drawing.Size(66, 20)
+		Me.txtZero.TabIndex = 14
+		Me.txtZero.Text = "0"
 		'
 		'btnZero
 		'
@@ -208,7 +208,7 @@ Partial Class frmLoadCell
 		Me.step1.Controls.Add(Me.lbltext_step1)
 		Me.step1.Controls.Add(Me.lblstep1)
 		Me.step1.Controls.Add(Me.btnZero)
-		Me.step1.Controls.Add(Me.lblZero)
+		Me.step1.Controls.Add(Me.txtZero)
 		Me.step1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 		Me.step1.Location = New System.Drawing.Point(4, 22)
 		Me.step1.Name = "step1"
@@ -249,7 +249,7 @@ Partial Class frmLoadCell
 		'
 		Me.step2.Controls.Add(Me.btnOK)
 		Me.step2.Controls.Add(Me.Label5)
-		Me.step2.Controls.Add(Me.lblFactor)
+		Me.step2.Controls.Add(Me.txtFactor)
 		Me.step2.Controls.Add(Me.btnCalibrate)
 		Me.step2.Controls.Add(Me.Label3)
 		Me.step2.Controls.Add(Me.txtWeight)
@@ -298,15 +298,15 @@ Partial Class frmLoadCell
 		Me.Label5.Tag = "136"
 		Me.Label5.Text = "Load Cell Factor"
 		'
-		'lblFactor
+		'txtFactor
 		'
-		Me.lblFactor.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-		Me.lblFactor.Location = New System.Drawing.Point(310, 191)
-		Me.lblFactor.Name = "lblFactor"
-		Me.lblFactor.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-		Me.lblFactor.Size = New System.Drawing.Size(66, 20)
-		Me.lblFactor.TabIndex = 17
-		Me.lblFactor.Text = "0"
+		Me.txtFactor.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+		Me.txtFactor.Location = New System.Drawing.Point(310, 191)
+		Me.txtFactor.Name = "txtFactor"
+		Me.txtFactor.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+		Me.txtFactor.Size = New System.Drawing.Size(66, 20)
+		Me.txtFactor.TabIndex = 17
+		Me.txtFactor.Text = "0"
 		'
 		'btnCalibrate
 		'

@@ -11,8 +11,8 @@ Public Class frmLoadCell
         End If
 		
 		' The program's own defaults (frmMain_Load), as leaving these boxes applies what they show
-		lblZero.Text = Val(GetSetting("ShockAnalyzer", "channels", "ch01_zero", "1"))
-		lblFactor.Text = GetSetting("ShockAnalyzer", "channels", "ch01_scale", "0.01")
+		txtZero.Text = Val(GetSetting("ShockAnalyzer", "channels", "ch01_zero", "1"))
+		txtFactor.Text = GetSetting("ShockAnalyzer", "channels", "ch01_scale", "0.01")
 		txtWeight.Text = Val(GetSetting("ShockAnalyzer", "channels", "ch01_ref_weight", "10"))
 		txtVFD.Text = Val(GetSetting("ShockAnalyzer", "dyno", "min_vfd", "10"))
 	End Sub
@@ -27,7 +27,7 @@ Public Class frmLoadCell
 	
 	Private Sub btnZero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZero.Click
 		loadcell_zero = load_cell_raw_filtered(UBound(load_cell_raw_filtered))
-		lblZero.Text = CStr(loadcell_zero)
+		txtZero.Text = CStr(loadcell_zero)
         enviar("Z", loadcell_zero)
 	End Sub
 	
@@ -44,13 +44,13 @@ Public Class frmLoadCell
 		
 		' Val only reads a period as the decimal point, so a comma from the locale is replaced for
 		' later Val calls.
-		lblFactor.Text = Replace(Format(ch_scale(1), "0.000000"), ",", ".")
+		txtFactor.Text = Replace(Format(ch_scale(1), "0.000000"), ",", ".")
 		
 		' A negative factor or one of 1 or more is shown in red as outside the expected range.
 		If (ch_scale(1) < 0) Or (ch_scale(1) >= 1) Then
-			lblFactor.ForeColor = System.Drawing.Color.Red
+			txtFactor.ForeColor = System.Drawing.Color.Red
 		Else
-			lblFactor.ForeColor = System.Drawing.Color.Black
+			txtFactor.ForeColor = System.Drawing.Color.Black
 		End If
 
 		On Error GoTo 0
@@ -65,11 +65,11 @@ Public Class frmLoadCell
             com.Write("S")
         End If
         enviar("Z", loadcell_zero)
-        enviar("[", Val(lblFactor.Text) * 65536)
+        enviar("[", Val(txtFactor.Text) * 65536)
 		
 		'Guardamos los valores configurados
 		SaveSetting("ShockAnalyzer", "channels", "ch01_zero", Str(loadcell_zero))
-		SaveSetting("ShockAnalyzer", "channels", "ch01_scale", Str(Val(lblFactor.Text)))
+		SaveSetting("ShockAnalyzer", "channels", "ch01_scale", Str(Val(txtFactor.Text)))
 		SaveSetting("ShockAnalyzer", "channels", "ch01_ref_weight", txtWeight.Text)
 		
 		Me.Close()
@@ -77,7 +77,7 @@ Public Class frmLoadCell
 	
 	Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 		' Uses the text boxes, not the stored values, so edits show here before validation.
-		lblLoadCell.Text = Format((load_cell_raw_filtered(UBound(load_cell_raw_filtered)) - Val(lblZero.Text)) * Val(lblFactor.Text), "0.0")
+		lblLoadCell.Text = Format((load_cell_raw_filtered(UBound(load_cell_raw_filtered)) - Val(txtZero.Text)) * Val(txtFactor.Text), "0.0")
 	End Sub
 	
 	Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.Click
@@ -93,14 +93,14 @@ Public Class frmLoadCell
 		End Select
 	End Sub
 	
-	Private Sub lblZero_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblZero.Validated
-        loadcell_zero = Val(lblZero.Text)
+	Private Sub txtZero_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtZero.Validated
+        loadcell_zero = Val(txtZero.Text)
         enviar("Z", loadcell_zero)
 	End Sub
 	
-	Private Sub lblFactor_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblFactor.Validated
-		ch_scale(1) = Val(lblFactor.Text)
-        enviar("[", Val(lblFactor.Text) * 65536)
+	Private Sub txtFactor_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFactor.Validated
+		ch_scale(1) = Val(txtFactor.Text)
+        enviar("[", Val(txtFactor.Text) * 65536)
 	End Sub
 	
 	Private Sub txtVFD_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtVFD.Validated

@@ -276,8 +276,8 @@ Public Class MachineTests
                                                                       Assert.Equal("10.0", l.lblLoadCell.Text)
                                                                       ' the zero typed in its box goes to the controller as it is
                                                                       Dim n As Integer = DynoSaid.Count
-                                                                      l.lblZero.Text = CStr(loadcell_zero)
-                                                                      Priv(l.lblZero, "OnValidated", EventArgs.Empty)
+                                                                      l.txtZero.Text = CStr(loadcell_zero)
+                                                                      Priv(l.txtZero, "OnValidated", EventArgs.Empty)
                                                                       zeroTyped = Wait(Function() SaidSince(n, "Z " & loadcell_zero), 3)
                                                                       l.txtVFD.Text = "100"
                                                                       Priv(l.txtVFD, "OnValidated", EventArgs.Empty)
