@@ -324,13 +324,13 @@ Friend Class frmConfiguracion
     Private Sub cmbOffset_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOffset.SelectedIndexChanged
 
         If cargando Then Exit Sub
-        Dim temp As Int64
-        temp = Val(cmbOffset.SelectedItem)
+        Dim offset As Int64
+        offset = Val(cmbOffset.SelectedItem)
 
         ' Negative offsets go out as a one-byte two's-complement value, so -3 is sent as 253 and 0
         ' to 5 go out unchanged.
-        If temp < 0 Then temp = 256 + temp
-        enviar("T", temp)
+        If offset < 0 Then offset = 256 + offset
+        enviar("T", offset)
     End Sub
 
     Private Sub txtOffset_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtOffset.MouseHover
