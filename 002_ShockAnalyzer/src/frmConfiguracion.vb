@@ -137,9 +137,9 @@ Friend Class frmConfiguracion
 		gear_conrod = CType(txtConRod.Text, Single)
         gear_type = CType(IIf(_optType_0.Checked, 0, 1), Short)
 		idioma = Me.cmbIdioma.Text
-        unitsForce = CType(cmbForce.SelectedIndex, Short)
-        unitsVel = CType(cmbVel.SelectedIndex, Short)
-        unitsTemp = CType(cmbTemp.SelectedIndex, Short)
+        unitsForce = cmbForce.SelectedIndex
+        unitsVel = cmbVel.SelectedIndex
+        unitsTemp = cmbTemp.SelectedIndex
         ' If neither option is checked, peak_max keeps its previous value.
         If optMaximum.Checked Then peak_max = 1
         If optEvery.Checked Then peak_max = 0
@@ -170,7 +170,6 @@ Friend Class frmConfiguracion
 	
 	Private Sub frmConfiguracion_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 		Dim KeyCode As Short = eventArgs.KeyCode
-		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		If KeyCode = System.Windows.Forms.Keys.Escape Then
 			Me.Close()
 		End If
@@ -325,13 +324,13 @@ Friend Class frmConfiguracion
     Private Sub cmbOffset_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOffset.SelectedIndexChanged
 
         If cargando Then Exit Sub
-        Dim temp As Int64
-        temp = Val(cmbOffset.SelectedItem)
+        Dim offset As Int64
+        offset = Val(cmbOffset.SelectedItem)
 
         ' Negative offsets go out as a one-byte two's-complement value, so -3 is sent as 253 and 0
         ' to 5 go out unchanged.
-        If temp < 0 Then temp = 256 + temp
-        enviar("T", temp)
+        If offset < 0 Then offset = 256 + offset
+        enviar("T", offset)
     End Sub
 
     Private Sub txtOffset_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtOffset.MouseHover
@@ -352,7 +351,7 @@ Friend Class frmConfiguracion
         If cmdTestMax.Text = msg(146) Then
             'Queremos testear la maquina
             ActualizarRPMbox(True)
-            enviar("O", 1023)
+            enviar("O", MAX_PWM)
             cmdTestMax.Text = msg(147)
             cmdTestMax.BackColor = Color.Red
         Else

@@ -221,8 +221,7 @@ Module modulo
         redondeo = Replace(Format(numero, c), ",", ".")
     End Function
     ''' <summary>
-    ''' Later tests win, so the smallest threshold not below numero sets the step: 300 gives 50. The
-    ''' 20 threshold is MAX_SPEEDS, so changing that constant changes the steps.
+    ''' Later tests win, so the smallest threshold not below numero sets the step: 300 gives 50.
     ''' </summary>
     Public Function calcularSalto(ByRef numero As Object) As Single
         Dim s As Single
@@ -238,7 +237,7 @@ Module modulo
         If numero <= 150 Then s = 15
         If numero <= 100 Then s = 10
         If numero <= 50 Then s = 5
-        If numero <= MAX_SPEEDS Then s = 2
+        If numero <= 20 Then s = 2
         If numero <= 10 Then s = 1
         If numero <= 5 Then s = 0.5
         If numero <= 2 Then s = 0.2
@@ -266,38 +265,38 @@ Module modulo
     End Sub
     ''' <summary>
     ''' Force is stored in Kg and lengths in mm; these coefficients multiply stored values into the
-    ''' chosen units. The selectors reuse UT members as the values 0, 1 and 2.
+    ''' chosen units.
     ''' </summary>
     Public Sub ConstantesEscalas()
         coef_temp = 1
         Select Case unitsForce
-            Case UT.FORCE 'N
+            Case 0 'N
                 coef_force = 9.8
                 str_force = "N"
                 dec_force = 0
                 dec_spring = 3
-            Case UT.POS 'Kg
+            Case 1 'Kg
                 coef_force = 1
                 str_force = "Kg"
                 dec_force = 1
                 dec_spring = 5
-            Case UT.VEL 'Lbs
+            Case 2 'Lbs
                 coef_force = 2.2272756
                 str_force = "Lbs"
                 dec_spring = 4
         End Select
         Select Case unitsVel
-            Case UT.FORCE 'mtr
+            Case 0 'mtr
                 coef_speed = 0.001
                 str_pos = "m"
                 str_speed = "m/s"
                 dec_speed = 3
-            Case UT.POS 'mm
+            Case 1 'mm
                 coef_speed = 1
                 str_pos = "mm"
                 str_speed = "mm/s"
                 dec_speed = 1
-            Case UT.VEL 'inch
+            Case 2 'inch
                 coef_speed = 0.03937008
                 str_pos = "in"
                 str_speed = "in/s"
@@ -305,11 +304,11 @@ Module modulo
         End Select
         str_spring = str_force & "/" & str_pos
         Select Case unitsTemp
-            Case UT.FORCE 'ºC
+            Case 0 'ºC
                 str_temp = "ºC"
                 coef_temp = 1
                 offset_temp = 0
-            Case UT.POS 'ºF
+            Case 1 'ºF
                 str_temp = "ºF"
                 coef_temp = 9 / 5
                 offset_temp = 32
@@ -323,12 +322,12 @@ Module modulo
     Public Sub CambiarIdioma(ByRef f As Form)
         Dim aux As String
         Dim c As New Collection
-        Dim hijo, child As Control
+        Dim hijo, padre As Control
         If f.Tag <> "" Then f.Text = msg(f.Tag)
         c.Add(f)
         Do While c.Count > 0
-            child = c(1)
-            For Each hijo In child.Controls
+            padre = c(1)
+            For Each hijo In padre.Controls
                 aux = hijo.Tag
                 If aux <> "" Then
                     aux = msg(aux)
@@ -560,18 +559,18 @@ errores:
     ''' Position from the previous CalculaVelocidad call. It starts at 0, so the first cam reading
     ''' is measured against 0.
     ''' </summary>
-    Private at As Double 'angulo
+    Private posicion_ant As Double
     Public Function CalculaVelocidad(ByVal rpm As Single, ByVal angulo As Single) As Single
-        Dim qp As Double
+        Dim posicion As Double
         ' This writes the shared test_stroke.
         If test_stroke < 1 Then test_stroke = 1
         ' For the cam, speed is the position change since the last call divided by the time of one
         ' tooth, 60 / rpm / test_teeth seconds, so this must run once per tooth. Example: 60 rpm
         ' and 100 teeth give 0.01 s, and a 0.5 mm change gives 50.
         If test_gear_type = 0 Then
-            qp = CalcularPosicion(angulo, modulo.position)
-            CalculaVelocidad = System.Math.Abs((at - qp) / (60 / rpm / test_teeth))
-            at = qp
+            posicion = CalcularPosicion(angulo, modulo.position)
+            CalculaVelocidad = System.Math.Abs((posicion_ant - posicion) / (60 / rpm / test_teeth))
+            posicion_ant = posicion
         Else
             CalculaVelocidad = rpm / 60 * (test_stroke * modulo.pi)
         End If
