@@ -13,8 +13,8 @@ Public Class frmRunning
     Dim esperar As Int32
     Dim vueltas_total As Int32
     Dim yback As Int32
-    Dim pos As Int32
-    Dim ar As Int32
+    Dim dientes As Int32
+    Dim per_ant As Int32
 
     Private Sub frmRunning_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         CambiarIdioma(Me)
@@ -60,19 +60,19 @@ Public Class frmRunning
 
         ' A revolution boundary is the tooth gap: a period more than 1.5 times the previous one
         ' (e.g. previous 100, now 151), or more than twice gear_teeth pulses without a gap.
-        If (per > ar * 1.5 And ar > 0) Or pos > gear_teeth * 2 Then
+        If (per > per_ant * 1.5 And per_ant > 0) Or dientes > gear_teeth * 2 Then
             gr.DrawString(vueltas_ok, Me.Font, Brushes.Black, x - 20, 0)
             ' A revolution counts only if exactly gear_teeth - 1 pulses came before the gap and
             ' the wait phase is over. Otherwise its trace is erased back to contador_ant and
             ' redrawn from there.
-            If pos <> gear_teeth - 1 Or status = 0 Then
+            If dientes <> gear_teeth - 1 Or status = 0 Then
                 gr.FillRectangle(Brushes.White, contador_ant, 0, contador - contador_ant + 1, im.Height)
                 contador = contador_ant
                 If contador < 0 Then contador = 0
                 antx = contador
                 anty2 = yback
 
-                If pos <> gear_teeth - 1 Then
+                If dientes <> gear_teeth - 1 Then
                     vueltas_erroneas += 1
                     ' The sixth erroneous revolution in a row stops the machine with "S". The
                     ' modal message box keeps it stopped until the user closes it, then "R"
@@ -85,7 +85,7 @@ Public Class frmRunning
                             Catch ex As Exception
                             End Try
                         End If
-                        MsgBox(msg(112) & " " & gear_teeth & msg(113) & " " & pos + 1, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
+                        MsgBox(msg(112) & " " & gear_teeth & msg(113) & " " & dientes + 1, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                         running = True
                         If serie Then
                             Try
@@ -102,12 +102,12 @@ Public Class frmRunning
                 Siguiente_vuelta()
             End If
             actualiza_barra_estado()
-            pos = 0
+            dientes = 0
         End If
-        ' pos counts pulses since the last boundary, and ar keeps this period for the next
+        ' dientes counts pulses since the last boundary, and per_ant keeps this period for the next
         ' comparison.
-        pos += 1
-        ar = per
+        dientes += 1
+        per_ant = per
     End Sub
 
     Private Sub Siguiente_vuelta()
@@ -195,7 +195,7 @@ Public Class frmRunning
         Me.estado.Panels(2).Text = msg(118) & ": " & IIf(status = 0, msg(115) & " (" & esperar & ")", msg(116))
         Me.estado.Panels(3).Text = msg(110) & ": " & vueltas_ok
         Me.estado.Panels(4).Text = msg(111) & ": " & vueltas_erroneas
-        Me.estado.Panels(5).Text = msg(8) & " " & pos + 1
+        Me.estado.Panels(5).Text = msg(8) & " " & dientes + 1
 
     End Sub
 End Class
