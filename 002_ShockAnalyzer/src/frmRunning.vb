@@ -131,7 +131,7 @@ Public Class frmRunning
 
     Private Sub CargarLista()
         Dim sp As String
-        Dim s, a As String
+        Dim a As String
         sp = modulo.test_seq
 
         Me.lst.Columns(0).Text = msg(16)
@@ -141,8 +141,7 @@ Public Class frmRunning
         ' The loop relies on parse removing each field it returns from sp.
         Do While sp <> ""
             a = parse(sp, ";")
-            s = parse(a, ",")
-            Me.lst.Items.Add(s)
+            Me.lst.Items.Add(parse(a, ","))
             Me.lst.Items(Me.lst.Items.Count - 1).SubItems.Add(parse(a, ","))
             Me.lst.Items(Me.lst.Items.Count - 1).SubItems.Add(a)
         Loop
