@@ -172,7 +172,7 @@ Partial Friend Class frmImpresora
         Dim ajustar_previo As Boolean
         Dim modo_previo As Integer
         Dim formato As System.Drawing.StringFormat
-        Dim fondo As Font
+        Dim fuente As Font
         Dim fila As Integer
 
         ' Page 1 shows grid row 0.
@@ -215,9 +215,9 @@ Partial Friend Class frmImpresora
         formato = New StringFormat
         formato.Alignment = StringAlignment.Far
 
-        fondo = New Font("Times", 10, FontStyle.Bold)
-        gr.DrawString(str_force, fondo, Brushes.Black, LeftCol1, currentY)
-        gr.DrawString("Force vs Displacement", fondo, Brushes.Black, LeftCol1 + img.Width, currentY, formato)
+        fuente = New Font("Times", 10, FontStyle.Bold)
+        gr.DrawString(str_force, fuente, Brushes.Black, LeftCol1, currentY)
+        gr.DrawString("Force vs Displacement", fuente, Brushes.Black, LeftCol1 + img.Width, currentY, formato)
         currentY += str_inc_y
 
         modo = 0
@@ -228,12 +228,12 @@ Partial Friend Class frmImpresora
 
         currentY += img.Height + str_inc_y
         formato.Alignment = StringAlignment.Center
-        gr.DrawString("[" & str_pos & "]", fondo, Brushes.Black, LeftCol1 + img.Width / 2, currentY, formato)
+        gr.DrawString("[" & str_pos & "]", fuente, Brushes.Black, LeftCol1 + img.Width / 2, currentY, formato)
         currentY += str_inc_y
 
         formato.Alignment = StringAlignment.Far
-        gr.DrawString(str_force, fondo, Brushes.Black, LeftCol1, currentY)
-        gr.DrawString("Peak Force vs Speed", fondo, Brushes.Black, LeftCol1 + img.Width, currentY, formato)
+        gr.DrawString(str_force, fuente, Brushes.Black, LeftCol1, currentY)
+        gr.DrawString("Peak Force vs Speed", fuente, Brushes.Black, LeftCol1 + img.Width, currentY, formato)
         currentY += str_inc_y
 
         modo = 5
@@ -243,10 +243,10 @@ Partial Friend Class frmImpresora
 
         currentY += img.Height + str_inc_y
         formato.Alignment = StringAlignment.Center
-        gr.DrawString("[" & str_pos & "/s]", fondo, Brushes.Black, LeftCol1 + img.Width / 2, currentY, formato)
+        gr.DrawString("[" & str_pos & "/s]", fuente, Brushes.Black, LeftCol1 + img.Width / 2, currentY, formato)
         currentY += str_inc_y
         img.Dispose()
-        fondo.Dispose()
+        fuente.Dispose()
 
 
         ' With 3 rows, pages 1 and 2 ask for another page and page 3 ends the job.
