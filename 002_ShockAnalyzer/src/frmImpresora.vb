@@ -282,7 +282,7 @@ Partial Friend Class frmImpresora
 
         If prev_tempstr <> "" And sizef.Width >= max_width Then
             prev_tempstr = prev_tempstr & vbCrLf & prev_str
-            incY = CInt(INC_Y * 2)
+            incY = INC_Y * 2
         Else
             prev_tempstr = tempstr
         End If
