@@ -26,20 +26,20 @@ Partial Class frmRunning
     Friend WithEvents pic As System.Windows.Forms.PictureBox
     Friend WithEvents StatusBarPanel5 As System.Windows.Forms.StatusBarPanel
     Friend WithEvents StatusBarPanel6 As System.Windows.Forms.StatusBarPanel
-    Friend WithEvents GroupBox2 As System.Windows.Forms.groupbox
-    Public WithEvents Label6 As System.Windows.Forms.label
-    Public WithEvents txtPeakExtension As System.Windows.Forms.textbox
-    Public WithEvents Label5 As System.Windows.Forms.label
-    Public WithEvents txtPeakCompresion As System.Windows.Forms.textbox
-    Public WithEvents Label3 As System.Windows.Forms.label
-    Public WithEvents txtPeakSpeed As System.Windows.Forms.textbox
-    Friend WithEvents Panel1 As System.Windows.Forms.panel
-    Public WithEvents Label1 As System.Windows.Forms.label
-    Public WithEvents txtPeakRPM As System.Windows.Forms.textbox
-    Public WithEvents lblForceUnit2 As System.Windows.Forms.label
-    Public WithEvents lblForceUnit1 As System.Windows.Forms.label
-    Public WithEvents lblSpeedUnit As System.Windows.Forms.label
-    Friend WithEvents StatusBarPanel4 As System.Windows.Forms.statusbarpanel
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Public WithEvents Label6 As System.Windows.Forms.Label
+    Public WithEvents txtPeakExtension As System.Windows.Forms.TextBox
+    Public WithEvents Label5 As System.Windows.Forms.Label
+    Public WithEvents txtPeakCompresion As System.Windows.Forms.TextBox
+    Public WithEvents Label3 As System.Windows.Forms.Label
+    Public WithEvents txtPeakSpeed As System.Windows.Forms.TextBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents txtPeakRPM As System.Windows.Forms.TextBox
+    Public WithEvents lblForceUnit2 As System.Windows.Forms.Label
+    Public WithEvents lblForceUnit1 As System.Windows.Forms.Label
+    Public WithEvents lblSpeedUnit As System.Windows.Forms.Label
+    Friend WithEvents StatusBarPanel4 As System.Windows.Forms.StatusBarPanel
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmRunning))
@@ -56,19 +56,19 @@ Partial Class frmRunning
         Me.ColumnHeader2 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader3 = New System.Windows.Forms.ColumnHeader
         Me.pic = New System.Windows.Forms.PictureBox
-        Me.GroupBox2 = New System.Windows.Forms.groupbox
-        Me.Label1 = New System.Windows.Forms.label
-        Me.txtPeakRPM = New System.Windows.Forms.textbox
-        Me.Label6 = New System.Windows.Forms.label
-        Me.txtPeakExtension = New System.Windows.Forms.textbox
-        Me.Label5 = New System.Windows.Forms.label
-        Me.txtPeakCompresion = New System.Windows.Forms.textbox
-        Me.Label3 = New System.Windows.Forms.label
-        Me.txtPeakSpeed = New System.Windows.Forms.textbox
-        Me.Panel1 = New System.Windows.Forms.panel
-        Me.lblForceUnit2 = New System.Windows.Forms.label
-        Me.lblForceUnit1 = New System.Windows.Forms.label
-        Me.lblSpeedUnit = New System.Windows.Forms.label
+        Me.GroupBox2 = New System.Windows.Forms.GroupBox
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.txtPeakRPM = New System.Windows.Forms.TextBox
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.txtPeakExtension = New System.Windows.Forms.TextBox
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.txtPeakCompresion = New System.Windows.Forms.TextBox
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.txtPeakSpeed = New System.Windows.Forms.TextBox
+        Me.Panel1 = New System.Windows.Forms.Panel
+        Me.lblForceUnit2 = New System.Windows.Forms.Label
+        Me.lblForceUnit1 = New System.Windows.Forms.Label
+        Me.lblSpeedUnit = New System.Windows.Forms.Label
         CType(Me.StatusBarPanel1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.StatusBarPanel2, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.StatusBarPanel3, System.ComponentModel.ISupportInitialize).BeginInit()
