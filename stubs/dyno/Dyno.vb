@@ -1,5 +1,5 @@
 ' Stand-in for the shock-absorber dyno's controller, the device on the serial link of part 002
-' (protocol: the program's frmMain.5.vb tmrReadCommPort_Tick / ProcesarDato and modulo.enviar).
+' (protocol: the program's frmMain.PortAndGraphs.vb tmrReadCommPort_Tick / ProcesarDato and modulo.enviar).
 ' It runs on the other end of a pseudo-terminal pair made by socat and computes what it sends from
 ' its state: the speed set-point (O/R frames) ramps the crank speed; a wheel of T teeth with one
 ' missing gives one period frame ("0") per present tooth; the load cell ("1", raw counts) reads a
