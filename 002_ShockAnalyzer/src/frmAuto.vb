@@ -12,7 +12,7 @@ Friend Class frmAuto
     Public WithEvents cmdCancelar As System.Windows.Forms.Button
     Public WithEvents Timer1 As System.Windows.Forms.Timer
     Public encontrado As Short = -1
-    Dim p As Short
+    Dim puerto_probado As Short
     Dim puerto_anterior As Short
     Dim espera As Integer
 
@@ -37,7 +37,7 @@ Friend Class frmAuto
 
     Private Sub frmAuto_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         puerto_anterior = puerto
-        p = 0
+        puerto_probado = 0
         Probar()
         Timer1.Enabled = True
     End Sub
@@ -45,8 +45,8 @@ Friend Class frmAuto
     ' Opens the next port, and forgets the version so that only an answer on it counts
     Private Sub Probar()
         Do
-            p = p + 1
-            If p > ULTIMO_PUERTO Then
+            puerto_probado = puerto_probado + 1
+            If puerto_probado > ULTIMO_PUERTO Then
                 Timer1.Enabled = False
                 frmMain.DefInstance.AbrirPuerto(puerto_anterior, True)
                 lblPuerto.Text = "-"
@@ -54,15 +54,15 @@ Friend Class frmAuto
                 Exit Sub
             End If
             version = 0
-            lblPuerto.Text = "COM" & p
-        Loop Until frmMain.DefInstance.AbrirPuerto(p, True)
+            lblPuerto.Text = "COM" & puerto_probado
+        Loop Until frmMain.DefInstance.AbrirPuerto(puerto_probado, True)
         espera = 0
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         If version > 0 Then
             Timer1.Enabled = False
-            encontrado = p
+            encontrado = puerto_probado
             DialogResult = System.Windows.Forms.DialogResult.OK
             Exit Sub
         End If
@@ -73,6 +73,6 @@ Friend Class frmAuto
 
     Private Sub frmAuto_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         Timer1.Enabled = False
-        If encontrado < 0 And p <= ULTIMO_PUERTO And p > 0 Then frmMain.DefInstance.AbrirPuerto(puerto_anterior, True)
+        If encontrado < 0 And puerto_probado <= ULTIMO_PUERTO And puerto_probado > 0 Then frmMain.DefInstance.AbrirPuerto(puerto_anterior, True)
     End Sub
 End Class
