@@ -606,10 +606,10 @@ L0:
     Private Sub cmdMenu_6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdMenu_6.Click
         Call mnImprimir_Click(mnImprimir, New System.EventArgs())
     End Sub
-    Private Sub cmdMenu_7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdConf.Click
+    Private Sub cmdConf_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdConf.Click
         Call mnConfiguracion_Click(mnConfiguracion, New System.EventArgs())
     End Sub
-    Private Sub cmdMenu_8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoadCell.Click
+    Private Sub cmdLoadCell_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoadCell.Click
 
         Dim fg As New frmLoadCell
         fg.ShowDialog()
