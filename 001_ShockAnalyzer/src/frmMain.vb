@@ -1220,7 +1220,7 @@ L0:
         ReDrawAll()
     End Sub
 
-    Private Sub chkTDC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkTDC.Click
+    Private Sub chkTDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkTDC.Click
 
         ' Calibration runs first when pot_pos_min is 0. A click while moving stops the machine
         ' instead of starting a move at min_PWM.
@@ -1235,7 +1235,7 @@ L0:
 
     End Sub
 
-    Private Sub chkBDC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBDC.Click
+    Private Sub chkBDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBDC.Click
 
         ' Same as chkTDC, with the other target position.
         If pot_pos_min = 0 Then StartCalibration()
