@@ -240,7 +240,7 @@ Friend Class frmImpresora
         gr.DrawString("Force vs Displacement", fnt, Brushes.Black, LeftCol1 + Dest.Width, currentY, FormatoCentrado)
         currentY = currentY + esp_y
 
-		modo = 0
+		modo = mode.FP
 		View.DrawAll(Dest, test)
         gr.DrawImage(Dest, LeftCol1, currentY, Dest.Width, CInt(heights))
         currentY = currentY + heights + esp_y
@@ -263,11 +263,11 @@ Friend Class frmImpresora
         ' drawn again.
         Select Case report_second_graph
             Case 0
-                modo = 1
+                modo = mode.FVP
             Case 1
-                modo = 2
+                modo = mode.FV
             Case 2
-                modo = 5
+                modo = mode.PFV
         End Select
 
         View.DrawAll(Dest, test)

@@ -650,14 +650,14 @@ L0:
     ''' </summary>
     Private Sub optX_Click()
         If Not Me.Visible Then Exit Sub
-        If optX_FP.Checked Then modo = 0
-        If optX_FPT.Checked Then modo = 3
-        If optX_FV.Checked Then modo = 2
-        If optX_FVP.Checked Then modo = 1
-        If optX_FVT.Checked Then modo = 4
+        If optX_FP.Checked Then modo = mode.FP
+        If optX_FPT.Checked Then modo = mode.FPT
+        If optX_FV.Checked Then modo = mode.FV
+        If optX_FVP.Checked Then modo = mode.FVP
+        If optX_FVT.Checked Then modo = mode.FVT
         ' The PFV view turns off equal-width drawing and disables the speed filter combo.
         If optX_PFV.Checked Then
-            modo = 5
+            modo = mode.PFV
             Me.chkWidth.Checked = False
 
         End If
