@@ -435,7 +435,6 @@ Friend Class frmImpresora
         Dim posY As Integer
         Dim maxY As Integer
         Dim vmax, tmax, Ften, Fcom, multi, spring_offset, spring_slope As String
-        Dim str As String
         Dim FormatoDerecha As New StringFormat()
         Dim LeftCol As Integer = 80
 
@@ -497,7 +496,7 @@ Friend Class frmImpresora
 		vmax = CType(dgv.Rows(i).Cells("vmax").Value, String)
 		Ften = CType(dgv.Rows(i).Cells("Ften").Value, String)
 		Fcom = CType(dgv.Rows(i).Cells("Fcom").Value, String)
-		str = CType(dgv.Rows(i).Cells("tmax").Value, String)
+		tmax = CType(dgv.Rows(i).Cells("tmax").Value, String)
 		spring_offset = CType(dgv.Rows(i).Cells("spring_offset").Value, String)
 		spring_slope = CType(dgv.Rows(i).Cells("spring_slope").Value, String)
 		multi = CType(dgv.Rows(i).Cells("multi").Value, String)
@@ -536,7 +535,7 @@ Friend Class frmImpresora
 			gr.DrawString(redondeo(force2, dec_force), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 2, currentY, FormatoDerecha)
 			gr.DrawRectangle(laPluma, LeftCol2 - LeftCol * 3 + 10, currentY, LeftCol - 10, posY)
 
-			gr.DrawString(modulo.parse(str, ";"), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 1, currentY, FormatoDerecha)
+			gr.DrawString(modulo.parse(tmax, ";"), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 1, currentY, FormatoDerecha)
 			gr.DrawRectangle(laPluma, LeftCol2 - LeftCol * 2 + 10, currentY, LeftCol - 10, posY)
 
 			Dim value As String
