@@ -103,18 +103,18 @@ Friend Class frmImpresora
 	''' </summary>
 	Private Sub Report_Type_Screenshot()
 		Dim destImage As Image
-		Dim Image2 As Image
+		Dim logoImage As Image
 
 		' The logo is reloaded for every page. If loading fails, a message box appears for each
 		' page and the page prints without the logo.
 		If logo Then
 			On Error Resume Next
-			Image2 = System.Drawing.Image.FromFile(System.IO.Path.Combine(appdir, "logo.gif"))
+			logoImage = System.Drawing.Image.FromFile(System.IO.Path.Combine(appdir, "logo.gif"))
 			If Err.Number Then
 				MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 			Else
-                gr.DrawImage(Image2, 0, 0)
-                Image2.Dispose()
+                gr.DrawImage(logoImage, 0, 0)
+                logoImage.Dispose()
 			End If
 			On Error GoTo 0
 		End If
@@ -164,7 +164,7 @@ Friend Class frmImpresora
 	''' </summary>
 	Private Sub Report_Type_Detail(ByRef more_pages As Boolean)
 		Dim Dest As Bitmap
-		Dim Image2 As Image
+		Dim logoImage As Image
 		Dim SecondGraph As Boolean
         Dim esp_y As Integer
         Dim oldmodo As Integer
@@ -187,12 +187,12 @@ Friend Class frmImpresora
 
 		If logo Then
 			On Error Resume Next
-			Image2 = System.Drawing.Image.FromFile(System.IO.Path.Combine(appdir, "logo.gif"))
+			logoImage = System.Drawing.Image.FromFile(System.IO.Path.Combine(appdir, "logo.gif"))
 			If Err.Number Then
 				MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 			Else
-				gr.DrawImage(Image2, 0, 0)
-				Image2.Dispose()
+				gr.DrawImage(logoImage, 0, 0)
+				logoImage.Dispose()
 			End If
 			On Error GoTo 0
 		End If
