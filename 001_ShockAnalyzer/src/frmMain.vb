@@ -92,8 +92,6 @@ Friend Class frmMain
 
         Call ChangeDir(save_path)
 
-        Dim i As Object
-
         Call ButtonsLanguage()
 
         Call LoadWindow(Me)
@@ -118,9 +116,7 @@ Friend Class frmMain
         ' Command() returns the whole argument string, which is loaded as a single test path once
         ' the quotes are dropped.
         If Command() <> "" Then
-            i = Replace(Command(), Chr(34), "")
-
-            doc_LoadTest(i)
+            doc_LoadTest(Replace(Command(), Chr(34), ""))
         End If
 
         Reset_Zoom()
