@@ -197,8 +197,6 @@ Friend Class frmMain
     ''' keeps the program open.
     ''' </summary>
     Private Sub frmMain_Closing(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim Cancel As Short = eventArgs.Cancel
-
         Call PararLaMaquina()
 
         Call RemoveAll()
@@ -212,8 +210,6 @@ Friend Class frmMain
 
         ECOMM_Save_Config()
 
-
-        eventArgs.Cancel = Cancel
 
     End Sub
     Private Sub frmMain_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
@@ -388,10 +384,9 @@ Friend Class frmMain
     ''' Nothing is handled while loading.
     ''' </summary>
     Private Sub frmMain_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Dim KeyCode As Short = eventArgs.KeyCode
         If Me.cargando Then Exit Sub
 
-        Select Case KeyCode
+        Select Case eventArgs.KeyCode
 
             Case System.Windows.Forms.Keys.F11
                 mnPreview_Click(eventSender, eventArgs)
