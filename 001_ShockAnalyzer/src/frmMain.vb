@@ -534,15 +534,15 @@ L0:
     End Sub
     Public Sub mnPreview_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnPreview.Click
         Dim fg As frmImpresora
-        Dim j As Boolean
+        Dim reload As Boolean
         ' The preview is reopened with a new frmImpresora for as long as the form sets reloadme.
         Do
             fg = New frmImpresora
             fg.ShowDialog()
-            j = fg.reloadme
+            reload = fg.reloadme
 
             fg = Nothing
-        Loop While j
+        Loop While reload
         ReDrawAll()
 
     End Sub
