@@ -623,12 +623,12 @@ Friend Class frmImpresora
 
 	Private Sub Teclas(ByVal keycode As Integer)
         Select Case keycode
-            ' 107 and 109 are the numeric keypad Add and Subtract key codes delivered by KeyDown.
-            Case 107 '+
+            ' Add and Subtract are the numeric keypad's + and - keys, as KeyDown delivers them.
+            Case Keys.Add '+
                 ActualizaZoom(1.5)
-            Case 109 '-
+            Case Keys.Subtract '-
                 ActualizaZoom(0.6)
-            Case 27 'Esc
+            Case Keys.Escape 'Esc
                 Me.Close()
         End Select
 
