@@ -360,16 +360,16 @@ Friend Class frmMain
     End Sub
     Public Sub mnDir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnDir.Click
 
-        Dim i As DialogResult
+        Dim result As DialogResult
 
         Dim cdlg As New FolderBrowserDialog
 
         With cdlg
             .SelectedPath = save_path
-            i = .ShowDialog()
+            result = .ShowDialog()
 
             ' Cancel or Abort keeps the current save_path.
-            If i = DialogResult.Cancel Or i = DialogResult.Abort Then Exit Sub
+            If result = DialogResult.Cancel Or result = DialogResult.Abort Then Exit Sub
 
             save_path = .SelectedPath
 
@@ -782,10 +782,10 @@ L0:
 
     End Sub
     Private Sub graph_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles graph.MouseUp
-        Dim i, j As Int32
+        Dim dx, dy As Int32
 
-        i = e.X - originX
-        j = e.Y - originY
+        dx = e.X - originX
+        dy = e.Y - originY
 
 
         graph.Cursor = Cursors.Default
@@ -793,13 +793,13 @@ L0:
 
             ' The pixel drag is turned into axis units; a 200 px drag with scaleX 100 moves
             ' offsetx by 2. offsetx is kept between -MaxSecT + 1 and 0, and offsety has no limit.
-            offsetx += i / scaleX
+            offsetx += dx / scaleX
 
             If offsetx < -MaxSecT + 1 Then offsetx = -MaxSecT + 1
             If offsetx > 0 Then offsetx = 0.0!
 
 
-            offsety += j / (scale_cell)
+            offsety += dy / (scale_cell)
 
 
             Call ReDrawAll()
