@@ -1014,8 +1014,8 @@ L0:
 
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
             ' The row under the mouse (Mono raises no CellMouseUp on a header): a header's is -1.
-            Dim a As DataGridView.HitTestInfo = Me.grd.HitTest(e.X, e.Y)
-            grd_rowindex = a.RowIndex
+            Dim hit As DataGridView.HitTestInfo = Me.grd.HitTest(e.X, e.Y)
+            grd_rowindex = hit.RowIndex
             If grd_rowindex >= 0 Then
 
                 current_test = grd_rowindex
@@ -1023,7 +1023,7 @@ L0:
 
                 ' The item that copies the last spring data appears only when the right click is
                 ' over a spring column.
-                If a.ColumnIndex = grd.Columns("spring_offset").Index Or a.ColumnIndex = grd.Columns("spring_slope").Index Then
+                If hit.ColumnIndex = grd.Columns("spring_offset").Index Or hit.ColumnIndex = grd.Columns("spring_slope").Index Then
                     Me.pmSeparator.Visible = True
                     Me.pmSpring.Visible = True
 
