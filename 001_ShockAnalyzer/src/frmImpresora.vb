@@ -103,18 +103,18 @@ Friend Class frmImpresora
 	''' </summary>
 	Private Sub Report_Type_Screenshot()
 		Dim destImage As Image
-		Dim Image2 As Image
+		Dim logoImage As Image
 
 		' The logo is reloaded for every page. If loading fails, a message box appears for each
 		' page and the page prints without the logo.
 		If logo Then
 			On Error Resume Next
-			Image2 = System.Drawing.Image.FromFile(System.IO.Path.Combine(appdir, "logo.gif"))
+			logoImage = System.Drawing.Image.FromFile(System.IO.Path.Combine(appdir, "logo.gif"))
 			If Err.Number Then
 				MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 			Else
-                gr.DrawImage(Image2, 0, 0)
-                Image2.Dispose()
+                gr.DrawImage(logoImage, 0, 0)
+                logoImage.Dispose()
 			End If
 			On Error GoTo 0
 		End If
@@ -164,7 +164,7 @@ Friend Class frmImpresora
 	''' </summary>
 	Private Sub Report_Type_Detail(ByRef more_pages As Boolean)
 		Dim Dest As Bitmap
-		Dim Image2 As Image
+		Dim logoImage As Image
 		Dim SecondGraph As Boolean
         Dim esp_y As Integer
         Dim oldmodo As Integer
@@ -187,12 +187,12 @@ Friend Class frmImpresora
 
 		If logo Then
 			On Error Resume Next
-			Image2 = System.Drawing.Image.FromFile(System.IO.Path.Combine(appdir, "logo.gif"))
+			logoImage = System.Drawing.Image.FromFile(System.IO.Path.Combine(appdir, "logo.gif"))
 			If Err.Number Then
 				MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 			Else
-				gr.DrawImage(Image2, 0, 0)
-				Image2.Dispose()
+				gr.DrawImage(logoImage, 0, 0)
+				logoImage.Dispose()
 			End If
 			On Error GoTo 0
 		End If
@@ -240,7 +240,7 @@ Friend Class frmImpresora
         gr.DrawString("Force vs Displacement", fnt, Brushes.Black, LeftCol1 + Dest.Width, currentY, FormatoCentrado)
         currentY = currentY + esp_y
 
-		modo = 0
+		modo = mode.FP
 		View.DrawAll(Dest, test)
         gr.DrawImage(Dest, LeftCol1, currentY, Dest.Width, CInt(heights))
         currentY = currentY + heights + esp_y
@@ -263,11 +263,11 @@ Friend Class frmImpresora
         ' drawn again.
         Select Case report_second_graph
             Case 0
-                modo = 1
+                modo = mode.FVP
             Case 1
-                modo = 2
+                modo = mode.FV
             Case 2
-                modo = 5
+                modo = mode.PFV
         End Select
 
         View.DrawAll(Dest, test)
@@ -435,7 +435,6 @@ Friend Class frmImpresora
         Dim posY As Integer
         Dim maxY As Integer
         Dim vmax, tmax, Ften, Fcom, multi, spring_offset, spring_slope As String
-        Dim str As String
         Dim FormatoDerecha As New StringFormat()
         Dim LeftCol As Integer = 80
 
@@ -497,7 +496,7 @@ Friend Class frmImpresora
 		vmax = CType(dgv.Rows(i).Cells("vmax").Value, String)
 		Ften = CType(dgv.Rows(i).Cells("Ften").Value, String)
 		Fcom = CType(dgv.Rows(i).Cells("Fcom").Value, String)
-		str = CType(dgv.Rows(i).Cells("tmax").Value, String)
+		tmax = CType(dgv.Rows(i).Cells("tmax").Value, String)
 		spring_offset = CType(dgv.Rows(i).Cells("spring_offset").Value, String)
 		spring_slope = CType(dgv.Rows(i).Cells("spring_slope").Value, String)
 		multi = CType(dgv.Rows(i).Cells("multi").Value, String)
@@ -536,7 +535,7 @@ Friend Class frmImpresora
 			gr.DrawString(redondeo(force2, dec_force), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 2, currentY, FormatoDerecha)
 			gr.DrawRectangle(laPluma, LeftCol2 - LeftCol * 3 + 10, currentY, LeftCol - 10, posY)
 
-			gr.DrawString(modulo.parse(str, ";"), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 1, currentY, FormatoDerecha)
+			gr.DrawString(modulo.parse(tmax, ";"), fontTxt, Brushes.Black, LeftCol2 - LeftCol * 1, currentY, FormatoDerecha)
 			gr.DrawRectangle(laPluma, LeftCol2 - LeftCol * 2 + 10, currentY, LeftCol - 10, posY)
 
 			Dim value As String
@@ -624,12 +623,12 @@ Friend Class frmImpresora
 
 	Private Sub Teclas(ByVal keycode As Integer)
         Select Case keycode
-            ' 107 and 109 are the numeric keypad Add and Subtract key codes delivered by KeyDown.
-            Case 107 '+
+            ' Add and Subtract are the numeric keypad's + and - keys, as KeyDown delivers them.
+            Case Keys.Add '+
                 ActualizaZoom(1.5)
-            Case 109 '-
+            Case Keys.Subtract '-
                 ActualizaZoom(0.6)
-            Case 27 'Esc
+            Case Keys.Escape 'Esc
                 Me.Close()
         End Select
 

@@ -92,8 +92,6 @@ Friend Class frmMain
 
         Call ChangeDir(save_path)
 
-        Dim i As Object
-
         Call ButtonsLanguage()
 
         Call LoadWindow(Me)
@@ -118,9 +116,7 @@ Friend Class frmMain
         ' Command() returns the whole argument string, which is loaded as a single test path once
         ' the quotes are dropped.
         If Command() <> "" Then
-            i = Replace(Command(), Chr(34), "")
-
-            doc_LoadTest(i)
+            doc_LoadTest(Replace(Command(), Chr(34), ""))
         End If
 
         Reset_Zoom()
@@ -201,8 +197,6 @@ Friend Class frmMain
     ''' keeps the program open.
     ''' </summary>
     Private Sub frmMain_Closing(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim Cancel As Short = eventArgs.Cancel
-
         Call PararLaMaquina()
 
         Call RemoveAll()
@@ -216,8 +210,6 @@ Friend Class frmMain
 
         ECOMM_Save_Config()
 
-
-        eventArgs.Cancel = Cancel
 
     End Sub
     Private Sub frmMain_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
@@ -368,16 +360,16 @@ Friend Class frmMain
     End Sub
     Public Sub mnDir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnDir.Click
 
-        Dim i As DialogResult
+        Dim result As DialogResult
 
         Dim cdlg As New FolderBrowserDialog
 
         With cdlg
             .SelectedPath = save_path
-            i = .ShowDialog()
+            result = .ShowDialog()
 
             ' Cancel or Abort keeps the current save_path.
-            If i = DialogResult.Cancel Or i = DialogResult.Abort Then Exit Sub
+            If result = DialogResult.Cancel Or result = DialogResult.Abort Then Exit Sub
 
             save_path = .SelectedPath
 
@@ -392,10 +384,9 @@ Friend Class frmMain
     ''' Nothing is handled while loading.
     ''' </summary>
     Private Sub frmMain_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Dim KeyCode As Short = eventArgs.KeyCode
         If Me.cargando Then Exit Sub
 
-        Select Case KeyCode
+        Select Case eventArgs.KeyCode
 
             Case System.Windows.Forms.Keys.F11
                 mnPreview_Click(eventSender, eventArgs)
@@ -543,15 +534,15 @@ L0:
     End Sub
     Public Sub mnPreview_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnPreview.Click
         Dim fg As frmImpresora
-        Dim j As Boolean
+        Dim reload As Boolean
         ' The preview is reopened with a new frmImpresora for as long as the form sets reloadme.
         Do
             fg = New frmImpresora
             fg.ShowDialog()
-            j = fg.reloadme
+            reload = fg.reloadme
 
             fg = Nothing
-        Loop While j
+        Loop While reload
         ReDrawAll()
 
     End Sub
@@ -606,10 +597,10 @@ L0:
     Private Sub cmdMenu_6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdMenu_6.Click
         Call mnImprimir_Click(mnImprimir, New System.EventArgs())
     End Sub
-    Private Sub cmdMenu_7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdConf.Click
+    Private Sub cmdConf_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdConf.Click
         Call mnConfiguracion_Click(mnConfiguracion, New System.EventArgs())
     End Sub
-    Private Sub cmdMenu_8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoadCell.Click
+    Private Sub cmdLoadCell_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoadCell.Click
 
         Dim fg As New frmLoadCell
         fg.ShowDialog()
@@ -650,14 +641,14 @@ L0:
     ''' </summary>
     Private Sub optX_Click()
         If Not Me.Visible Then Exit Sub
-        If optX_FP.Checked Then modo = 0
-        If optX_FPT.Checked Then modo = 3
-        If optX_FV.Checked Then modo = 2
-        If optX_FVP.Checked Then modo = 1
-        If optX_FVT.Checked Then modo = 4
+        If optX_FP.Checked Then modo = mode.FP
+        If optX_FPT.Checked Then modo = mode.FPT
+        If optX_FV.Checked Then modo = mode.FV
+        If optX_FVP.Checked Then modo = mode.FVP
+        If optX_FVT.Checked Then modo = mode.FVT
         ' The PFV view turns off equal-width drawing and disables the speed filter combo.
         If optX_PFV.Checked Then
-            modo = 5
+            modo = mode.PFV
             Me.chkWidth.Checked = False
 
         End If
@@ -791,10 +782,10 @@ L0:
 
     End Sub
     Private Sub graph_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles graph.MouseUp
-        Dim i, j As Int32
+        Dim dx, dy As Int32
 
-        i = e.X - originX
-        j = e.Y - originY
+        dx = e.X - originX
+        dy = e.Y - originY
 
 
         graph.Cursor = Cursors.Default
@@ -802,13 +793,13 @@ L0:
 
             ' The pixel drag is turned into axis units; a 200 px drag with scaleX 100 moves
             ' offsetx by 2. offsetx is kept between -MaxSecT + 1 and 0, and offsety has no limit.
-            offsetx += i / scaleX
+            offsetx += dx / scaleX
 
             If offsetx < -MaxSecT + 1 Then offsetx = -MaxSecT + 1
             If offsetx > 0 Then offsetx = 0.0!
 
 
-            offsety += j / (scale_cell)
+            offsety += dy / (scale_cell)
 
 
             Call ReDrawAll()
@@ -1023,8 +1014,8 @@ L0:
 
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
             ' The row under the mouse (Mono raises no CellMouseUp on a header): a header's is -1.
-            Dim a As DataGridView.HitTestInfo = Me.grd.HitTest(e.X, e.Y)
-            grd_rowindex = a.RowIndex
+            Dim hit As DataGridView.HitTestInfo = Me.grd.HitTest(e.X, e.Y)
+            grd_rowindex = hit.RowIndex
             If grd_rowindex >= 0 Then
 
                 current_test = grd_rowindex
@@ -1032,7 +1023,7 @@ L0:
 
                 ' The item that copies the last spring data appears only when the right click is
                 ' over a spring column.
-                If a.ColumnIndex = grd.Columns("spring_offset").Index Or a.ColumnIndex = grd.Columns("spring_slope").Index Then
+                If hit.ColumnIndex = grd.Columns("spring_offset").Index Or hit.ColumnIndex = grd.Columns("spring_slope").Index Then
                     Me.pmSeparator.Visible = True
                     Me.pmSpring.Visible = True
 
@@ -1220,7 +1211,7 @@ L0:
         ReDrawAll()
     End Sub
 
-    Private Sub chkTDC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkTDC.Click
+    Private Sub chkTDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkTDC.Click
 
         ' Calibration runs first when pot_pos_min is 0. A click while moving stops the machine
         ' instead of starting a move at min_PWM.
@@ -1235,7 +1226,7 @@ L0:
 
     End Sub
 
-    Private Sub chkBDC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBDC.Click
+    Private Sub chkBDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBDC.Click
 
         ' Same as chkTDC, with the other target position.
         If pot_pos_min = 0 Then StartCalibration()
