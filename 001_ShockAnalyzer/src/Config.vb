@@ -221,31 +221,31 @@ Module Config
     ''' Goes to dir; if that fails, to C:\TMP\ (made when missing). dir ends up holding the folder
     ''' used, or "" when both fail; it is shown in the title.
     ''' </summary>
-    Public Sub ChangeDir(ByRef dir_Renamed As String)
+    Public Sub ChangeDir(ByRef dir As String)
         Dim i As Short
         For i = 1 To 2
-            If dir_Renamed = "" Then
-                dir_Renamed = "C:\TMP\"
+            If dir = "" Then
+                dir = "C:\TMP\"
                 On Error Resume Next                    'MKDIR gives error if directory exists
-                MkDir(dir_Renamed)
+                MkDir(dir)
                 On Error GoTo 0
             End If
 
             On Error Resume Next
-            ChDir(dir_Renamed)
+            ChDir(dir)
 
             If Err.Number Then
                 MsgBox(Err.Description, MsgBoxStyle.Information)
-                dir_Renamed = ""
+                dir = ""
             Else
                 Exit For
             End If
             On Error GoTo 0
         Next i
 
-        save_path = dir_Renamed
+        save_path = dir
 
-        frmMain.DefInstance.Text = "SHOCK ANALYZER V2.1  " & dir_Renamed
+        frmMain.DefInstance.Text = "SHOCK ANALYZER V2.1  " & dir
     End Sub
 
     ''' <summary>
