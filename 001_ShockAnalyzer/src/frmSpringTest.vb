@@ -87,13 +87,13 @@ Public Class frmSpringTest
 			Return
 		End If
 
-		Dim current_force, current_scope As Single
-		current_force = modulo.ch_value(4)
-        current_scope = modulo.ch_value(5)
-        graph.CheckMaxs(current_force, current_scope)
+		Dim current_pos, current_force As Single
+		current_pos = modulo.ch_value(4)
+        current_force = modulo.ch_value(5)
+        graph.CheckMaxs(current_pos, current_force)
 
         ' Samples count only after the first lap has ended.
-        If Me.loop_spring_test > 0 Then AddRegresionSample(current_force, current_scope)
+        If Me.loop_spring_test > 0 Then AddRegresionSample(current_pos, current_force)
         ' Without a first calibration, the end of lap 1 is skipped. At the end of lap 2 the
         ' counter and sums are reset and the lap count is forced back to 1, so the test starts on
         ' the next lap and ends one lap later.
@@ -127,11 +127,11 @@ Public Class frmSpringTest
 	End Sub
 
 	Private Sub DrawSpringLine()
-        Dim dif_y As Single = graph.MaxPosT - graph.min_pos
+        Dim dif_x As Single = graph.MaxPosT - graph.min_pos
         ' Half the slope times the position span is added on each side of the offset. For example,
         ' a span of 20 and a slope of 2 give an end at offset minus 20 and an end at offset plus
         ' 20.
-        Dim dif2_y As Single = dif_y * Doc.at.spring_slope / 2
+        Dim dif2_y As Single = dif_x * Doc.at.spring_slope / 2
         graph.DrawLine(graph.min_pos, Doc.at.spring_offset - dif2_y, graph.MaxPosT, Doc.at.spring_offset + dif2_y, Pens.Yellow)
     End Sub
 
