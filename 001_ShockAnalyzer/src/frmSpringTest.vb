@@ -52,7 +52,6 @@ Public Class frmSpringTest
 
     Private Sub frmSpringTest_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Dim KeyCode As Short = e.KeyCode
-        Dim Shift As Short = e.KeyData \ &H10000
         ' Key code 27 is Escape. KeyPreview lets the form see it before any child control.
         If KeyCode = 27 Then Me.Close()
     End Sub
@@ -73,9 +72,6 @@ Public Class frmSpringTest
 		springImage.Refresh()
 	End Sub
 	Public Sub addSample(ByRef cont As Long)
-		Static filter_size As Double = state_machine.filter_size
-		Static spring_max_pos(50) As Double
-		Static last_spring_max(50) As Double
 		Static overflow As Boolean = False
 		' Samples past the array size are dropped. The message is shown only once, because the
 		' flag is Static.
