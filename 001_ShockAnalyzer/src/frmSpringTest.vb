@@ -51,9 +51,8 @@ Public Class frmSpringTest
     End Sub
 
     Private Sub frmSpringTest_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Dim KeyCode As Short = e.KeyCode
-        ' Key code 27 is Escape. KeyPreview lets the form see it before any child control.
-        If KeyCode = 27 Then Me.Close()
+        ' KeyPreview lets the form see Escape before any child control.
+        If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
 
 #End Region
