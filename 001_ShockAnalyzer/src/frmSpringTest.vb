@@ -4,7 +4,7 @@ Public Class frmSpringTest
 
     Dim loop_spring_test As Short
     Dim graph As New CustomFP
-    Dim t As Single
+    Dim laps_count_from As Single
 
 #Region " eventos de ventana "
 
@@ -26,7 +26,7 @@ Public Class frmSpringTest
 		graph.show_X_axis = True
 
         commsDLL.COMM_SetPwm(modulo.min_PWM)
-        t = DateAndTime.Timer + 0.5
+        laps_count_from = DateAndTime.Timer + 0.5
 
         If Not state_machine.primera_calibracion Then
             state_machine.StartCalibration()
@@ -63,7 +63,7 @@ Public Class frmSpringTest
         txtcontador.Text = CStr(state_machine.test_spring.counter)
         txtcontador.Refresh()
         ' During the first half second after load, laps are cleared so they don't count.
-        If (t > DateAndTime.Timer) Then
+        If (laps_count_from > DateAndTime.Timer) Then
             state_machine.NewLap = False
             Return
         End If
@@ -220,11 +220,11 @@ Public Class frmSpringTest
 	''' later.
 	''' </summary>
 	Private Sub tmrClose_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrClose.Tick
-		Static status As Boolean = False
-		If status Then
+		Static armed As Boolean = False
+		If armed Then
 			Me.Close()
 		Else
-			status = True
+			armed = True
 		End If
 	End Sub
 
