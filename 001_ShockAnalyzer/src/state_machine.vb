@@ -65,7 +65,7 @@ Module state_machine
         If com.IsOpen Then
             com.Close()
         End If
-        On Error GoTo e1
+        On Error GoTo open_error
 
         SetDataScales()
         com.Open(p, 115200, 8, comms.DataParity.Parity_None, comms.DataStopBit.StopBit_1, 32000)
@@ -73,7 +73,7 @@ Module state_machine
         serie = com.IsOpen
         OpenPort = True
         Exit Function
-e1:
+open_error:
         If Not nomsg Then
             MsgBox(Err.Description, MsgBoxStyle.Information, "COM" & CStr(puerto))
         End If
@@ -238,7 +238,7 @@ e1:
     ''' midnight the clock starts again from 0, and so does the last press.
     ''' </summary>
     Public Sub BotonPulsado()
-        Static w As Boolean
+        Static asked As Boolean
         If DateAndTime.Timer < ultimo_ensayo - 1 Then ultimo_ensayo = ultimo_ensayo - 86400
         If DateAndTime.Timer < ultimo_ensayo + 0.4 Then Exit Sub
         ultimo_ensayo = DateAndTime.Timer
@@ -248,8 +248,8 @@ e1:
             Exit Sub
         End If
         ' Asked once per run of the program
-        If conectado = 0 And Not w Then
-            w = True
+        If conectado = 0 And Not asked Then
+            asked = True
             If MsgBox(msg(43), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.Critical) = MsgBoxResult.No Then Exit Sub
         End If
 
