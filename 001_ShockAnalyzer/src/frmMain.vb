@@ -1226,7 +1226,7 @@ L0:
         ' instead of starting a move at min_PWM.
         If pot_pos_min = 0 Then StartCalibration()
 
-        If moving_up = 0 Then
+        If move_target = 0 Then
             COMM_SetPwm(min_PWM)
             MoveToPos(3)
         Else
@@ -1240,7 +1240,7 @@ L0:
         ' Same as chkTDC, with the other target position.
         If pot_pos_min = 0 Then StartCalibration()
 
-        If moving_up = 0 Then
+        If move_target = 0 Then
             COMM_SetPwm(min_PWM)
             MoveToPos(2)
         Else

@@ -28,7 +28,7 @@ Module state_machine
     Public speed_filter_size As Integer
     Public filter_size As Double
     Public pot_pos_min As Single
-    Public moving_up As Integer
+    Public move_target As Integer
     Public primera_calibracion As Boolean
     Public NewLap As Boolean
     Public test_spring As New TestDoc
@@ -178,9 +178,9 @@ open_error:
 
         ' TDC and BDC moves: calibrated at the first bottom, then stopped at the target; a machine
         ' stopped meanwhile (second click) ends the move too
-        If moving_up <> 0 Then
+        If move_target <> 0 Then
             If calibrating And lap Then StopCalibration()
-            If Not calibrating And ((moving_up = 2 And lap) Or (moving_up = 3 And top)) Then
+            If Not calibrating And ((move_target = 2 And lap) Or (move_target = 3 And top)) Then
                 PararLaMaquina()
                 EndMove()
             ElseIf ch_value(0) = 0 And turned Then
@@ -227,7 +227,7 @@ open_error:
     End Sub
 
     Private Sub EndMove()
-        moving_up = 0
+        move_target = 0
         If status_record = ST_REC.ST_NODATA Then COMM_Stop_Record()
     End Sub
 
@@ -329,10 +329,10 @@ open_error:
 
     ''' <summary>
     ''' With the machine set turning, stops it at target: 2 the bottom of the stroke (BDC), 3 the
-    ''' top (TDC). moving_up holds the target until then; the data runs meanwhile.
+    ''' top (TDC). move_target holds the target until then; the data runs meanwhile.
     ''' </summary>
     Public Sub MoveToPos(ByVal target As Integer)
-        moving_up = target
+        move_target = target
         turned = False
         COMM_Start_Record()
     End Sub

@@ -35,11 +35,11 @@ Public Class MachineTests
         Dim f As frmMain = Start(100)
         pot_pos_min = 0
         f.chkBDC.PerformClick()
-        Assert.True(Wait(Function() moving_up = 0 And ch_value(0) = 0))
+        Assert.True(Wait(Function() move_target = 0 And ch_value(0) = 0))
         Assert.True(f.lblpos.Visible)
         Assert.InRange(ch_value(4), 0, 1.5)
         f.chkTDC.PerformClick()
-        Assert.True(Wait(Function() moving_up = 0 And ch_value(0) = 0))
+        Assert.True(Wait(Function() move_target = 0 And ch_value(0) = 0))
         Assert.InRange(ch_value(4), Machine.STROKE - 1.5, Machine.STROKE)
         Assert.Equal(redondeo(ch_value(4), 1), f.lblpos.Text)
         Assert.False(Machine.streaming)
@@ -47,7 +47,7 @@ Public Class MachineTests
         Assert.True(Wait(Function() ch_value(0) > 20))
         f.chkBDC.PerformClick()
         Assert.Equal(0, Machine.pwm)
-        Assert.True(Wait(Function() moving_up = 0))
+        Assert.True(Wait(Function() move_target = 0))
     End Sub
 
     <Fact>
