@@ -413,7 +413,7 @@ Friend Class frmMain
                 If eventArgs.Control Then 'pulsado control
 
                     at.test_processed = 0
-                    at.old_ApplyFiltersToTest()
+                    at.ApplyFiltersToTest()
                     at.AnalizeMaxMinTest() 'Establecer maximos y minimos
 
                 End If

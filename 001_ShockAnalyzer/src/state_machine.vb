@@ -302,7 +302,7 @@ open_error:
         test_rec.multi = multi_test
         test_rec.sensor_length = gear_teeth
         doc_AddTest(test_rec)
-        at.old_ApplyFiltersToTest()
+        at.ApplyFiltersToTest()
         at.Recalculate()
         ' Marks the new test as changed; with autosave this writes its file
         at.SetChanged(current_test, "*")
