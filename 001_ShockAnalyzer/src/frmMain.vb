@@ -404,7 +404,7 @@ Friend Class frmMain
                 If eventArgs.Control Then 'pulsado control
 
                     at.test_processed = 0
-                    at.old_ApplyFiltersToTest()
+                    at.ApplyFiltersToTest()
                     at.AnalizeMaxMinTest() 'Establecer maximos y minimos
 
                 End If
@@ -1217,7 +1217,7 @@ L0:
         ' instead of starting a move at min_PWM.
         If pot_pos_min = 0 Then StartCalibration()
 
-        If moving_up = 0 Then
+        If move_target = 0 Then
             COMM_SetPwm(min_PWM)
             MoveToPos(3)
         Else
@@ -1231,7 +1231,7 @@ L0:
         ' Same as chkTDC, with the other target position.
         If pot_pos_min = 0 Then StartCalibration()
 
-        If moving_up = 0 Then
+        If move_target = 0 Then
             COMM_SetPwm(min_PWM)
             MoveToPos(2)
         Else

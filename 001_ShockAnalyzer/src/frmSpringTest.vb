@@ -4,7 +4,7 @@ Public Class frmSpringTest
 
     Dim loop_spring_test As Short
     Dim graph As New CustomFP
-    Dim t As Single
+    Dim laps_count_from As Single
 
 #Region " eventos de ventana "
 
@@ -26,7 +26,7 @@ Public Class frmSpringTest
 		graph.show_X_axis = True
 
         commsDLL.COMM_SetPwm(modulo.min_PWM)
-        t = DateAndTime.Timer + 0.5
+        laps_count_from = DateAndTime.Timer + 0.5
 
         If Not state_machine.primera_calibracion Then
             state_machine.StartCalibration()
@@ -51,10 +51,8 @@ Public Class frmSpringTest
     End Sub
 
     Private Sub frmSpringTest_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Dim KeyCode As Short = e.KeyCode
-        Dim Shift As Short = e.KeyData \ &H10000
-        ' Key code 27 is Escape. KeyPreview lets the form see it before any child control.
-        If KeyCode = 27 Then Me.Close()
+        ' KeyPreview lets the form see Escape before any child control.
+        If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
 
 #End Region
@@ -65,7 +63,7 @@ Public Class frmSpringTest
         txtcontador.Text = CStr(state_machine.test_spring.counter)
         txtcontador.Refresh()
         ' During the first half second after load, laps are cleared so they don't count.
-        If (t > DateAndTime.Timer) Then
+        If (laps_count_from > DateAndTime.Timer) Then
             state_machine.NewLap = False
             Return
         End If
@@ -73,9 +71,6 @@ Public Class frmSpringTest
 		springImage.Refresh()
 	End Sub
 	Public Sub addSample(ByRef cont As Long)
-		Static filter_size As Double = state_machine.filter_size
-		Static spring_max_pos(50) As Double
-		Static last_spring_max(50) As Double
 		Static overflow As Boolean = False
 		' Samples past the array size are dropped. The message is shown only once, because the
 		' flag is Static.
@@ -87,13 +82,13 @@ Public Class frmSpringTest
 			Return
 		End If
 
-		Dim current_force, current_scope As Single
-		current_force = modulo.ch_value(4)
-        current_scope = modulo.ch_value(5)
-        graph.CheckMaxs(current_force, current_scope)
+		Dim current_pos, current_force As Single
+		current_pos = modulo.ch_value(4)
+        current_force = modulo.ch_value(5)
+        graph.CheckMaxs(current_pos, current_force)
 
         ' Samples count only after the first lap has ended.
-        If Me.loop_spring_test > 0 Then AddRegresionSample(current_force, current_scope)
+        If Me.loop_spring_test > 0 Then AddRegresionSample(current_pos, current_force)
         ' Without a first calibration, the end of lap 1 is skipped. At the end of lap 2 the
         ' counter and sums are reset and the lap count is forced back to 1, so the test starts on
         ' the next lap and ends one lap later.
@@ -127,11 +122,11 @@ Public Class frmSpringTest
 	End Sub
 
 	Private Sub DrawSpringLine()
-        Dim dif_y As Single = graph.MaxPosT - graph.min_pos
+        Dim dif_x As Single = graph.MaxPosT - graph.min_pos
         ' Half the slope times the position span is added on each side of the offset. For example,
         ' a span of 20 and a slope of 2 give an end at offset minus 20 and an end at offset plus
         ' 20.
-        Dim dif2_y As Single = dif_y * Doc.at.spring_slope / 2
+        Dim dif2_y As Single = dif_x * Doc.at.spring_slope / 2
         graph.DrawLine(graph.min_pos, Doc.at.spring_offset - dif2_y, graph.MaxPosT, Doc.at.spring_offset + dif2_y, Pens.Yellow)
     End Sub
 
@@ -225,11 +220,11 @@ Public Class frmSpringTest
 	''' later.
 	''' </summary>
 	Private Sub tmrClose_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrClose.Tick
-		Static status As Boolean = False
-		If status Then
+		Static armed As Boolean = False
+		If armed Then
 			Me.Close()
 		Else
-			status = True
+			armed = True
 		End If
 	End Sub
 

@@ -28,7 +28,7 @@ Module state_machine
     Public speed_filter_size As Integer
     Public filter_size As Double
     Public pot_pos_min As Single
-    Public moving_up As Integer
+    Public move_target As Integer
     Public primera_calibracion As Boolean
     Public NewLap As Boolean
     Public test_spring As New TestDoc
@@ -65,7 +65,7 @@ Module state_machine
         If com.IsOpen Then
             com.Close()
         End If
-        On Error GoTo e1
+        On Error GoTo open_error
 
         SetDataScales()
         com.Open(p, 115200, 8, comms.DataParity.Parity_None, comms.DataStopBit.StopBit_1, 32000)
@@ -73,7 +73,7 @@ Module state_machine
         serie = com.IsOpen
         OpenPort = True
         Exit Function
-e1:
+open_error:
         If Not nomsg Then
             MsgBox(Err.Description, MsgBoxStyle.Information, "COM" & CStr(puerto))
         End If
@@ -178,9 +178,9 @@ e1:
 
         ' TDC and BDC moves: calibrated at the first bottom, then stopped at the target; a machine
         ' stopped meanwhile (second click) ends the move too
-        If moving_up <> 0 Then
+        If move_target <> 0 Then
             If calibrating And lap Then StopCalibration()
-            If Not calibrating And ((moving_up = 2 And lap) Or (moving_up = 3 And top)) Then
+            If Not calibrating And ((move_target = 2 And lap) Or (move_target = 3 And top)) Then
                 PararLaMaquina()
                 EndMove()
             ElseIf ch_value(0) = 0 And turned Then
@@ -227,7 +227,7 @@ e1:
     End Sub
 
     Private Sub EndMove()
-        moving_up = 0
+        move_target = 0
         If status_record = ST_REC.ST_NODATA Then COMM_Stop_Record()
     End Sub
 
@@ -238,7 +238,7 @@ e1:
     ''' midnight the clock starts again from 0, and so does the last press.
     ''' </summary>
     Public Sub BotonPulsado()
-        Static w As Boolean
+        Static asked As Boolean
         If DateAndTime.Timer < ultimo_ensayo - 1 Then ultimo_ensayo = ultimo_ensayo - 86400
         If DateAndTime.Timer < ultimo_ensayo + 0.4 Then Exit Sub
         ultimo_ensayo = DateAndTime.Timer
@@ -248,8 +248,8 @@ e1:
             Exit Sub
         End If
         ' Asked once per run of the program
-        If conectado = 0 And Not w Then
-            w = True
+        If conectado = 0 And Not asked Then
+            asked = True
             If MsgBox(msg(43), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.Critical) = MsgBoxResult.No Then Exit Sub
         End If
 
@@ -302,7 +302,7 @@ e1:
         test_rec.multi = multi_test
         test_rec.sensor_length = gear_teeth
         doc_AddTest(test_rec)
-        at.old_ApplyFiltersToTest()
+        at.ApplyFiltersToTest()
         at.Recalculate()
         ' Marks the new test as changed; with autosave this writes its file
         at.SetChanged(current_test, "*")
@@ -329,10 +329,10 @@ e1:
 
     ''' <summary>
     ''' With the machine set turning, stops it at target: 2 the bottom of the stroke (BDC), 3 the
-    ''' top (TDC). moving_up holds the target until then; the data runs meanwhile.
+    ''' top (TDC). move_target holds the target until then; the data runs meanwhile.
     ''' </summary>
     Public Sub MoveToPos(ByVal target As Integer)
-        moving_up = target
+        move_target = target
         turned = False
         COMM_Start_Record()
     End Sub
