@@ -596,12 +596,12 @@ Partial Friend Class frmImpresora
 
         Select Case keycode
             ' From KeyDown these are the numeric keypad Add and Subtract keys. From KeyPress the
-            ' character code is passed, and 27 is Esc both ways.
-            Case 107 ' +
+            ' character code is passed, and Escape is 27 both ways.
+            Case Keys.Add ' +
                 ActualizaZoom(2)
-            Case 109 ' -
+            Case Keys.Subtract ' -
                 ActualizaZoom(0.5F)
-            Case 27 ' esc
+            Case Keys.Escape ' esc
                 Me.Close()
         End Select
     End Sub
