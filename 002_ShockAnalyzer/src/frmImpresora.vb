@@ -220,7 +220,7 @@ Partial Friend Class frmImpresora
         gr.DrawString("Force vs Displacement", fuente, Brushes.Black, LeftCol1 + img.Width, currentY, formato)
         currentY += str_inc_y
 
-        modo = 0
+        modo = mode.FP
         frmMain.DefInstance.DibujaCuadricula(Nothing, False, fila)
         frmMain.DefInstance.DibujaCuadricula(img, True, fila)
         gr.DrawImage(img, LeftCol1, currentY)
@@ -236,7 +236,7 @@ Partial Friend Class frmImpresora
         gr.DrawString("Peak Force vs Speed", fuente, Brushes.Black, LeftCol1 + img.Width, currentY, formato)
         currentY += str_inc_y
 
-        modo = 5
+        modo = mode.PFV
         frmMain.DefInstance.DibujaCuadricula(Nothing, False, fila)
         frmMain.DefInstance.DibujaCuadricula(img, True, fila)
         gr.DrawImage(img, LeftCol1, currentY)

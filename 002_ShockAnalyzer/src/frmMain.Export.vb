@@ -195,7 +195,7 @@ Partial Friend Class frmMain
         v_ajustar = ajustar
         ' The redraw runs in the force-speed view with Average and ajustar forced on. The caller's
         ' settings are restored once the per-tooth arrays have been read.
-        modo = 2
+        modo = mode.FV
         Average = True
         ajustar = True
         RedibujarGraficas(Nothing, Nothing, False, num_ensayo)

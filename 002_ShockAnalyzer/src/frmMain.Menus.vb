@@ -70,9 +70,9 @@ Partial Friend Class frmMain
 	End Sub
 	
 	Private Sub redibujar()
-		chkSpring.Enabled = (modo = 0)
-		chkWidth.Enabled = (modo = 2) Or (modo = 1)
-		chkAverage.Enabled = (modo = 0) Or (modo = 2) Or (modo = 1)
+		chkSpring.Enabled = (modo = mode.FP)
+		chkWidth.Enabled = (modo = mode.FV) Or (modo = mode.FVP)
+		chkAverage.Enabled = (modo = mode.FP) Or (modo = mode.FV) Or (modo = mode.FVP)
         DibujaCuadricula(Nothing, False, -1)
         DibujaCuadricula(Nothing, True, -1)
         ' Every redraw clears cargando.
@@ -605,7 +605,7 @@ nosedeja:
 		
         ' Modo 0 plots against position, modes 3 and 4 against time, modes 1, 2 and 5 against
         ' speed.
-        If modo = 0 Then
+        If modo = mode.FP Then
             ' The floors on MAX_POS, MAX_SEC, MAX_SPEED, MAX_FORCE and MAX_TEMP keep the divisions
             ' below finite.
             If MAX_POS < 0.001 Then
@@ -621,7 +621,7 @@ nosedeja:
         If MAX_SEC < 0.1 Then
             MAX_SEC = 0.1
         End If
-        If modo = 3 Or modo = 4 Then
+        If modo = mode.FPT Or modo = mode.FVT Then
             ' Zoom stretches the scale and divides the range used for the step, so the number of
             ' gridlines stays about the same (MAX_SEC 10, zoom 2: step worked out from 5 s).
             escalaX = (ax / MAX_SEC) * zoom
@@ -631,7 +631,7 @@ nosedeja:
         If MAX_SPEED < 0.1 Then
             MAX_SPEED = 0.1
         End If
-        If modo = 2 Or modo = 1 Or modo = 5 Then
+        If modo = mode.FV Or modo = mode.FVP Or modo = mode.PFV Then
             escalaX = ax / MAX_SPEED
             saltoX = calcularSalto(MAX_SPEED)
 
@@ -664,7 +664,7 @@ nosedeja:
         escala_temp = ((ay) / MAX_TEMP) * 0.9
         salto_temp = calcularSalto(MAX_TEMP)
         ' The second vertical axis shows position in modo 3 and speed in modo 4.
-        If modo = 3 Then
+        If modo = mode.FPT Then
             'por posición. El error es por overflow
             If MAX_POS < 0.001 Then
                 MAX_POS = 0.001
@@ -672,7 +672,7 @@ nosedeja:
             escala_pos = ((ay) / MAX_POS) * 0.9
             salto_pos = calcularSalto(MAX_POS)
         End If
-        If modo = 4 Then
+        If modo = mode.FVT Then
             If MAX_SPEED < 0.001 Then
                 MAX_SPEED = 0.001
             End If
@@ -685,11 +685,11 @@ nosedeja:
 	
 	Private Function AverageLoops() As Boolean
 		' Loop averaging applies only in modes 1 and 2.
-		Return chkAverageLoops.Checked And (modo = 2 Or modo = 1)
+		Return chkAverageLoops.Checked And (modo = mode.FV Or modo = mode.FVP)
 	End Function
 	
 	Private Function hacer_media() As Boolean
         ' Averaging never applies in modes 3, 4 and 5.
-        Return (Average Or AverageLoops()) And modo <> 3 And modo <> 4 And modo <> 5
+        Return (Average Or AverageLoops()) And modo <> mode.FPT And modo <> mode.FVT And modo <> mode.PFV
 	End Function
 End Class

@@ -55,14 +55,14 @@ Partial Friend Class frmMain
         Cursor = Cursors.WaitCursor
 
 
-        If hacer_media() Or modo = 5 Then
+        If hacer_media() Or modo = mode.PFV Then
             grosor = thickness
         Else
             grosor = 1
         End If
 
         'dibujar el area de gráfica
-        If modo = 0 Or modo = 2 Then
+        If modo = mode.FP Or modo = mode.FV Then
             ' Position and speed plots (modes 0 and 2) are symmetric, so the origin is centred;
             ' other modes start at the left margin.
             ox = im.Width / 2
@@ -72,7 +72,7 @@ Partial Friend Class frmMain
         ax = im.Width - ox - ml
 
         ' Time plots (modes 3 and 4) shift the origin by offsetx axis units converted to pixels.
-        If modo = 3 Or modo = 4 Then
+        If modo = mode.FPT Or modo = mode.FVT Then
             ox = ox + offsetx * escalaX
         End If
 
@@ -104,7 +104,7 @@ Partial Friend Class frmMain
 
         ' Autoscaled loops in modes 1 and 2 skip the vertical grid and the axis name, since the
         ' scales change per loop.
-        If ajustar And ((modo = 2) Or (modo = 1)) Then
+        If ajustar And ((modo = mode.FV) Or (modo = mode.FVP)) Then
         Else
 
             'dibuja la cuadricula vertical de distancias
@@ -113,7 +113,7 @@ Partial Friend Class frmMain
                 For valorX = 0 To ax Step escalaX * saltoX
                     gr.DrawLine(pv, valorX + ox, 0, valorX + ox, im.Height)
                     gr.DrawString(redondeo(steps, dec_speed), font, Brushes.Green, valorX + ox, oy)
-                    If (modo = 0) Or (modo = 2) Then
+                    If (modo = mode.FP) Or (modo = mode.FV) Then
                         gr.DrawLine(pv, ox - valorX, 0, ox - valorX, im.Height)
                         gr.DrawString(redondeo(-steps, dec_speed), font, Brushes.Green, ox - valorX, oy)
                     End If
@@ -123,11 +123,11 @@ Partial Friend Class frmMain
 
             nombre_eje = ""
             Select Case modo
-                Case 0
+                Case mode.FP
                     nombre_eje = str_pos
-                Case 1, 2
+                Case mode.FVP, mode.FV
                     nombre_eje = str_speed
-                Case 3, 4
+                Case mode.FPT, mode.FVT
                     nombre_eje = "s"
             End Select
             gr.DrawString(nombre_eje, font, Brushes.Green, ox, oy + 10)
@@ -151,7 +151,7 @@ Partial Friend Class frmMain
             'Si mostramos posiciones, ponemos los valores de posicion a la derecha.
             '#####################################################################################
 
-            If modo = 3 Or modo = 4 Then
+            If modo = mode.FPT Or modo = mode.FVT Then
                 If imprimiendo Then
                     b = Brushes.DarkOrange
                 Else
@@ -165,7 +165,7 @@ Partial Friend Class frmMain
                     End If
                     steps = steps + salto_pos
                 Next
-                gr.DrawString(IIf(modo = 4, str_speed, str_pos), font, b, im.Width - 10, oy - 7, format)
+                gr.DrawString(IIf(modo = mode.FVT, str_speed, str_pos), font, b, im.Width - 10, oy - 7, format)
             End If
         End If
 
@@ -545,7 +545,7 @@ Partial Friend Class frmMain
                     init_medias()
 
                     'Recalcula escalas en autoscale loops para que valga durante todo el ensayo
-                    If dibujar And ajustar And ((modo = 2) Or (modo = 1)) Then
+                    If dibujar And ajustar And ((modo = mode.FV) Or (modo = mode.FVP)) Then
                         CalcularEscalas()
                     End If
                     Dim loops As Integer
@@ -571,7 +571,7 @@ Partial Friend Class frmMain
                         proceso(im, gr, dibujar)
                     End While
 
-                    If hacer_media() And Not modo = 5 Then 'si no estamos contando picos
+                    If hacer_media() And Not modo = mode.PFV Then 'si no estamos contando picos
                         If vueltas > 0 Then
                             If dibujar And AverageLoops() Then
                                 DibujarMediasLoops(gr, True)
@@ -608,7 +608,7 @@ Partial Friend Class frmMain
                         End If
                         Dim x1 As Integer
                         x1 = (maxPos * escalaX)
-                        If dibujar And modo = 0 And chkSpring.Checked Then
+                        If dibujar And modo = mode.FP And chkSpring.Checked Then
                             gr.DrawLine(pa, ox + x1, oy - y1, ox - x1, oy - y2)
                         End If
                     End If
@@ -632,7 +632,7 @@ Partial Friend Class frmMain
                 End While
                 FinProceso()
 
-                If dibujar And modo = 5 Then
+                If dibujar And modo = mode.PFV Then
                     DrawPeakForceVelocityGraph(gr)
                 End If
 
@@ -642,7 +642,7 @@ Partial Friend Class frmMain
             num_ensayo = num_ensayo + 1
         Loop
 
-        If dibujar And modo = 5 And chkPFVAvg.Checked Then
+        If dibujar And modo = mode.PFV And chkPFVAvg.Checked Then
             DrawPeakForceVelocityAverage(gr, True)
         End If
 

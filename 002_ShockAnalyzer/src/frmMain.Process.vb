@@ -291,7 +291,7 @@ e1:
         Else
             angulo_compensado = ang_leido
         End If
-        If modo <> 0 And modo <> 3 Then
+        If modo <> mode.FP And modo <> mode.FPT Then
             angulo_compensado = angulo_compensado + inc_ang / 2
         End If
 
@@ -328,7 +328,7 @@ e1:
 
         Dim escribir_zona_t As Boolean = True
 
-        pos_vel = IIf(modo = 3, position, speed) * escala_pos
+        pos_vel = IIf(modo = mode.FPT, position, speed) * escala_pos
 
         ' Positions are kept per tooth index for Regresion.
         If pos <= test_teeth And Not primero Then
@@ -355,7 +355,7 @@ e1:
             End If
         Else
             ' Mode 5 never draws per sample.
-            If modo <> 5 Then
+            If modo <> mode.PFV Then
                 If dibujar Then
                     dibuja_linea(gr, escribir_zona_t)
                 End If
@@ -384,17 +384,17 @@ e1:
     Private Sub elejir_valor_X()
         ' Modes with no case leave valorX as it was.
         Select Case modo
-            Case 3
+            Case mode.FPT
                 valorX = tiempo
-            Case 4
+            Case mode.FVT
                 valorX = tiempo
-            Case 0
+            Case mode.FP
                 valorX = position
-            Case 2
+            Case mode.FV
                 valorX = speed
-            Case 1
+            Case mode.FVP
                 valorX = Math.Abs(speed)
-            Case 5
+            Case mode.PFV
                 valorX = Math.Abs(speed)
         End Select
     End Sub
@@ -444,11 +444,11 @@ e1:
 		'Pasos por 0 () donde x is velocidad, position o tiempo
 		
         pos_y = oy - force * escala_celula * IIf(invert_cell <> 0, -1, 1)
-        pos_v = oy - (IIf(modo = 3, position, speed) * escala_pos)
+        pos_v = oy - (IIf(modo = mode.FPT, position, speed) * escala_pos)
         pos_T = oy - temp * escala_temp
 		
         ' Position and time plots only need a previous sample; speed plots also wait for segundo.
-        If modo = 0 Or modo = 3 Or hacer_media() Then 'Pasos por 0 ()
+        If modo = mode.FP Or modo = mode.FPT Or hacer_media() Then 'Pasos por 0 ()
             valido = Not primero
         Else
             valido = Not segundo
@@ -467,7 +467,7 @@ e1:
 
         If (valido) Then
 
-            If modo = 3 Or modo = 4 Then
+            If modo = mode.FPT Or modo = mode.FVT Then
 
                 If zona Then
                     gr.DrawLine(pa, Ox0, Ov0, pos_x, pos_v)
@@ -552,13 +552,13 @@ e1:
     Private Sub optX_Click()
         ' Ignored while the form is hidden, so option changes during start-up do not redraw.
         If Not Me.Visible Then Exit Sub
-        If optX_FP.Checked = True Then modo = 0
-        If optX_FPT.Checked = True Then modo = 3
-        If optX_FV.Checked = True Then modo = 2
-        If optX_FVP.Checked = True Then modo = 1
-        If optX_FVT.Checked = True Then modo = 4
+        If optX_FP.Checked = True Then modo = mode.FP
+        If optX_FPT.Checked = True Then modo = mode.FPT
+        If optX_FV.Checked = True Then modo = mode.FV
+        If optX_FVP.Checked = True Then modo = mode.FVP
+        If optX_FVT.Checked = True Then modo = mode.FVT
         ' The PFV mode also turns chkWidth off.
-        If optX_PFV.Checked = True Then modo = 5 : chkWidth.Checked = False
+        If optX_PFV.Checked = True Then modo = mode.PFV : chkWidth.Checked = False
         redibujar()
     End Sub
 	

@@ -67,22 +67,22 @@ Partial Friend Class frmMain
         Select Case G
             Case "FP"
                 optX_FP.Checked = True
-                modo = 0
+                modo = mode.FP
             Case "FVP"
                 optX_FVP.Checked = True
-                modo = 1
+                modo = mode.FVP
             Case "FV"
                 optX_FV.Checked = True
-                modo = 2
+                modo = mode.FV
             Case "FPT"
                 optX_FPT.Checked = True
-                modo = 3
+                modo = mode.FPT
             Case "FVT"
                 optX_FVT.Checked = True
-                modo = 4
+                modo = mode.FVT
             Case "PFV"
                 optX_PFV.Checked = True
-                modo = 5
+                modo = mode.PFV
         End Select
 
         chkAverage.Checked = (Val(GetSetting("ShockAnalyzer", "main", "average", 0)) <> 0)
