@@ -74,22 +74,22 @@ Module Config
         Select Case G
             Case "FP"
                 f.optX_FP.Checked = True
-                modo = 0
+                modo = mode.FP
             Case "FVP"
                 f.optX_FVP.Checked = True
-                modo = 1
+                modo = mode.FVP
             Case "FV"
                 f.optX_FV.Checked = True
-                modo = 2
+                modo = mode.FV
             Case "FPT"
                 f.optX_FPT.Checked = True
-                modo = 3
+                modo = mode.FPT
             Case "FVT"
                 f.optX_FVT.Checked = True
-                modo = 4
+                modo = mode.FVT
             Case "PFV"
                 f.optX_PFV.Checked = True
-                modo = 5
+                modo = mode.PFV
         End Select
 
         f.chkAverage.Checked = (Val(GetSetting("ShockAnalyzer21", "main", "average", 0)) <> 0)

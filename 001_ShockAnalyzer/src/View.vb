@@ -63,27 +63,27 @@ Module View
     ''' <summary>Enables the options that fit the view (modo), then draws all visible tests.</summary>
     Public Sub ReDrawAll()
         With frmMain.DefInstance
-            .chkSpring.Enabled = (modo = 0)
-            .chkWidth.Enabled = (modo = 2) Or (modo = 1)
-            .chkAverage.Enabled = (modo = 0) Or (modo = 2) Or (modo = 1)
+            .chkSpring.Enabled = (modo = mode.FP)
+            .chkWidth.Enabled = (modo = mode.FV) Or (modo = mode.FVP)
+            .chkAverage.Enabled = (modo = mode.FP) Or (modo = mode.FV) Or (modo = mode.FVP)
         End With
         Dim img As Image = Nothing
         DrawAll(img, -1)
     End Sub
 
     Private Function hacer_media() As Boolean
-        Dim loops As Boolean = frmMain.DefInstance.chkAverageLoops.Checked And (modo = 2 Or modo = 1)
-        Return (Average Or loops) And modo <> 3 And modo <> 4 And modo <> 5
+        Dim loops As Boolean = frmMain.DefInstance.chkAverageLoops.Checked And (modo = mode.FV Or modo = mode.FVP)
+        Return (Average Or loops) And modo <> mode.FPT And modo <> mode.FVT And modo <> mode.PFV
     End Function
 
     ''' <summary>Value of sample i on the x axis of the view (modo).</summary>
     Private Function ValorX(ByVal i As Integer) As Single
         Select Case modo
-            Case 0
+            Case mode.FP
                 Return vp(i)
-            Case 2
+            Case mode.FV
                 Return vv(i)
-            Case 3, 4
+            Case mode.FPT, mode.FVT
                 Return vt(i)
             Case Else
                 Return Math.Abs(vv(i))
@@ -155,7 +155,7 @@ Module View
             sub_of(i) = s
             shown(i) = do_not_hide_ends OrElse laps.Count < 2 OrElse (lap >= 0 And i < laps(laps.Count - 1))
             ' Peak force vs speed always takes every step (the filter is disabled in that view).
-            If subtest_filter >= 0 And s <> subtest_filter And modo <> 5 Then shown(i) = False
+            If subtest_filter >= 0 And s <> subtest_filter And modo <> mode.PFV Then shown(i) = False
         Next
     End Sub
 
@@ -184,10 +184,10 @@ Module View
         If MAX_FORCE < 5 Then MAX_FORCE = 5
         If MAX_TEMP < 50 Then MAX_TEMP = 50
         Select Case modo
-            Case 0
+            Case mode.FP
                 scaleX = ax / MAX_POS
                 saltoX = calcularSalto(MAX_POS)
-            Case 3, 4
+            Case mode.FPT, mode.FVT
                 scaleX = (ax / MaxSecT) * zoom
                 saltoX = calcularSalto(MaxSecT / zoom)
             Case Else
@@ -198,10 +198,10 @@ Module View
         If imprimiendo Then saltoX *= 2
         scale_cell = (ay / MAX_FORCE) * 0.9
         salto_celula = calcularSalto(MAX_FORCE / zoom)
-        If modo = 3 Then
+        If modo = mode.FPT Then
             escala_pos = (ay / MAX_POS) * 0.9
             salto_pos = calcularSalto(MAX_POS)
-        ElseIf modo = 4 Then
+        ElseIf modo = mode.FVT Then
             escala_pos = (ay / MAX_SPEED) * 0.9
             salto_pos = calcularSalto(MAX_SPEED)
         End If
@@ -232,13 +232,13 @@ Module View
         For r = 0 To Math.Min(f.grd.Rows.Count, cTests.Count) - 1
             If (test < 0 AndAlso doc_IsVisible(r)) Or r = test Then drawn_rows.Add(r)
         Next
-        grosor = IIf(hacer_media() Or modo = 5, thickness, 1)
-        ox = IIf(modo = 0 Or modo = 2, im.Width / 2, ml)
+        grosor = IIf(hacer_media() Or modo = mode.PFV, thickness, 1)
+        ox = IIf(modo = mode.FP Or modo = mode.FV, im.Width / 2, ml)
         ax = im.Width - ox - ml
         ay = im.Height / 2
         Limites(drawn_rows)
         CalcularEscalas()
-        If modo = 3 Or modo = 4 Then ox = ox + offsetx * scaleX
+        If modo = mode.FPT Or modo = mode.FVT Then ox = ox + offsetx * scaleX
         oy = im.Height / 2 + offsety * scale_cell
         DibujaCuadricula(gr, im)
 
@@ -271,12 +271,12 @@ Module View
         format.Alignment = StringAlignment.Far
         pv.DashStyle = Drawing2D.DashStyle.Dot
         ' Stretched loops change scale per speed step, so they get no speed grid.
-        If Not (ajustar And (modo = 2 Or modo = 1)) Then
+        If Not (ajustar And (modo = mode.FV Or modo = mode.FVP)) Then
             steps = 0
             For v = 0 To ax Step scaleX * saltoX
                 gr.DrawLine(pv, v + ox, 0, v + ox, im.Height)
                 gr.DrawString(redondeo(steps, dec_speed), font, Brushes.Green, v + ox, oy)
-                If (modo = 0) Or (modo = 2) Then
+                If (modo = mode.FP) Or (modo = mode.FV) Then
                     gr.DrawLine(pv, ox - v, 0, ox - v, im.Height)
                     gr.DrawString(redondeo(-steps, dec_speed), font, Brushes.Green, ox - v, oy)
                 End If
@@ -296,7 +296,7 @@ Module View
         Next
         gr.DrawString(str_force, font, Brushes.Red, ml, oy - 7, format)
         ' Time views show position (FPT) or speed (FVT) on a second axis at the right.
-        If modo = 3 Or modo = 4 Then
+        If modo = mode.FPT Or modo = mode.FVT Then
             b = IIf(imprimiendo, Brushes.DarkOrange, Brushes.LightBlue)
             steps = 0
             For v = 0 To ay * 0.9 Step escala_pos * salto_pos
@@ -306,7 +306,7 @@ Module View
                 End If
                 steps = steps + salto_pos
             Next
-            gr.DrawString(IIf(modo = 4, str_speed, str_pos), font, b, im.Width - 10, oy - 7, format)
+            gr.DrawString(IIf(modo = mode.FVT, str_speed, str_pos), font, b, im.Width - 10, oy - 7, format)
         End If
         pv.DashStyle = Drawing2D.DashStyle.Solid
         gr.DrawLine(pv, ox, 0, ox, im.Height)
@@ -328,12 +328,12 @@ Module View
         ' Width stretch: in FVP and FV each speed step fills the width with its own top speed.
         For s = 0 To n_subs - 1
             sx(s) = scaleX
-            If ajustar And (modo = 1 Or modo = 2) And vm(s) > 0 Then sx(s) = ax / vm(s) * 0.9
+            If ajustar And (modo = mode.FVP Or modo = mode.FV) And vm(s) > 0 Then sx(s) = ax / vm(s) * 0.9
         Next
-        If modo = 0 And frmMain.DefInstance.chkSpring.Checked Then
+        If modo = mode.FP And frmMain.DefInstance.chkSpring.Checked Then
             gr.DrawLine(Pluma(row, 0, 1), ox + spring_a.X * scaleX, oy - spring_a.Y * scale_cell, ox + spring_b.X * scaleX, oy - spring_b.Y * scale_cell)
         End If
-        If modo = 5 Then
+        If modo = mode.PFV Then
             DibujaPFV(gr, row, cursor)
         ElseIf hacer_media() Then
             For s = 0 To n_subs - 1
@@ -350,8 +350,8 @@ Module View
                     p = New PointF(ox + ValorX(i) * sx(sub_of(i)), oy - vf(i) * scale_cell)
                     If i > 0 AndAlso shown(i - 1) Then
                         gr.DrawLine(pens(sub_of(i), 0), p0, p)
-                        If modo = 3 Or modo = 4 Then
-                            gr.DrawLine(pens(sub_of(i), 1), p0.X, oy - IIf(modo = 3, vp(i - 1), vv(i - 1)) * escala_pos, p.X, oy - IIf(modo = 3, vp(i), vv(i)) * escala_pos)
+                        If modo = mode.FPT Or modo = mode.FVT Then
+                            gr.DrawLine(pens(sub_of(i), 1), p0.X, oy - IIf(modo = mode.FPT, vp(i - 1), vv(i - 1)) * escala_pos, p.X, oy - IIf(modo = mode.FPT, vp(i), vv(i)) * escala_pos)
                         End If
                     End If
                     If cursor Then cur_pts.Add(New PointF(ValorX(i), vf(i)))
@@ -412,7 +412,7 @@ Module View
         Next
         Dim pen As Pen = Pluma(row, s, 0)
         Dim pts As New System.Collections.Generic.List(Of PointF)
-        If frmMain.DefInstance.chkAverageLoops.Checked And (modo = 1 Or modo = 2) Then
+        If frmMain.DefInstance.chkAverageLoops.Checked And (modo = mode.FVP Or modo = mode.FV) Then
             Dim top As Integer = 0, bottom As Integer = 0, a, b As Integer
             For slot = 0 To NB - 1
                 If cnt(slot) > 0 And mv(slot) > mv(top) Then top = slot
@@ -424,7 +424,7 @@ Module View
                     a = (slot + k + 1) Mod NB : b = (slot - k + NB) Mod NB
                     If cnt(a) > 0 And cnt(b) > 0 Then
                         Dim v As Single = (mv(a) + mv(b)) / 2
-                        pts.Add(New PointF(IIf(modo = 1, Math.Abs(v), v), (mf(a) + mf(b)) / 2))
+                        pts.Add(New PointF(IIf(modo = mode.FVP, Math.Abs(v), v), (mf(a) + mf(b)) / 2))
                     End If
                 Next
                 pts.Add(New PointF(0, 0))
