@@ -471,14 +471,14 @@ Partial Friend Class frmMain
             'sale llamando al botonpulsado() que parará la captura
             BotonPulsado()
         ElseIf running Then
-            ' For channel 0, aux still holds dato / 115200 here, not rpm_value.
+            ' For channel 0, aux still holds dato / pic_clk here, not rpm_value.
             canal(contador, ch) = aux
             ' Only channel 0 advances the row, so each row is one tooth. Channel 2 is copied from
             ' its filtered value so every row has a temperature.
             If ch = 0 Then
                 'al colocar los otros datos en 0 provocar un refresco con sólo llegar un valor
                 'con esto se asegura el envío periódico de data cada vez que llegan nuevos valores de canal 0
-                canal(contador, 2) = ch_value(2)
+                canal(contador, MEASURE.TEMP) = ch_value(2)
                 contador = contador + 1
                 frmRunning_.dibujar(dato)
             End If

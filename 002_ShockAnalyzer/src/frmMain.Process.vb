@@ -241,23 +241,23 @@ e1:
             pos = 1
         End If
 
-        avg = canal(contador, 0)
+        avg = canal(contador, MEASURE.TIME_INC)
 
         If Not primero And pos = 1 Then
-            avg = (canal(contador - 1, 0) + canal(contador - 2, 0)) / 3
+            avg = (canal(contador - 1, MEASURE.TIME_INC) + canal(contador - 2, MEASURE.TIME_INC)) / 3
         End If
 
-        force = canal(contador, 1)
+        force = canal(contador, MEASURE.FORCE)
         ' With averaging off, a force equal to the previous reading is neither drawn nor added to
         ' the per-tooth sums.
         If contador > 0 And Not Average And pos > 2 Then
-            If canal(contador, 1) = canal(contador - 1, 1) Then
+            If canal(contador, MEASURE.FORCE) = canal(contador - 1, MEASURE.FORCE) Then
                 dibujar = False
                 ant_igual = True
             End If
         End If
 
-        temp = ToUserUnits(canal(contador, 2), UT.TEMP)
+        temp = ToUserUnits(canal(contador, MEASURE.TEMP), UT.TEMP)
         If offset_temp > 0 Then
             temp = temp - 30
         End If
@@ -933,7 +933,7 @@ e1:
         For a2 = inicio To final - 1
             Dim x, y As Single
             x = tmp_pos(a2)
-            y = ToUserUnits(CSng(canal(a2, 1) * IIf(invert_cell <> 0, -1, 1)), UT.FORCE)
+            y = ToUserUnits(CSng(canal(a2, MEASURE.FORCE) * IIf(invert_cell <> 0, -1, 1)), UT.FORCE)
             sumx = sumx + x
             sumx2 = sumx2 + (x * x)
             sumxy = sumxy + (x * y)
